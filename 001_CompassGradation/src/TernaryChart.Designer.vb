@@ -1,0 +1,39 @@
+Partial Class TernaryChart
+	Inherits System.Windows.Forms.Control
+
+#Region " Windows Form Designer generated code "
+
+	'Control overrides dispose to clean up the component list.
+	Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
+		If disposing Then
+			moTrianglePath.Dispose()
+			moTrianglePath = Nothing
+			moTriangleRegion.Dispose()
+			moTriangleRegion = Nothing
+			If Not (components Is Nothing) Then
+				components.Dispose()
+			End If
+		End If
+		MyBase.Dispose(disposing)
+	End Sub
+
+	'Required by the Windows Form Designer
+	Private components As System.ComponentModel.IContainer
+
+	'NOTE: The following procedure is required by the Windows Form Designer
+	'It can be modified using the Windows Form Designer.  
+	'Do not modify it using the code editor.
+	<System.Diagnostics.DebuggerStepThrough()> _
+	Private Sub InitializeComponent()
+		'
+		'TernaryChart
+		'
+		Me.BackColor = System.Drawing.Color.White
+		Me.Name = "TernaryChart"
+		Me.Size = New System.Drawing.Size(670, 580)
+
+	End Sub
+
+#End Region
+
+End Class
