@@ -4,7 +4,7 @@ Option Strict On
 Imports C1.Win.C1Chart
 Imports Compass.Common
 Imports System.Xml
-Imports TGI.Units
+Imports LORDATIX.Units
 
 ''' <summary>
 ''' One aggregate: its stored properties and sieves, plus estimates of specific gravity, loose

@@ -1,7 +1,7 @@
 Imports System.Runtime.InteropServices
 Imports C1.Win.C1Chart
-Imports TGI.EventLog
-Imports TGI.Units
+Imports LORDATIX.EventLog
+Imports LORDATIX.Units
 Imports Compass.Common
 
 Friend NotInheritable Class Analysis
@@ -112,7 +112,7 @@ Friend NotInheritable Class Analysis
 	''' The typed accessors below convert the returned IProperty to their own type, and a
 	''' property stored under another type fails at that conversion.
 	''' </summary>
-	Default Private ReadOnly Property Item(ByVal aiID As eProperty) As IProperty
+	Private ReadOnly Property Item(ByVal aiID As eProperty) As IProperty
 		Get
 			Return moProperties.Item(aiID)
 		End Get
@@ -310,9 +310,9 @@ Friend NotInheritable Class Analysis
 			' The marker shows the current blend at the ideal packing density. Masses are
 			' already percentages, so they are not scaled.
 			If UserDefinedProportions.GetValue() Then
-				.X(0) = UserDefinedMass.GetValue(1)
+				.X(0) = UserDefinedMass.GetValue(If(lfMeanSize(1) < lfMeanSize(0), 1, 0))
 			Else
-				.X(0) = ModelMass.GetValue(1)
+				.X(0) = ModelMass.GetValue(If(lfMeanSize(1) < lfMeanSize(0), 1, 0))
 			End If
 			.Y(0) = IdealPackingDensity.GetValue()
 		End With
@@ -426,9 +426,9 @@ Friend NotInheritable Class Analysis
 			.SymbolStyle.Shape = SymbolShapeEnum.Diamond
 			.PointData.Length = 1
 			If UserDefinedProportions.GetValue() Then
-				.X(0) = UserDefinedMass.GetValue(1)
+				.X(0) = UserDefinedMass.GetValue(If(lfMeanSize(1) < lfMeanSize(0), 1, 0))
 			Else
-				.X(0) = ModelMass.GetValue(1)
+				.X(0) = ModelMass.GetValue(If(lfMeanSize(1) < lfMeanSize(0), 1, 0))
 			End If
 			.Y(0) = IdealVoidsRatio.GetValue()
 		End With

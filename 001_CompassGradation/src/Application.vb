@@ -32,7 +32,7 @@ Partial Public NotInheritable Class Application
    Private moDeveloperOutputs As IContentControl
 
    Public Event StatusChanged() Implements ICompassApplication.StatusChanged
-   Public Event SectionChange() Implements ICompassApplication.SectionChange
+   Public Event SectionChange(ByVal aiNewSection As Integer) Implements ICompassApplication.SectionChange
 
    Public ReadOnly Property Changed() As Boolean Implements ICompassApplication.Changed
       Get
@@ -258,9 +258,9 @@ Partial Public NotInheritable Class Application
 
    Private Sub StatusChangeHandler(ByVal aiEvent As Status.eStatusEvent)
       ' Any other status event is ignored.
-      If aiEvent = Status.eStatusEvent.FormatChange Then  'ReportCustomizationChanged
+      If aiEvent = Status.eStatusEvent.NotSaved Then  'ReportCustomizationChanged
          RaiseEvent StatusChanged()
-      ElseIf aiEvent = Status.eStatusEvent.ResultsChange Then  'Recommended Gradation is no longer valid when a change occurs to inputs
+      ElseIf aiEvent = Status.eStatusEvent.Change Then  'Recommended Gradation is no longer valid when a change occurs to inputs
          ' Both flags are cleared before StatusChanged is raised, so listeners already see the
          ' results as stale.
          moProject.Analyzed.SetValue(False)

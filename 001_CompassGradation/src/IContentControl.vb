@@ -1,8 +1,8 @@
 Imports System.Windows.Forms
 Imports Compass.Common
-Imports TGI.Units
-Imports TGI.Utility
-Imports TGI.EventLog
+Imports LORDATIX.Units
+Imports LORDATIX.Utility
+Imports LORDATIX.EventLog
 
 Partial Friend Class IContentControl
 	Inherits System.Windows.Forms.UserControl
@@ -12,7 +12,7 @@ Partial Friend Class IContentControl
 	''' The stack starts with True. Setting Ready to False pushes and setting it to True pops,
 	''' so nested not-ready periods need matching calls.
 	''' </summary>
-	Protected moReady As New TGI.BooleanStack(True)
+	Protected moReady As New LORDATIX.BooleanStack(True)
 
 	Public Sub New()
 

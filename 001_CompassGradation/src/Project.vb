@@ -1,9 +1,9 @@
 Imports System.Xml
-Imports TGI.Units
+Imports LORDATIX.Units
 Imports Compass.Common
 Imports Compass.Common.CompassProject
-Imports TGI.Utility
-Imports TGI.EventLog
+Imports LORDATIX.Utility
+Imports LORDATIX.EventLog
 
 #Region " Project class "
 
@@ -13,10 +13,10 @@ Partial Friend NotInheritable Class Project
 #Region " Private methods and properties "
        Private WithEvents moAggregates As Aggregates
        ''' <summary>
-       ''' Default indexer used by the typed accessors below, which cast to the property's concrete
+       ''' Indexer used by the typed accessors below, which cast to the property's concrete
        ''' type.
        ''' </summary>
-       Default Private ReadOnly Property [Property](ByVal ID As Project.eProperty) As Common.IProperty
+       Private ReadOnly Property [Property](ByVal ID As Project.eProperty) As Common.IProperty
            Get
                Return moProperties(ID)
            End Get
@@ -70,7 +70,7 @@ Partial Friend NotInheritable Class Project
        ''' <summary>
        ''' Applied to properties, aggregates and analysis so all formatted numbers match.
        ''' </summary>
-       Friend WriteOnly Property DigitGrouping() As Boolean
+       Friend WriteOnly Property DigitGrouping() As Boolean Implements Compass.Common.ICompassProject.DigitGrouping
            Set(ByVal Value As Boolean)
 
                moProperties.DigitGrouping = Value

@@ -94,7 +94,7 @@ Public Class Sieves
     ''' CInt rounds the stored size before comparing. Returns the first match, or -1 when no
     ''' sieve matches.
     ''' </summary>
-    Friend Function IndexOf(ByVal aiMicronSize As Int32) As Integer
+    Friend Overloads Function IndexOf(ByVal aiMicronSize As Int32) As Integer
         Dim liResult As Integer = -1
         Dim liIndex As Integer
 

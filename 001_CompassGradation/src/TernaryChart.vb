@@ -36,7 +36,7 @@ Friend NotInheritable Class TernaryChart
 	''' Saves repaint flags: SuspendRepaint pushes one and ResumeRepaint pops it back, so calls
 	''' must be paired.
 	''' </summary>
-	Private moRepaint As New TGI.BooleanStack
+	Private moRepaint As New LORDATIX.BooleanStack
        Private mbAllowInteraction As Boolean
 #End Region
 

@@ -1,8 +1,8 @@
-Imports TGI.Units
+Imports LORDATIX.Units
 Imports Compass.Common
 Imports C1.Win.C1FlexGrid
-Imports TGI.Utility
-Imports TGI.EventLog
+Imports LORDATIX.Utility
+Imports LORDATIX.EventLog
 
 #Region " eAggregateModel enumeration " '============================================================================
 

@@ -115,7 +115,7 @@ Partial Class ucAggregates
                 Globals.LogTrace(Me.Name, .Name, .Text)
                 moAggregate.CompactedUnitWeight.SetValue(Globals.StringToSingle(.Text))
                 goStatus.Changed = True
-                moAggregate.EstimatePacking()
+                moAggregate.EstimateLooseUnitWeight()
             End With
         End If
     End Sub
@@ -211,6 +211,7 @@ Partial Class ucAggregates
         ' btnAddSieve is only enabled while txtSieveSize has text. The size is stored together
         ' with the selected unit.
         moAggregate.Sieves.Add(CSng(Me.txtSieveSize.Text), Me.txtName.Text, loUnit.ID)
+        moAggregate.Sieves.CalculatePercentPassing()
         goStatus.Changed = True
 
         Me.LoadSieveGrid()

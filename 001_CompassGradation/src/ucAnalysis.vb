@@ -321,7 +321,7 @@ Friend NotInheritable Class ucAnalysis
         ' cboModel_SelectedIndexChanged.
         Ready = False
         cboModel.Items.Clear()
-        Dim loDefinition As Definition = Definitions.Item(Enumerations.eDefinitions.AnalysisModel)
+        Dim loDefinition As Definition = Definitions.Item(Enumerations.eDefinitions.AggregateModel)
         If moProject.Aggregates.SelectedItems.Length = 2 OrElse moProject.Aggregates.SelectedItems.Length = 3 Then
             cboModel.AddItem(loDefinition.GetItem(1).Name, 1)
             cboModel.AddItem(loDefinition.GetItem(2).Name, 2)
@@ -521,6 +521,10 @@ Friend NotInheritable Class ucAnalysis
     Private Sub UpdateCustomProportions(ByVal aiRow As Integer, ByVal aiAggIndex As Integer)
         With grdProportions
             .SuspendRedraw()
+            ' Rows are sorted by name, so the row is found from the aggregate index in UserData.
+            For liRow As Integer = 1 To .Rows.Count - 2
+                If CInt(.Rows(liRow).UserData) = aiAggIndex Then aiRow = liRow
+            Next
             .Item(aiRow, 2) = moProject.Analysis.UserDefinedMass.GetValue(aiAggIndex).ToString("0")
             .Item(.LastRow, 2) = .Aggregate(C1.Win.C1FlexGrid.AggregateEnum.Sum, 1, 2, .LastRow - 1, 2).ToString("0")
             .ResumeRedraw()

@@ -273,15 +273,15 @@ Public NotInheritable Class Application
             If Not oStream Is Nothing Then oStream.Close()
         End Try
     End Function
-    Public Sub SetUnitSystem(ByVal abMetric As Boolean)
+    Public Sub SetUnitSystem(ByVal abMetric As Boolean) Implements ICompassApplication.SetUnitSystem
         ' The global flag is set before the project converts its values, so code reading gbMetric
         ' during conversion sees the new system.
         gbMetric = abMetric
         moProject.SetUnitSystem(abMetric)
     End Sub
     Private Sub StatusChangeHandler(ByVal aiEvent As Compass.Common.Status.eStatusEvent)
-        ' Only ChangesMade is forwarded. Other status events are ignored here.
-        If aiEvent = Common.Status.eStatusEvent.ChangesMade Then RaiseEvent StatusChanged()
+        ' Only Change is forwarded. Other status events are ignored here.
+        If aiEvent = Common.Status.eStatusEvent.Change Then RaiseEvent StatusChanged()
     End Sub
     Public Sub Unload() Implements ICompassApplication.Unload
 

@@ -1,4 +1,4 @@
-Imports TGI
+Imports LORDATIX
 Imports Compass.Common
 
 Friend Class IContentControl

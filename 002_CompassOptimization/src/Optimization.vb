@@ -41,7 +41,7 @@ Friend NotInheritable Class Optimization
         VirtualBatchesCreated
     End Enum
 
-    Private Default ReadOnly Property Item(ByVal ID As eProperty) As IProperty
+    Private ReadOnly Property Item(ByVal ID As eProperty) As IProperty
         Get
             Return moProperties(CInt(ID))
         End Get
@@ -49,25 +49,25 @@ Friend NotInheritable Class Optimization
 
     Friend ReadOnly Property Optimized() As Compass.Common.TGBoolean
         Get
-            Return DirectCast(Me(eProperty.Optimized), TGBoolean)
+            Return DirectCast(Item(eProperty.Optimized), TGBoolean)
         End Get
     End Property
 
     Friend ReadOnly Property VirtualBatchesCreated() As Compass.Common.TGBoolean
         Get
-            Return DirectCast(Me(eProperty.VirtualBatchesCreated), TGBoolean)
+            Return DirectCast(Item(eProperty.VirtualBatchesCreated), TGBoolean)
         End Get
     End Property
 
     Friend ReadOnly Property ModelFitCriterion() As TGString
         Get
-            Return DirectCast(Me(eProperty.ModelFitCriterion), TGString)
+            Return DirectCast(Item(eProperty.ModelFitCriterion), TGString)
         End Get
     End Property
 
     Friend ReadOnly Property CurrentMix() As TGInt32
         Get
-            Return DirectCast(Me(eProperty.CurrentMix), TGInt32)
+            Return DirectCast(Item(eProperty.CurrentMix), TGInt32)
         End Get
     End Property
 
@@ -255,9 +255,9 @@ Friend NotInheritable Class Optimization
                 ' same order as SelectedItems.
                 For j = 0 To Me.moProject.InputFactors.SelectedItems.GetUpperBound(0)
                     If Me.moProject.InputFactors.SelectedItems(j).Type.GetValue = eFactorType.Admixture Then
-                        .FactorValues(j) = oExcessBatch.OutputFactors(j).Value.GetValue(eUnit.GravimetricDosageDefaultMetric)
+                        .FactorValues(j) = oExcessBatch.OutputFactors.Item(j).Value.GetValue(eUnit.GravimetricDosageDefaultMetric)
                     Else
-                        .FactorValues(j) = oExcessBatch.OutputFactors(j).Value.GetValue
+                        .FactorValues(j) = oExcessBatch.OutputFactors.Item(j).Value.GetValue
                     End If
                 Next j
                 For j = 0 To Me.Criteria.SelectedItems.GetUpperBound(0)
@@ -404,9 +404,9 @@ Friend NotInheritable Class Optimization
             Next oBatch
             oMixComponents = Nothing
 
-            ' Cost pairs each component with SelectedItems(j), where j advances only for the
-            ' types listed below. Other component types take no factor slot, so component
-            ' order must follow factor order. The cost unit follows the component's unit
+            ' Cost pairs each component with SelectedItems(j), so component order must follow
+            ' factor order. Water shares the ratio factor with cement, which carries the cost,
+            ' so j does not advance on water. The cost unit follows the component's unit
             ' system, e.g. 300 × 0.10 per unit = 30.
             For Each oBatch In moMixes.Items
                 lTotalCost = 0.0!
@@ -421,12 +421,14 @@ Friend NotInheritable Class Optimization
                             End If
                             j += 1
 
-                        Case eMixComponentType.Aggregate, eMixComponentType.Cement, eMixComponentType.SCM, eMixComponentType.Water
+                        Case eMixComponentType.Aggregate, eMixComponentType.Cement, eMixComponentType.SCM, eMixComponentType.Fiber
                             If CType(oMixComponent.Gravimetric, IPropertyUnits).Unit.Metric Then
                                 lTotalCost += (oMixComponent.Gravimetric.GetValue * moProject.InputFactors.SelectedItems(j).Cost.GetValue(eUnit.GravimetricCostDefaultMetris))
                             Else
                                 lTotalCost += (oMixComponent.Gravimetric.GetValue * moProject.InputFactors.SelectedItems(j).Cost.GetValue(eUnit.GravimetricCostDefaultUS))
                             End If
+                            j += 1
+                        Case eMixComponentType.AirContent
                             j += 1
                     End Select
                 Next oMixComponent
@@ -452,7 +454,7 @@ Friend NotInheritable Class Optimization
             ' be selected.
             If ModelFitCriterion.GetValue.Length = 0 Then
                 ModelFitCriterion.SetValue(moCriteria.SelectedItems(0).Key)
-            ElseIf Array.IndexOf(moCriteria.SelectedItems, ModelFitCriterion.GetValue) = -1 Then
+            ElseIf Array.IndexOf(moCriteria.SelectedItems, moCriteria.Item(ModelFitCriterion.GetValue)) = -1 Then
                 ModelFitCriterion.SetValue(moCriteria.SelectedItems(0).Key)
             End If
 
@@ -484,7 +486,7 @@ Friend NotInheritable Class Optimization
             For i = 0 To moProject.Batches.Length - 1
                 oCriterion.MixID.SetValue(moProject.Batches.Item(i).BatchID.GetValue, i)
             Next i
-            If oCriterion.Selected.GetValue And (oCriterion.Source.GetValue = eCriterionSource.Calculated Or oCriterion.Source.GetValue = eCriterionSource.Calibrated) Then
+            If oCriterion.Selected.GetValue And (oCriterion.Source.GetValue = eCriterionSource.VirtualBatching Or oCriterion.Source.GetValue = eCriterionSource.LabAndVirtual) Then
                 If oCriterion.Type.GetValue = eCriterionType.Cost Then
                     For j = 0 To moProject.Batches.Length - 1
                         oCriterion.BatchResults.SetValue(moProject.Batches.Item(j).TotalCost.GetValue, j)
@@ -498,7 +500,7 @@ Friend NotInheritable Class Optimization
                         oCriterion.BatchResults.SetValue(lSlump, j, eUnit.Length_centimeters)
                     Next j
                 End If
-                If oCriterion.Type.GetValue = eCriterionType.Shrinkage Then
+                If oCriterion.Type.GetValue = eCriterionType.DryingShrinkage Then
                     For i = 0 To moProject.Batches.Length - 1
                         oVirtualMix = BatchToVirtualMix(moProject.Batches.Item(i).MixComponents)
                         ' Shrinkage needs the 28-day compressive strength first; if either

@@ -273,7 +273,7 @@ Friend NotInheritable Class Project
 
     End Sub
 
-    Public WriteOnly Property DigitGrouping() As Boolean
+    Public WriteOnly Property DigitGrouping() As Boolean Implements Common.ICompassProject.DigitGrouping
         Set(ByVal Value As Boolean)
             Dim loBatch As Batch
 

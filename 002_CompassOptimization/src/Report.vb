@@ -390,7 +390,8 @@ Friend Module Report
     aoPDF.AddParagraph("Mix Optimization - Analysis", LORDATIX.PDF.eStyle.Heading1)
 
     'Create the table
-    oBatch = aoProject.Optimization.Mixes(0)
+    ' With no qualified mix the headers come from trial batch 0, which has the same components.
+    oBatch = If(aoProject.Optimization.Mixes.Length > 0, aoProject.Optimization.Mixes(0), aoProject.Batches(0))
 
     aoPDF.AddParagraph("Gravimetric", LORDATIX.PDF.eStyle.Heading2)
     Dim sUnit As String
@@ -540,6 +541,7 @@ Friend Module Report
 
       For jjj = 1 To .Cols.Count - 1
         For iii = 1 To .Rows.Count - 1
+          sUnit = ""
           Select Case aoProject.InputFactors.SelectedItems(jjj - 1).Type.GetValue
             Case eInputFactorType.Admixture
               sUnit = aoProject.InputFactors.SelectedItems(jjj - 1).DosageUnit.ToString
@@ -563,7 +565,7 @@ Friend Module Report
           ' OutputFactors is read by the position of the selected input factor. Each mix must
           ' keep its output factors in the order of InputFactors.SelectedItems.
           .Item(iii, jjj) = _
-            aoProject.Optimization.Mixes(iii - 1).OutputFactors(jjj - 1).Value.ToString
+            aoProject.Optimization.Mixes(iii - 1).OutputFactors.Item(jjj - 1).Value.ToString
         Next 'iii
       Next 'jjj
 

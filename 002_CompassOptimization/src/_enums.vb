@@ -5,9 +5,9 @@ Option Explicit On
 
 Imports C1.Win.C1FlexGrid
 
-Imports TGI.Units
+Imports LORDATIX.Units
 
-Imports TGI.Utility.Windows.Forms
+Imports LORDATIX.Utility.Windows.Forms
 
 Imports Compass.Contracts
 Imports Compass.BusinessLayer
@@ -92,4 +92,76 @@ Friend Enum eAnalysisOfVariance
     ModelErrorSD = 13
     MeanResponse = 14
     COV = 15
+End Enum
+
+''' <summary>
+''' Cement types, the values of definition CementType (22) held in the SubType of the W/C and
+''' W/CM factors.
+''' </summary>
+Friend Enum eCementitiousType
+    TypeI = 50
+    TypeII = 51
+    TypeIII = 52
+    TypeIV = 53
+    TypeV = 54
+    TypeIP = 55
+    TypeIS = 56
+    FA = 57
+End Enum
+
+''' <summary>
+''' Aggregate types, the values of definition AggregateType (5) held in an aggregate factor's
+''' SubType. CA1 and CA2 are coarse, FA is fine.
+''' </summary>
+Friend Enum eAggregateType
+    CA1 = 1
+    CA2 = 2
+    FA = 3
+End Enum
+
+''' <summary>
+''' SCM types, the values of definition SCMType (40) held in an SCM factor's SubType.
+''' </summary>
+Friend Enum eSCMType
+    FlyAsh = 1
+    Slag = 2
+    SilicaFume = 3
+End Enum
+
+''' <summary>
+''' Factor roles the report switches on an input factor's Type, which holds eFactorType values.
+''' Each member is the factor type whose unit text it prints, as the factor list shows it.
+''' </summary>
+Friend Enum eInputFactorType
+    CementContent = eFactorType.WaterCementRatio
+    WaterContent = eFactorType.WaterCementitousRatio
+    Aggregate = eFactorType.Aggregate
+    UCA = eFactorType.Fiber
+    WaterCementRatio = eFactorType.SCM
+    Admixture = eFactorType.Admixture
+    SupplementaryCementMaterials = eFactorType.AirContent
+End Enum
+
+''' <summary>
+''' Factor roles the optimization page switches on an input factor's Type (eFactorType values).
+''' </summary>
+Friend Enum e_InputFactorType
+    PastePercent = eFactorType.WaterCementRatio
+    Paste22PercentIncrement = eFactorType.WaterCementitousRatio
+    FineAggregate = eFactorType.Aggregate
+    CoarseAggregate = eFactorType.Fiber
+    CementMassReplacement = eFactorType.SCM
+    Admixture = eFactorType.Admixture
+End Enum
+
+''' <summary>
+''' Factor roles the trial batches page switches on an output factor's Type (eFactorType values).
+''' </summary>
+Friend Enum eDataTypeCompass
+    TypeCompassDiscreteMix = eFactorType.WaterCementRatio
+    TypeCompassScalar = eFactorType.WaterCementitousRatio
+    TypeCompassTargetProperty = eFactorType.Aggregate
+    TypeCompassResponse = eFactorType.Fiber
+    TypeCompassContinuousMix = eFactorType.SCM
+    TypeCompassProperty = eFactorType.Admixture
 End Enum

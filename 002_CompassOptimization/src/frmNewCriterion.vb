@@ -5,9 +5,9 @@ Option Explicit On
 
 Imports C1.Win.C1FlexGrid
 
-Imports TGI.Units
+Imports LORDATIX.Units
 
-Imports TGI.Utility.Windows.Forms
+Imports LORDATIX.Utility.Windows.Forms
 
 Imports Compass.Contracts
 Imports Compass.BusinessLayer

@@ -3,6 +3,11 @@ Imports System.Runtime.InteropServices
 Friend Module modFortran
 
     ''' <summary>
+    ''' Return code of a successful native call.
+    ''' </summary>
+    Friend Const cInt_SUCCESS As Integer = 1
+
+    ''' <summary>
     ''' Field order and array lengths form the layout the native library reads, because a VB
     ''' Structure is laid out sequentially. Adding, moving or resizing a field shifts every field
     ''' after it.

@@ -15,10 +15,10 @@ Partial Friend NotInheritable Class ucBatching
 
 	Friend WithEvents btnRun As System.Windows.Forms.Button
 	Friend WithEvents splitH As System.Windows.Forms.Splitter
-	Friend WithEvents grdResults As TGI.GridEx
+	Friend WithEvents grdResults As LORDATIX.GridEx
 	Friend WithEvents pnlChart As System.Windows.Forms.Panel
 	Friend WithEvents pnlMain As System.Windows.Forms.Panel
-	Friend WithEvents chartResults As TGI.ChartEx
+	Friend WithEvents chartResults As LORDATIX.ChartEx
 
 	'NOTE: The following procedure is required by the Windows Form Designer
 	'It can be modified using the Windows Form Designer.  
@@ -27,9 +27,9 @@ Partial Friend NotInheritable Class ucBatching
 		Me.btnRun = New System.Windows.Forms.Button
 		Me.pnlMain = New System.Windows.Forms.Panel
 		Me.pnlChart = New System.Windows.Forms.Panel
-		Me.chartResults = New TGI.ChartEx
+		Me.chartResults = New LORDATIX.ChartEx
 		Me.splitH = New System.Windows.Forms.Splitter
-		Me.grdResults = New TGI.GridEx
+		Me.grdResults = New LORDATIX.GridEx
 		Me.pnlMain.SuspendLayout()
 		Me.pnlChart.SuspendLayout()
 		CType(Me.chartResults, System.ComponentModel.ISupportInitialize).BeginInit()

@@ -1,4 +1,4 @@
-Imports TGI
+Imports LORDATIX
 Imports Compass.Common
 
 Partial Friend NotInheritable Class ucBatching
@@ -50,14 +50,14 @@ Partial Friend NotInheritable Class ucBatching
 
 				'keep the changed value
 				lrValue = grdResults(e.Row, e.Col)
-				moCriterion.BatchResults.SetValue(lrValue, e.Row - 1)
+				moProject.Optimization.Criteria.SelectedItems(e.Col - 1).BatchResults.SetValue(lrValue, e.Row - 1)
 
 				'Load the results
 				moCriterion.DrawResultsChart(chartResults)
 				moProject.Optimization.ClearMixes()
 
 			ElseIf e.Row > 0 Then
-				loGrid(e.Row, e.Col) = moCriterion.BatchResults.ToString(e.Row - 1)
+				loGrid(e.Row, e.Col) = moProject.Optimization.Criteria.SelectedItems(e.Col - 1).BatchResults.ToString(e.Row - 1)
 
 			End If
 		End If
@@ -177,7 +177,7 @@ Partial Friend NotInheritable Class ucBatching
 				Next liCol
 
 				'Get the criterion to print
-				moCriterion = moProject.Optimization.Criteria(moProject.CriterionToPlot.GetValue)
+				moCriterion = moProject.Optimization.Criteria.Item(moProject.CriterionToPlot.GetValue)
 
 				'Load the results
 				If Not moCriterion Is Nothing Then

@@ -399,8 +399,8 @@ Partial Friend NotInheritable Class ucCriteria
     ' writing to the criterion or clearing mixes.
     Ready = False
 
-    InitDropDown(cboSource, Definitions.Item(eDefinitions.MixtureSource))
-    InitDropDown(cboSlumpMaxAggSize, Definitions.Item(eDefinitions.BatchAggSize))
+    InitDropDown(cboSource, Definitions.Item(eDefinitions.CriterionSource))
+    InitDropDown(cboSlumpMaxAggSize, Definitions.Item(eDefinitions.AggregateSize))
 
     ' Refresh criteria in list view
     lvCriteria.Items.Clear()
@@ -451,7 +451,7 @@ Partial Friend NotInheritable Class ucCriteria
         cboSlumpMaxAggSize.Items.Clear()
       Case eCriterionType.Slump
         grpStrength.Visible = False
-        InitDropDown(cboSlumpMaxAggSize, Definitions.Item(eDefinitions.BatchAggSize))
+        InitDropDown(cboSlumpMaxAggSize, Definitions.Item(eDefinitions.AggregateSize))
         cboSlumpMaxAggSize.SelectedItem = moCriterion.SlumpMaxAggSize.DefinitionItem
         cboStrengthType.Items.Clear()
         txtStrengthAge.Clear()

@@ -211,6 +211,7 @@ Friend NotInheritable Class ucFactors : Inherits IContentControl
             Globals.LogTrace(Me.Name, DirectCast(sender, Control).Name, lvFactors.SelectedItems(0).Tag.ToString)
 
             moFactor = moProject.InputFactors(lvFactors.SelectedItems(0).Tag.ToString)
+            moProject.CurrentFactor.SetValue(moFactor.Key)
 
             LoadSelectedFactor()
         End If
@@ -632,7 +633,7 @@ Friend NotInheritable Class ucFactors : Inherits IContentControl
                 lvFactors.Items(0).EnsureVisible()
                 lvFactors.Items(0).Focused = True
 
-                moProject.CurrentFactor.SetValue(lvFactors.Items(0).SubItems(1).Text)
+                moProject.CurrentFactor.SetValue(CType(lvFactors.Items(0).Tag, String))
                 moFactor = moProject.InputFactors(moProject.CurrentFactor.GetValue)
                 LoadSelectedFactor()
             End If

@@ -300,6 +300,7 @@ Friend NotInheritable Class ucOptimization
                 For i = 1 To .Rows.Count - 1
                     ' The header text is rewritten on every row with the same value. Only the
                     ' units suffix depends on the factor type.
+                    sUnits = ""
                     Select Case moProject.InputFactors.SelectedItems(nCol - 2).Type.GetValue
                         Case e_InputFactorType.Admixture
                             sUnits = moProject.InputFactors.SelectedItems(nCol - 2).DosageUnit.ToString()

@@ -15,10 +15,10 @@ Partial Class ucTrialBatchesAnalysis
     Friend WithEvents btnRun As System.Windows.Forms.Button
     Friend WithEvents cboView As System.Windows.Forms.ComboBox
     Friend WithEvents lblView As System.Windows.Forms.Label
-    Friend WithEvents chartBatch As TGI.ChartEx
-    Private WithEvents grdResults As TGI.GridEx
+    Friend WithEvents chartBatch As LORDATIX.ChartEx
+    Private WithEvents grdResults As LORDATIX.GridEx
     Friend WithEvents txtMessage As System.Windows.Forms.TextBox
-    Friend WithEvents grdFactors As TGI.GridEx
+    Friend WithEvents grdFactors As LORDATIX.GridEx
 
 
     ' NOTE: The following procedure is required by the Windows Form Designer
@@ -29,10 +29,10 @@ Partial Class ucTrialBatchesAnalysis
         Me.btnRun = New System.Windows.Forms.Button
         Me.cboView = New System.Windows.Forms.ComboBox
         Me.lblView = New System.Windows.Forms.Label
-        Me.grdFactors = New TGI.GridEx
-        Me.grdResults = New TGI.GridEx
+        Me.grdFactors = New LORDATIX.GridEx
+        Me.grdResults = New LORDATIX.GridEx
         Me.txtMessage = New System.Windows.Forms.TextBox
-        Me.chartBatch = New TGI.ChartEx
+        Me.chartBatch = New LORDATIX.ChartEx
         CType(Me.grdFactors, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.grdResults, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.chartBatch, System.ComponentModel.ISupportInitialize).BeginInit()

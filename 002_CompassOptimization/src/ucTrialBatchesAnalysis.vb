@@ -1,7 +1,7 @@
 Imports System.ComponentModel
 Imports Compass.Common
 Imports Compass.Common.Enumerations
-Imports TGI
+Imports LORDATIX
 Imports C1.Win.C1Chart
 Imports C1.Win.C1FlexGrid
 
@@ -170,12 +170,13 @@ Partial Friend NotInheritable Class ucTrialBatchesAnalysis
                     loBatch = moProject.Batches(moProject.CurrentBatch.GetValue)
                     .Item(lrow, 0) = moProject.InputFactors.SelectedItems(lrow - 1).Name.ToString
 
-                    .Item(lrow, 1) = loBatch.OutputFactors(lrow - 1).Value.ToString
+                    .Item(lrow, 1) = loBatch.OutputFactors.Item(lrow - 1).Value.ToString
 
-                    Select Case loBatch.OutputFactors(lrow - 1).Type.GetValue
+                    lcUnit = ""
+                    Select Case loBatch.OutputFactors.Item(lrow - 1).Type.GetValue
                         Case eDataTypeCompass.TypeCompassProperty
                             .Item(lrow, 1) = CStr(.Item(lrow, 1))
-                            lcUnit = CType(loBatch.OutputFactors(lrow - 1).Value, IPropertyUnits).Unit.ToString
+                            lcUnit = CType(loBatch.OutputFactors.Item(lrow - 1).Value, IPropertyUnits).Unit.ToString
                         Case eDataTypeCompass.TypeCompassTargetProperty, eDataTypeCompass.TypeCompassResponse
                             .Item(lrow, 1) = CStr(.Item(lrow, 1))
                             lcUnit = moProject.InputFactors.SelectedItems(lrow - 1).AggregateUnit.ToString

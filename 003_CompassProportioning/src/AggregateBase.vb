@@ -24,7 +24,7 @@ Friend Class AggregateBase
     ''' </summary>
     Protected moProperties As Properties
 
-    Private Default ReadOnly Property [Property](ByVal aiID As eProperty) As IProperty
+    Private ReadOnly Property [Property](ByVal aiID As eProperty) As IProperty
         Get
             Return moProperties.Item(aiID)
         End Get
@@ -98,10 +98,10 @@ Friend NotInheritable Class CoarseAggregate
     End Enum
 
     ''' <summary>
-    ''' The base default property is private and takes the base enum, so each subclass declares
+    ''' The base property is private and takes the base enum, so each subclass declares
     ''' its own for its IDs.
     ''' </summary>
-    Private Default ReadOnly Property [Property](ByVal aiID As eProperty) As IProperty
+    Private ReadOnly Property [Property](ByVal aiID As eProperty) As IProperty
         Get
             Return moProperties.Item(aiID)
         End Get
@@ -144,7 +144,7 @@ Friend NotInheritable Class FineAggregate
         FinenessModulus = 6
     End Enum
 
-    Private Default ReadOnly Property [Property](ByVal aiID As eProperty) As IProperty
+    Private ReadOnly Property [Property](ByVal aiID As eProperty) As IProperty
         Get
             Return moProperties.Item(aiID)
         End Get

@@ -20,6 +20,12 @@ Public Class Analysis
     End Get
   End Property
 
+  Friend ReadOnly Property Item(ByVal aiID As ePropMixProportion) As Common.TGSingle
+    Get
+      Return ProportionByMass(aiID)
+    End Get
+  End Property
+
   Public ReadOnly Property ProportionByVolume(ByVal aiID As ePropMixProportion) As Common.TGSingle
     Get
       Return DirectCast(moProportionsByVolume(aiID), Common.TGSingle)

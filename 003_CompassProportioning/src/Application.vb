@@ -126,12 +126,12 @@ End Sub
 
 Private Sub StatusChangeHandler(ByVal aiEvent As Common.Status.eStatusEvent)
 	Select Case aiEvent
-		Case Common.Status.eStatusEvent.LoadComplete
+		Case Common.Status.eStatusEvent.NotSaved
 			RaiseEvent StatusChanged()
 
       ' Re-runs the initial analysis and then the refined one, the same order as Open, so
       ' results follow the new units.
-      Case Common.Status.eStatusEvent.UnitChange
+      Case Common.Status.eStatusEvent.Change
         ' recalc project
         moProject.Analyze(moProject.Metric.GetValue)
         moProject.AnalyzeRefined()

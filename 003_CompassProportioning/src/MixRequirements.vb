@@ -29,7 +29,7 @@ Friend NotInheritable Class MixRequirements
 #End Region
 
 #Region "Private Methods"
-	Default Private ReadOnly Property Item(ByVal aiID As eProperty) As Common.IProperty
+	Private ReadOnly Property Item(ByVal aiID As eProperty) As Common.IProperty
 		Get
 			Return moProperties(aiID)
 		End Get
@@ -112,10 +112,10 @@ Friend NotInheritable Class MixRequirements
 			' table's step and truncated to give the item index.
 			If Slump.Unit.Metric Then
 				' Step 0.5, truncated toward zero: a slump of 3.7 gives index 7, not 8.
-				Return Common.Definitions(Common.enumDefinitions.Slump_Metric).GetItem(CInt(Math.Truncate(CSng(Slump.GetValue / 0.5))))
+				Return Common.Definitions.Item(Common.Enumerations.eDefinitions.SlumpMetric).GetItem(CInt(Math.Truncate(CSng(Slump.GetValue / 0.5))))
 			Else
 				' Step 0.25: a slump of 2.6 gives 10.4, so index 10.
-				Return Common.Definitions(Common.enumDefinitions.Slump).GetItem(CInt(Math.Truncate(CSng(Slump.GetValue / 0.25))))
+				Return Common.Definitions.Item(Common.Enumerations.eDefinitions.SlumpUSCS).GetItem(CInt(Math.Truncate(CSng(Slump.GetValue / 0.25))))
 			End If
 		End Get
 	End Property

@@ -306,7 +306,7 @@ Public NotInheritable Class Project
 			' apply aggregate blends
 			If Me.CustomBlending.GetValue Then
 				' calculate total aggregate blend
-				lfTotalBlend = (27 - Me.InitialAnalysis.Requirements.Paste.GetValue() - lfAirVolume) * cfWaterSG * 100
+				lfTotalBlend = (27 - lfPaste - lfAirVolume) * cfWaterSG * 100
 
 				' calculate total blend denominator
 				lfBlendDenominator = Me.CoarseAggregate.BlendProportion.GetValue() / Me.CoarseAggregate.SpecificGravity.GetValue()
@@ -366,7 +366,7 @@ Public NotInheritable Class Project
 			Me.InitialAnalysis.Requirements.FineCoarseRatio.SetValue(lfFineAggregate / lfCoarseAggregate)
 
 			' calculate volume of mortar
-			lfMortar = Me.InitialAnalysis.Requirements.Paste.GetValue(eUnit.CubicFeet) + lfAirVolume + lfFineAggregateVolume
+			lfMortar = lfPaste + lfAirVolume + lfFineAggregateVolume
 			Me.InitialAnalysis.Requirements.Mortar.SetValue(lfVolumeFactor * lfMortar, eUnit.CubicFeet)
 
 			' set MixProportion
@@ -504,15 +504,15 @@ Public NotInheritable Class Project
 
 			' calculate cementitious mass
 			Select Case leAdjustmentType
-				Case eMixAdjustment.DesiredCementitiousVolume
+				Case eMixAdjustment.Cementitious
 					GetAdjustedCementitiousMass(lfCement)
 					' calculate water - cementitious ratio
 					moRefinedAnalysis.Requirements.WaterCementitiousRatio.SetValue(lfWaterMass / lfCement)
-				Case eMixAdjustment.WaterCementitiousRatio
+				Case eMixAdjustment.WaterToCementitiousRatio
 					lfTotalBlend = Me.moRefinedAnalysis.Adjustment(ePropMixAdjustment.WaterCementitiousRatio).GetValue
 					moRefinedAnalysis.Requirements.WaterCementitiousRatio.SetValue(lfTotalBlend)
 					lfCement = lfWaterMass / lfTotalBlend
-				Case eMixAdjustment.UserDefined
+				Case eMixAdjustment.None
 					lfTotalBlend = LookupTables.WaterCMRatio(Me.EntrainedAir.GetValue(), moRefinedAnalysis.Requirements.CompressiveStrength.GetValue(eUnit.CompessiveStrength_psi))
 					moRefinedAnalysis.Requirements.WaterCementitiousRatio.SetValue(lfTotalBlend)
 					lfCement = lfWaterMass / lfTotalBlend
@@ -637,7 +637,7 @@ Public NotInheritable Class Project
 			moRefinedAnalysis.Requirements.FineCoarseRatio.SetValue(lfFineAggregate / lfCoarseAggregate)
 
 			' calculate volume of mortar
-			lfMortar = moRefinedAnalysis.Requirements.Paste.GetValue(eUnit.CubicFeet) + lfAirVolume + lfFineAggregateVolume
+			lfMortar = lfPaste + lfAirVolume + lfFineAggregateVolume
 			lfMortar *= lfBatchSize
 			moRefinedAnalysis.Requirements.Mortar.SetValue(lfMortar, eUnit.CubicFeet)
 
@@ -710,18 +710,18 @@ Public NotInheritable Class Project
 		If Me.SCM1.Enabled.GetValue Then
 			lfContent = Me.SCM1.Content.GetValue()
 			Select Case Me.SCM1.ContentUnit.GetValue()
-				Case eSCMContentUnit.Lb_per_cubic_yard
+				Case eSCMContentUnit.MassUSCS
 					' lbs per cubic yard
 					afSCM1Mass = lfContent
-				Case eSCMContentUnit.lb_per_lb_cementitious
-					' lbs / lb contentitious
-					UnitConversion.ConvertUnit(lfContent, afSCM1Mass, eUnit.lbsPerLbsCement, eUnit.lbsPerCubicYard)
+				Case eSCMContentUnit.MassMetric
+					' kg per cubic metre
+					UnitConversion.ConvertUnit(lfContent, afSCM1Mass, eUnit.AbsoluteKilogramPerCubicMeter, eUnit.AbsolutePoundPerCubicYard)
 				' The percentage applies to the mass passed in, which is the total cementitious
 				' before cement is separated out.
-				Case eSCMContentUnit.Percent_of_Cement
+				Case eSCMContentUnit.PercentMass
 					' percent of cement mass
 					afSCM1Mass = afCementitiousMass * (lfContent / 100)
-				Case eSCMContentUnit.Percent_of_SCM
+				Case eSCMContentUnit.PercentVolume
 					' percent of SCM volume
 					lfContent /= 100
 					' Volume percent of SCM turned into a mass ratio: cementitious / SCM = 1 + (SG
@@ -737,16 +737,16 @@ Public NotInheritable Class Project
 		If Me.SCM2.Enabled.GetValue Then
 			lfContent = Me.SCM2.Content.GetValue()
 			Select Case Me.SCM2.ContentUnit.GetValue()
-				Case eSCMContentUnit.Lb_per_cubic_yard
+				Case eSCMContentUnit.MassUSCS
 					' lbs per cubic yard
 					afSCM2Mass = lfContent
-				Case eSCMContentUnit.lb_per_lb_cementitious
-					' lbs / lb contentitious
-					UnitConversion.ConvertUnit(lfContent, afSCM2Mass, eUnit.lbsPerLbsCement, eUnit.lbsPerCubicYard)
-				Case eSCMContentUnit.Percent_of_Cement
+				Case eSCMContentUnit.MassMetric
+					' kg per cubic metre
+					UnitConversion.ConvertUnit(lfContent, afSCM2Mass, eUnit.AbsoluteKilogramPerCubicMeter, eUnit.AbsolutePoundPerCubicYard)
+				Case eSCMContentUnit.PercentMass
 					' percent of cement mass
 					afSCM2Mass = afCementitiousMass * (lfContent / 100)
-				Case eSCMContentUnit.Percent_of_SCM
+				Case eSCMContentUnit.PercentVolume
 					' percent of SCM volume
 					lfContent /= 100
 					lfContent = 1 + Me.CementSpecificGravity.GetValue() / Me.SCM2.SpecificGravity.GetValue() * ((1 - lfContent) / lfContent)
@@ -774,20 +774,20 @@ Public NotInheritable Class Project
 		' Only matching units are handled when both SCMs are enabled. With mixed units no branch
 		' runs and afCementitiousMass keeps the caller's value.
 		If Me.SCM1.Enabled.GetValue And Me.SCM2.Enabled.GetValue Then
-			If leSCM1Unit = eSCMContentUnit.lb_per_lb_cementitious And leSCM2Unit = eSCMContentUnit.lb_per_lb_cementitious Then
-				lfSCM1Mass = Me.SCM1.Content.GetValue(eUnit.lbsPerCubicYard)
-				lfSCM2Mass = Me.SCM2.Content.GetValue(eUnit.lbsPerCubicYard)
+			If leSCM1Unit = eSCMContentUnit.MassMetric And leSCM2Unit = eSCMContentUnit.MassMetric Then
+				UnitConversion.ConvertUnit(Me.SCM1.Content.GetValue(), lfSCM1Mass, eUnit.AbsoluteKilogramPerCubicMeter, eUnit.AbsolutePoundPerCubicYard)
+				UnitConversion.ConvertUnit(Me.SCM2.Content.GetValue(), lfSCM2Mass, eUnit.AbsoluteKilogramPerCubicMeter, eUnit.AbsolutePoundPerCubicYard)
 				afCementitiousMass = lfAdjCementMass + lfSCM1Mass + lfSCM2Mass
-			ElseIf leSCM1Unit = eSCMContentUnit.Lb_per_cubic_yard And leSCM2Unit = eSCMContentUnit.Lb_per_cubic_yard Then
+			ElseIf leSCM1Unit = eSCMContentUnit.MassUSCS And leSCM2Unit = eSCMContentUnit.MassUSCS Then
 				lfSCM1Mass = Me.SCM1.Content.GetValue()
 				lfSCM2Mass = Me.SCM2.Content.GetValue()
 				afCementitiousMass = lfAdjCementMass + lfSCM1Mass + lfSCM2Mass
-			ElseIf leSCM1Unit = eSCMContentUnit.Percent_of_Cement And leSCM2Unit = eSCMContentUnit.Percent_of_Cement Then
+			ElseIf leSCM1Unit = eSCMContentUnit.PercentMass And leSCM2Unit = eSCMContentUnit.PercentMass Then
 				' Example: 450 lb cement with 20% and 10% SCM gives 450 / 0.7 = 642.9 lb
 				' cementitious. Percentages adding to 100 or more make the denominator zero or
 				' negative.
 				afCementitiousMass = lfAdjCementMass / (1 - Me.SCM1.Content.GetValue() / 100 - Me.SCM2.Content.GetValue() / 100)
-			ElseIf leSCM1Unit = eSCMContentUnit.Percent_of_SCM And leSCM2Unit = eSCMContentUnit.Percent_of_SCM Then
+			ElseIf leSCM1Unit = eSCMContentUnit.PercentVolume And leSCM2Unit = eSCMContentUnit.PercentVolume Then
 				lfSCMFraction = Me.SCM1.Content.GetValue() / 100
 				lfSCM2Fraction = Me.SCM2.Content.GetValue() / 100
 				' Works back from the fixed cement mass. The cement occupies (1 − f1 − f2) of the
@@ -801,17 +801,17 @@ Public NotInheritable Class Project
 			End If
 		ElseIf Me.SCM1.Enabled.GetValue Then
 			Select Case leSCM1Unit
-				Case eSCMContentUnit.lb_per_lb_cementitious
-					UnitConversion.ConvertUnit(Me.SCM1.Content.GetValue(), lfSCM1Mass, eUnit.lbsPerLbsCement, eUnit.lbsPerCubicYard)
+				Case eSCMContentUnit.MassMetric
+					UnitConversion.ConvertUnit(Me.SCM1.Content.GetValue(), lfSCM1Mass, eUnit.AbsoluteKilogramPerCubicMeter, eUnit.AbsolutePoundPerCubicYard)
 					afCementitiousMass = lfAdjCementMass + lfSCM1Mass
 
-				Case eSCMContentUnit.Lb_per_cubic_yard
+				Case eSCMContentUnit.MassUSCS
 					afCementitiousMass = lfAdjCementMass + Me.SCM1.Content.GetValue()
 
-				Case eSCMContentUnit.Percent_of_Cement
+				Case eSCMContentUnit.PercentMass
 					afCementitiousMass = lfAdjCementMass / (1 - Me.SCM1.Content.GetValue() / 100)
 
-				Case eSCMContentUnit.Percent_of_SCM
+				Case eSCMContentUnit.PercentVolume
 					lfSCMFraction = Me.SCM1.Content.GetValue() / 100
 					' Here lfCementFraction holds the total cementitious volume in ft³, and the
 					' next line turns lfSCMFraction into the SCM volume. Example: 470 lb cement,
@@ -824,17 +824,17 @@ Public NotInheritable Class Project
 			End Select
 		ElseIf Me.SCM2.Enabled.GetValue Then
 			Select Case leSCM2Unit
-				Case eSCMContentUnit.lb_per_lb_cementitious
-					UnitConversion.ConvertUnit(Me.SCM2.Content.GetValue(), lfSCM2Mass, eUnit.lbsPerLbsCement, eUnit.lbsPerCubicYard)
+				Case eSCMContentUnit.MassMetric
+					UnitConversion.ConvertUnit(Me.SCM2.Content.GetValue(), lfSCM2Mass, eUnit.AbsoluteKilogramPerCubicMeter, eUnit.AbsolutePoundPerCubicYard)
 					afCementitiousMass = lfAdjCementMass + lfSCM2Mass
 
-				Case eSCMContentUnit.Lb_per_cubic_yard
+				Case eSCMContentUnit.MassUSCS
 					afCementitiousMass = lfAdjCementMass + Me.SCM2.Content.GetValue()
 
-				Case eSCMContentUnit.Percent_of_Cement
+				Case eSCMContentUnit.PercentMass
 					afCementitiousMass = lfAdjCementMass / (1 - Me.SCM2.Content.GetValue() / 100)
 
-				Case eSCMContentUnit.Percent_of_SCM
+				Case eSCMContentUnit.PercentVolume
 					lfSCMFraction = Me.SCM2.Content.GetValue() / 100
 					lfCementFraction = lfAdjCementMass / (cfWaterSG * Me.CementSpecificGravity.GetValue() * (1 - lfSCMFraction))
 					lfSCMFraction *= lfCementFraction
@@ -856,9 +856,9 @@ Public NotInheritable Class Project
 			If Me.Slump.Unit.Metric Then
 				' The index is slump in 0.5 cm or 0.25 in steps. For example, 3 in gives 12 and
 				' 7.5 cm gives 15. CInt rounds halves to even, so 0.375 in gives 2.
-				Return Definitions.Item(eDefinitions.CMSlump).GetItem(CInt(Me.Slump.GetValue / 0.5F))
+				Return Definitions.Item(eDefinitions.SlumpMetric).GetItem(CInt(Me.Slump.GetValue / 0.5F))
 			Else
-				Return Definitions.Item(eDefinitions.InchSlump).GetItem(CInt(Me.Slump.GetValue / 0.25F))
+				Return Definitions.Item(eDefinitions.SlumpUSCS).GetItem(CInt(Me.Slump.GetValue / 0.25F))
 			End If
 		End Get
 	End Property
@@ -925,7 +925,7 @@ Public NotInheritable Class Project
 		SetUnitSystem(abMetric)
 	End Sub
 
-	Public WriteOnly Property DigitGrouping() As Boolean
+	Public WriteOnly Property DigitGrouping() As Boolean Implements ICompassProject.DigitGrouping
 		Set(ByVal Value As Boolean)
 			moProperties.DigitGrouping = Value
 			moCoarseAggregate.DigitGrouping = Value

@@ -19,7 +19,7 @@ Public NotInheritable Class RefinedAnalysis
     Private moMixAdjustments As Properties
     Private moWaterAdjustments As WaterAdjustments
 
-    Private Default ReadOnly Property [Property](ByVal aiID As eProperty) As IProperty
+    Private ReadOnly Property [Property](ByVal aiID As eProperty) As IProperty
         Get
             Return moProperties.Item(aiID)
         End Get

@@ -31,7 +31,7 @@ Module Report
     ' into psFullPath for the save at the end.
     If PDFDocument.GetTempFile("Proportioning", psFullPath) Then
       oPDF.AddPage(False)
-      oPDF.AddParagraph("COMPASS Proportioning Report (" & VersionNumber & ")", eStyle.Heading1)
+      oPDF.AddParagraph("COMPASS Proportioning Report (" & Common.Globals.VersionNumber & ")", eStyle.Heading1)
       oPDF.MoveDown()
       oPDF.AddParagraph("Project Properties", eStyle.Heading2)
 
@@ -635,6 +635,7 @@ Module Report
       End If
 
     End If
+    If String.IsNullOrEmpty(psFullPath) Then Return False
 
     ' The refined section is written only when a refined analysis exists, and it starts on a new
     ' page.

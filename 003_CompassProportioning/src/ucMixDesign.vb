@@ -166,9 +166,9 @@ Partial Friend NotInheritable Class ucMixDesign
     udSlump.Items.Clear()
 
     If moProject.Slump.Unit.Metric Then
-      udSlump.Items.AddRange(Common.Definitions(Common.Enumerations.eDefinitions.Slump_Alternate).Items)
+      udSlump.Items.AddRange(Common.Definitions.Item(Common.Enumerations.eDefinitions.SlumpMetric).Items)
     Else
-      udSlump.Items.AddRange(Common.Definitions(Common.Enumerations.eDefinitions.Slump).Items)
+      udSlump.Items.AddRange(Common.Definitions.Item(Common.Enumerations.eDefinitions.SlumpUSCS).Items)
     End If
 
     udSlump.SelectedItem = CType(moProject.SlumpDefinitionItem, Object)

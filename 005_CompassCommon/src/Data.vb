@@ -498,9 +498,7 @@ Public NotInheritable Class KBEntries
         End If
       Next oEntry
 
-      If oArray.Count > 0 Then
-        Return CType(oArray.ToArray(GetType(KBEntry)), KBEntry())
-      End If
+      Return CType(oArray.ToArray(GetType(KBEntry)), KBEntry())
     End Get
   End Property
 
@@ -528,7 +526,7 @@ Public NotInheritable Class KBEntries
       oZip.Close()
       oZip = Nothing
 
-      If OpenDatabase(oConn, sFile, sPrjPwd) Then
+      If Globals.OpenDatabase(oConn, sFile, sPrjPwd) Then
         Try
           'Load the Knowledge Base Entries
           oCommand = New OleDB.OleDbCommand("SELECT * FROM tbl_KBEntry", oConn)
@@ -704,7 +702,7 @@ Public NotInheritable Class KBDefinitions
       ' than holding older data.
       moKBProperties = New Hashtable()
 
-      If OpenDatabase(oConn, sFile, sPrjPwd) Then
+      If Globals.OpenDatabase(oConn, sFile, sPrjPwd) Then
         Try
           'Load the Properties
           oCommand.CommandType = CommandType.TableDirect

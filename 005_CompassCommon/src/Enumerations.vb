@@ -141,6 +141,29 @@ Public NotInheritable Class Enumerations
 
 #End Region
 
+#Region " eProperties "
+
+  ''' <summary>
+  ''' Knowledge-base property IDs of the pavement properties the Mix Expert lists; also the values
+  ''' of the KBProperty definition.
+  ''' </summary>
+  Public Enum eProperties
+    LongstandingDeficient = 101
+    CompositionalAndFunctional = 102
+    Density = 103
+    Segregated = 104
+    Cracks = 105
+    Deformation = 106
+    RaveledTracked = 107
+    Weathered = 108
+    Bearing = 109
+    Yielding = 110
+    ReflectiveCracking = 111
+    RidingQuality = 112
+  End Enum
+
+#End Region
+
 #Region " eProjectType "
 
   ''' <summary>

@@ -59,16 +59,20 @@ Public NotInheritable Class KnowledgeBase
 	''' <summary>
 	''' Updates the Knowledge Base files
 	''' </summary>
-	Public Shared Function Update() As Boolean
+	Public Shared Function Update(ByVal asSourceFile As String) As Boolean
 		Dim loWC As System.Net.WebClient = New System.Net.WebClient()
-		Dim lsSourceFile As String = Nothing
+		Dim lsSourceFile As String = asSourceFile
 		Dim lsDestinationFile As String = Path.GetDirectoryName(Application.ExecutablePath) & "\Data\KnowledgeBase.zip"
 
 		' DownloadFile throws on any failure, so the collections below are reset only after a
 		' complete download. The function either returns True or throws; it never returns
 		' False.
-		loWC.DownloadFile(lsSourceFile, lsDestinationFile)
+		' Fetched beside the old file first: a failed download deletes its target, which must not
+		' be the knowledge base in use.
+		loWC.DownloadFile(lsSourceFile, lsDestinationFile & ".download")
 		loWC.Dispose()
+		File.Copy(lsDestinationFile & ".download", lsDestinationFile, True)
+		File.Delete(lsDestinationFile & ".download")
 
 		' Reset the collections so that the newly updated ones get used
 		moEntries = New KBEntries

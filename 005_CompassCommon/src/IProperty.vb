@@ -222,32 +222,32 @@ Public MustInherit Class IPropertyUnits
   ''' <summary>
   ''' Default unit is the unit that the property is initialized to.
   ''' </summary>
-  Protected moDefaultUnit As TGI.Units.Unit
+  Protected moDefaultUnit As LORDATIX.Units.Unit
 
   ''' <summary>
   ''' Default unit is the unit that the property is initialized to.
   ''' </summary>
-  Protected moDefaultUSCSUnit As TGI.Units.Unit
+  Protected moDefaultUSCSUnit As LORDATIX.Units.Unit
 
   ''' <summary>
   ''' Default unit is the unit that the property is initialized to.
   ''' </summary>
-  Protected moDefaultMetricUnit As TGI.Units.Unit
+  Protected moDefaultMetricUnit As LORDATIX.Units.Unit
 
   ''' <summary>
   ''' Unit used for the numeric range passed in in US Customary units.
   ''' </summary>
-  Protected moRangeUnit As TGI.Units.Unit
+  Protected moRangeUnit As LORDATIX.Units.Unit
 
   ''' <summary>
   ''' Current Unit of this property.
   ''' </summary>
-  Protected moUnit As TGI.Units.Unit
+  Protected moUnit As LORDATIX.Units.Unit
 
   ''' <summary>
   ''' List of units that this property can be converted to.
   ''' </summary>
-  Protected moUnitList() As TGI.Units.Unit
+  Protected moUnitList() As LORDATIX.Units.Unit
 
 #End Region
 
@@ -262,7 +262,7 @@ Public MustInherit Class IPropertyUnits
 
 #Region " DefaultUnit "
 
-  Public ReadOnly Property DefaultUnit() As TGI.Units.Unit
+  Public ReadOnly Property DefaultUnit() As LORDATIX.Units.Unit
     Get
       Return moDefaultUnit
 
@@ -274,7 +274,7 @@ Public MustInherit Class IPropertyUnits
 
 #Region " DefaultMetricUnit "
 
-  Public ReadOnly Property DefaultMetricUnit() As TGI.Units.Unit
+  Public ReadOnly Property DefaultMetricUnit() As LORDATIX.Units.Unit
     Get
       Return moDefaultMetricUnit
 
@@ -286,7 +286,7 @@ Public MustInherit Class IPropertyUnits
 
 #Region " DefaultUSCSUnit "
 
-  Public ReadOnly Property DefaultUSCSUnit() As TGI.Units.Unit
+  Public ReadOnly Property DefaultUSCSUnit() As LORDATIX.Units.Unit
     Get
       Return moDefaultUSCSUnit
 
@@ -298,7 +298,7 @@ Public MustInherit Class IPropertyUnits
 
 #Region " RangeUnit "
 
-  Public ReadOnly Property RangeUnit() As TGI.Units.Unit
+  Public ReadOnly Property RangeUnit() As LORDATIX.Units.Unit
     Get
       Return moRangeUnit
 
@@ -310,7 +310,7 @@ Public MustInherit Class IPropertyUnits
 
 #Region " Unit "
 
-  Public ReadOnly Property Unit() As TGI.Units.Unit
+  Public ReadOnly Property Unit() As LORDATIX.Units.Unit
     Get
       Return moUnit
 
@@ -322,7 +322,7 @@ Public MustInherit Class IPropertyUnits
 
 #Region " UnitList "
 
-  Public ReadOnly Property UnitList() As TGI.Units.Unit()
+  Public ReadOnly Property UnitList() As LORDATIX.Units.Unit()
     Get
       Return moUnitList
 

@@ -45,6 +45,23 @@ End Enum
        [Corrosion] = 47
        [Abrasion] = 25
        [Specification] = 64
+       [Deformation] = 106
+       [Bearing] = 109
+       [RidingQuality] = 112
+       [Rutting] = 113
+       [AdmixtureType] = 120
+       [Product] = 121
+       [ChemicalComposition] = 122
+       [ASTMType] = 123
+       [CementType] = 124
+       [AggregateBrand] = 125
+       [SCMType] = 126
+       [LWSanded] = 127
+       [LWNotSanded] = 128
+       [NWSanded] = 129
+       [NWNotSanded] = 130
+       [Color] = 131
+       [AggregateType] = 132
    End Enum
 
 ''' <summary>
@@ -83,4 +100,11 @@ Public Enum eKBConditions
        [AllDeicers] = 153
        [FreezeThaw] = 154
        [NewConstruction] = 160
+       [StandardPlacement] = 161
+       [EpoxyCoatedRebar] = 162
+       [NegligibleSulfate] = 163
+       [ModerateSulfate] = 164
+       [RequirePotableWater] = 165
+       [SetTimeCondition] = 166
+       [FreezeWhileSolid] = 167
 End Enum

@@ -3,7 +3,7 @@ Imports System.Windows.Forms
 Imports System.Xml
 Imports System.IO
 Imports C1.C1Zip
-Imports TGI.PDF
+Imports LORDATIX.PDF
 
 ''' <summary>
 ''' Literature references of the knowledge base.

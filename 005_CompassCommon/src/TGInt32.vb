@@ -130,30 +130,30 @@ Public NotInheritable Class TGInt32
 
       If MyBase.mbHasUnits Then
         MyBase.moUnit = _
-          TGI.Units.UnitConversion.Unit( _
+          LORDATIX.Units.UnitConversion.Unit( _
             CType(CInt(.SelectSingleNode("Units/@Current").InnerText), _
-              TGI.Units.eUnit))
+              LORDATIX.Units.eUnit))
 
         MyBase.moDefaultUnit = _
-          TGI.Units.UnitConversion.Unit( _
+          LORDATIX.Units.UnitConversion.Unit( _
             CType(CInt(.SelectSingleNode("Units/@Default").InnerText), _
-              TGI.Units.eUnit))
+              LORDATIX.Units.eUnit))
 
         MyBase.moDefaultMetricUnit = _
-          TGI.Units.UnitConversion.Unit( _
+          LORDATIX.Units.UnitConversion.Unit( _
             CType(CInt(.SelectSingleNode("Units/@DefaultMetric").InnerText), _
-              TGI.Units.eUnit))
+              LORDATIX.Units.eUnit))
 
         MyBase.moDefaultUSCSUnit = _
-          TGI.Units.UnitConversion.Unit( _
+          LORDATIX.Units.UnitConversion.Unit( _
             CType(CInt(.SelectSingleNode("Units/@DefaultUSCS").InnerText), _
-              TGI.Units.eUnit))
+              LORDATIX.Units.eUnit))
 
         If .SelectSingleNode("Units/@Range").InnerText.Length > 0 Then
           MyBase.moRangeUnit = _
-            TGI.Units.UnitConversion.Unit( _
+            LORDATIX.Units.UnitConversion.Unit( _
               CType(CInt(.SelectSingleNode("Units/@Range").InnerText), _
-                TGI.Units.eUnit))
+                LORDATIX.Units.eUnit))
         End If
 
         ' A comma-separated list of unit enum numbers; a list such as "3,7" gives a two-element
@@ -165,8 +165,8 @@ Public NotInheritable Class TGInt32
 
           For liCount = 0 To lsUnitList.GetUpperBound(0)
             MyBase.moUnitList(liCount) = _
-              TGI.Units.UnitConversion.Unit( _
-                CType(CInt(lsUnitList(liCount)), TGI.Units.eUnit))
+              LORDATIX.Units.UnitConversion.Unit( _
+                CType(CInt(lsUnitList(liCount)), LORDATIX.Units.eUnit))
 
           Next liCount
         End If

@@ -1,7 +1,7 @@
 Option Strict On
 Option Explicit On
 
-Imports TGI.Arrays
+Imports LORDATIX.Arrays
 Imports System.Runtime.InteropServices
 Imports System.Collections.Specialized
 Imports System.Data.OleDb
@@ -217,7 +217,7 @@ Public NotInheritable Class WeatherStation
 
 #Region " Default Property "
 
-    Default Private ReadOnly Property Item(ByVal aiID As eProperty) As IProperty
+    Private ReadOnly Property Item(ByVal aiID As eProperty) As IProperty
         Get
             Return moProperties.Item(aiID)
         End Get
@@ -382,7 +382,7 @@ Public NotInheritable Class Location
 
 #Region " Default Property "
 
-    Default Private ReadOnly Property Item(ByVal aiID As eProperty) As IProperty
+    Private ReadOnly Property Item(ByVal aiID As eProperty) As IProperty
         Get
             Return moProperties.Item(aiID)
         End Get
@@ -466,7 +466,7 @@ Public Structure Position
 
 #Region " Public Property "
 
-    Default Private ReadOnly Property Item(ByVal aiID As eProperty) As IProperty
+    Private ReadOnly Property Item(ByVal aiID As eProperty) As IProperty
         Get
             Return moProperties.Item(aiID)
         End Get
@@ -613,8 +613,8 @@ Public NotInheritable Class Geography
     ''' </summary>
     Private Structure WSGeneral
         Public NumStations As Integer
-        Public DistanceUnits As TGI.Units.eUnit
-        Public ElevationUnits As TGI.Units.eUnit
+        Public DistanceUnits As LORDATIX.Units.eUnit
+        Public ElevationUnits As LORDATIX.Units.eUnit
         Public UseCV As CVType
         Public DeviationThreshold As Single
         Public MaxSelections As Integer
@@ -640,8 +640,8 @@ Public NotInheritable Class Geography
             UseCV = CVType.StandardDeviation
             DeviationThreshold = 0.2F
             MaxSelections = 10
-            DistanceUnits = TGI.Units.eUnit.kilometer
-            ElevationUnits = TGI.Units.eUnit.foot
+            DistanceUnits = LORDATIX.Units.eUnit.kilometer
+            ElevationUnits = LORDATIX.Units.eUnit.foot
             ReDim iSelectedIndexes(MaxSelections - 1)
             ReDim xSelectedWeights(MaxSelections - 1)
             ReDim xSelectedLatitude(2)
@@ -723,7 +723,7 @@ Public NotInheritable Class Geography
                         ' Elevation in the station list is in feet.
                         oWS.Location.Elevation.SetValue( _
                             .GetFloat(3), _
-                            TGI.Units.eUnit.foot)
+                            LORDATIX.Units.eUnit.foot)
 
                         'set lat/long values - note the original tables list Longitude values
                         'BEFORE Latitude, so fields 5 and 6 are longitude values,
@@ -986,7 +986,7 @@ Public NotInheritable Class Geography
             loWSList(i).Initialize()
 
             ' Elevation is sent in feet to match ElevationUnits in WSGeneral.
-            loWSList(i).Elevation = oStation.Location.Elevation.GetValue(TGI.Units.eUnit.foot)
+            loWSList(i).Elevation = oStation.Location.Elevation.GetValue(LORDATIX.Units.eUnit.foot)
             loWSList(i).Latitude(0) = oStation.Location.Latitude.Degrees.GetValue
             loWSList(i).Latitude(1) = oStation.Location.Latitude.Minutes.GetValue
             loWSList(i).Latitude(2) = CSng(oStation.Location.Latitude.Seconds.GetValue())
@@ -1067,7 +1067,7 @@ Public NotInheritable Class Geography
             Me.EstimateClimate(eClimateData.All)
 
             'set the virtual station's projected elevation
-            Me.moVirtualStation.Location.Elevation.SetValue(loGeneral.xSelectedElevation, TGI.Units.eUnit.foot)
+            Me.moVirtualStation.Location.Elevation.SetValue(loGeneral.xSelectedElevation, LORDATIX.Units.eUnit.foot)
 
         End If
         Return (liError = 1)
@@ -1151,6 +1151,7 @@ Public NotInheritable Class Geography
                     liDailyData = oStation.DailyLowTemperature.GetValues
             End Select
             'multiply the data by the weight value
+            liDailyData = CType(liDailyData.Clone(), Single()) ' a copy: GetValues returns the station's own array
             MultiplyByScalar(lsWeight, liDailyData)
             'finally, estimate the new daily weather value
             AddTo(liEstimatedVirtualData, liDailyData)
@@ -1161,13 +1162,13 @@ Public NotInheritable Class Geography
             Case eClimateData.DailyHighTemperature
                 ' The sum is tagged as Fahrenheit, wind speed as miles per hour, and humidity
                 ' is stored without a unit.
-                Me.moVirtualStation.DailyHighTemperature.SetValues(liEstimatedVirtualData, TGI.Units.eUnit.fahrenheit)
+                Me.moVirtualStation.DailyHighTemperature.SetValues(liEstimatedVirtualData, LORDATIX.Units.eUnit.fahrenheit)
             Case eClimateData.DailyAvgHumidity
                 Me.moVirtualStation.DailyAverageHumidity.SetValues(liEstimatedVirtualData)
             Case eClimateData.DailyLowTemperature
-                Me.moVirtualStation.DailyLowTemperature.SetValues(liEstimatedVirtualData, TGI.Units.eUnit.fahrenheit)
+                Me.moVirtualStation.DailyLowTemperature.SetValues(liEstimatedVirtualData, LORDATIX.Units.eUnit.fahrenheit)
             Case eClimateData.DailyAvgWindSpeed
-                Me.moVirtualStation.DailyAverageWindSpeed.SetValues(liEstimatedVirtualData, TGI.Units.eUnit.milePerHour)
+                Me.moVirtualStation.DailyAverageWindSpeed.SetValues(liEstimatedVirtualData, LORDATIX.Units.eUnit.milePerHour)
         End Select
 
     End Sub
@@ -1204,6 +1205,7 @@ Public NotInheritable Class Geography
             End Select
 
             'multiply the data by the weight value
+            liHourlyData = CType(liHourlyData.Clone(), Single()) ' a copy: GetValues returns the station's own array
             MultiplyByScalar(lsWeight, liHourlyData)
 
             'finally, estimate the new hourly value
@@ -1213,11 +1215,11 @@ Public NotInheritable Class Geography
         'finally, save the new value and update the screen
         Select Case aiData
             Case eClimateData.AirTemperature
-                Me.moVirtualStation.AirTemperature.SetValues(liEstimatedVirtualData, TGI.Units.eUnit.fahrenheit)
+                Me.moVirtualStation.AirTemperature.SetValues(liEstimatedVirtualData, LORDATIX.Units.eUnit.fahrenheit)
             Case eClimateData.Humidity
                 Me.moVirtualStation.Humidity.SetValues(liEstimatedVirtualData)
             Case eClimateData.WindSpeed
-                Me.moVirtualStation.WindSpeed.SetValues(liEstimatedVirtualData, TGI.Units.eUnit.milePerHour)
+                Me.moVirtualStation.WindSpeed.SetValues(liEstimatedVirtualData, LORDATIX.Units.eUnit.milePerHour)
         End Select
 
     End Sub

@@ -21,6 +21,7 @@ Public Class Options
     Private miContentsWidth As Integer = 150
     Private msMRUFiles() As String
     Private mbDigitGrouping As Boolean = True
+    Private msKnowledgeBaseSource As String = ""
 
     Public Property DigitGrouping() As Boolean
         Get
@@ -109,6 +110,19 @@ Public Class Options
         End Get
         Set(ByVal Value As Boolean)
             mbShowFullMRUPath = Value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' Address Help > Update Knowledge Base downloads KnowledgeBase.zip from (an http:// or file://
+    ''' URL). Empty until set in Options.xml.
+    ''' </summary>
+    Public Property KnowledgeBaseSource() As String
+        Get
+            Return msKnowledgeBaseSource
+        End Get
+        Set(ByVal Value As String)
+            msKnowledgeBaseSource = Value
         End Set
     End Property
 

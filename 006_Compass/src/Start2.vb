@@ -24,7 +24,7 @@ Friend NotInheritable Class Start2
         loItem = New vbAccelerator.Components.Controls.ExplorerBarLinkItem
         ' Image 0 marks new-project links, and recent files use image 1.
         loItem.IconIndex = 0
-        loItem.Tag = Compass.Common.Enumerations.eProjectType.Performance
+        loItem.Tag = Compass.Common.Enumerations.eProjectType.DesignCriteria
         loItem.Text = "Create New Project"
         loBar.Items.Add(loItem)
         navbProjects.Bars.Add(loBar)

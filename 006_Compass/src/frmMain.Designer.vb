@@ -64,6 +64,7 @@ Partial Class frmMain
   Friend WithEvents ucStart As Start2
   Friend WithEvents imlTreeView As System.Windows.Forms.ImageList
   Friend WithEvents mnuHelpUsersGuide As System.Windows.Forms.MenuItem
+  Friend WithEvents mnuHelpUpdateKB As System.Windows.Forms.MenuItem
   Friend WithEvents tvContents As System.Windows.Forms.TreeView
   Friend WithEvents lblTitle As System.Windows.Forms.Label
 
@@ -107,6 +108,7 @@ Partial Class frmMain
     Me.mnuHelpIMPC = New System.Windows.Forms.MenuItem
     Me.mnuHelpFeedback = New System.Windows.Forms.MenuItem
     Me.mnuHelpScreenshot = New System.Windows.Forms.MenuItem
+    Me.mnuHelpUpdateKB = New System.Windows.Forms.MenuItem
     Me.mnuHelpAbout = New System.Windows.Forms.MenuItem
     Me.pnlToolbar = New System.Windows.Forms.Panel
     Me.tbMain = New System.Windows.Forms.ToolBar
@@ -286,7 +288,7 @@ Partial Class frmMain
     'mnuHelp
     '
     Me.mnuHelp.Index = 2
-    Me.mnuHelp.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuHelpEventLog, Me.mnuHelpTraceLog, Me.mnuHelpUsersGuide, Me.mnuHelpIMPC, Me.mnuHelpFeedback, Me.mnuHelpScreenshot, Me.mnuHelpAbout})
+    Me.mnuHelp.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuHelpEventLog, Me.mnuHelpTraceLog, Me.mnuHelpUsersGuide, Me.mnuHelpIMPC, Me.mnuHelpFeedback, Me.mnuHelpScreenshot, Me.mnuHelpUpdateKB, Me.mnuHelpAbout})
     Me.mnuHelp.Text = "&Help"
     '
     'mnuHelpEventLog
@@ -321,9 +323,14 @@ Partial Class frmMain
     Me.mnuHelpScreenshot.Index = 5
     Me.mnuHelpScreenshot.Text = "&Screenshot"
     '
+    'mnuHelpUpdateKB
+    '
+    Me.mnuHelpUpdateKB.Index = 6
+    Me.mnuHelpUpdateKB.Text = "&Update Knowledge Base"
+    '
     'mnuHelpAbout
     '
-    Me.mnuHelpAbout.Index = 6
+    Me.mnuHelpAbout.Index = 7
     Me.mnuHelpAbout.Text = "&About..."
     '
     'pnlToolbar

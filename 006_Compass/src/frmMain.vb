@@ -454,7 +454,7 @@ Partial Friend Class frmMain
       Case Compass.Common.Enumerations.eProjectType.Optimization
         moApplication = New Optimization.Application()
         lblTitle.Text = " Optimization"
-      Case Compass.Common.Enumerations.eProjectType.PerformanceCriteria
+      Case Compass.Common.Enumerations.eProjectType.DesignCriteria
         moApplication = New PerformanceCriteria.Application()
         lblTitle.Text = " Mix Expert"
       Case Compass.Common.Enumerations.eProjectType.Proportioning
@@ -632,6 +632,27 @@ Partial Friend Class frmMain
           moApplication.ReloadSelection()
         End If
 
+        '// Help | Update Knowledge Base
+      Case eAction.UpdateKB
+        ' The address comes from Options.xml (KnowledgeBaseSource); Update replaces
+        ' Data\KnowledgeBase.zip and reloads the entries from it.
+        If String.IsNullOrEmpty(goOptions.KnowledgeBaseSource) Then
+          MessageBox.Show("No address to update the Knowledge Base from is set (KnowledgeBaseSource in Options.xml).", _
+                          "COMPASS", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+        Else
+          Try
+            Cursor.Current = Cursors.WaitCursor
+            Common.KnowledgeBase.Update(goOptions.KnowledgeBaseSource)
+            Cursor.Current = Cursors.Default
+            MessageBox.Show("The Knowledge Base was updated.", "COMPASS", MessageBoxButtons.OK, MessageBoxIcon.Information)
+          Catch ex As Exception
+            Cursor.Current = Cursors.Default
+            LogEvent(ex)
+            MessageBox.Show("Could not update the Knowledge Base. Please view the Event Log.", _
+                            "COMPASS", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+          End Try
+        End If
+
         '// Help | Trace Log
       Case eAction.TraceLog
         loEventLog = New frmEventLog
@@ -702,6 +723,12 @@ Partial Friend Class frmMain
       CreateApplication(asFile)
     Else
       CreateApplication(aiProjectType)
+    End If
+    ' An extension (or type) CreateApplication does not know leaves no application to open with.
+    If moApplication Is Nothing Then
+      MessageBox.Show("Could not open file.")
+      CloseProject(True)
+      Return False
     End If
 
     'Hide start panel.
@@ -823,8 +850,8 @@ Partial Friend Class frmMain
       ' get ref to "top level" control which is bound
       'to the "active" tab page of the datasource treeview
 
-      ' cast to control container
-      loControl = CType(pnlContent.Controls.Item(0), System.Windows.Forms.ContainerControl)
+      ' cast to control container. Item 0 is the hidden start page; the module's page is added last.
+      loControl = CType(pnlContent.Controls.Item(pnlContent.Controls.Count - 1), System.Windows.Forms.ContainerControl)
       moActiveControl = loControl.ActiveControl
 
       ' There may be another layer of controls.  It too
@@ -978,6 +1005,10 @@ Partial Friend Class frmMain
 
   Private Sub mnuHelpScreenshot_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHelpScreenshot.Click
     DoAction(eAction.Screenshot)
+  End Sub
+
+  Private Sub mnuHelpUpdateKB_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHelpUpdateKB.Click
+    DoAction(eAction.UpdateKB)
   End Sub
 
   Private Sub mnuHelpTraceLog_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHelpTraceLog.Click

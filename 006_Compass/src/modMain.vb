@@ -1,4 +1,4 @@
-Imports TGI
+Imports LORDATIX
 Imports System.Runtime.InteropServices
 
 Friend Module modMain
@@ -8,7 +8,7 @@ Friend Module modMain
     Public gsPathData As String ' Default folder for data files (and eventually prints)
     Public gsPathAppData As String 'Default folder for options and event log
     Public gsDefaultPath As String
-    Public goEventLog As TGI.EventLog
+    Public goEventLog As LORDATIX.EventLog
     Public goOptions As Options
 
     Public gsNewLine As String = Environment.NewLine
@@ -16,7 +16,7 @@ Friend Module modMain
     Private Sub UnhandledExceptionHandler(ByVal sender As Object, ByVal args As UnhandledExceptionEventArgs)
         Dim loException As Exception = args.ExceptionObject
         MessageBox.Show("The application has encountered a serious error and will be shut down." & gsNewLine & loException.Message, "Unhandled Exception", MessageBoxButtons.OK, MessageBoxIcon.Error)
-        LogEvent(loException, TGI.EventLog.eEventType.Critical)
+        LogEvent(loException, LORDATIX.EventLog.eEventType.Critical)
     End Sub
 
     Private Sub UnhandledGUIExceptionHandler(ByVal sender As Object, ByVal args As Threading.ThreadExceptionEventArgs)
@@ -24,10 +24,10 @@ Friend Module modMain
         MessageBox.Show("The application has encountered an unhandled error." & gsNewLine & "Please save your work and restart the software.", "Unhandled GUI Exception", MessageBoxButtons.OK, MessageBoxIcon.Warning)
         ' Logged as an error, not as critical, and the application keeps running after the
         ' message.
-        LogEvent(loException, TGI.EventLog.eEventType.Error)
+        LogEvent(loException, LORDATIX.EventLog.eEventType.Error)
     End Sub
 
-    Public Sub LogEvent(ByVal aoException As Exception, Optional ByVal aiEventType As TGI.EventLog.eEventType = TGI.EventLog.eEventType.Error)
+    Public Sub LogEvent(ByVal aoException As Exception, Optional ByVal aiEventType As LORDATIX.EventLog.eEventType = LORDATIX.EventLog.eEventType.Error)
         ' Events raised before Main creates the log are dropped.
         If Not goEventLog Is Nothing Then
             goEventLog.AddEvent(aoException, aiEventType)
@@ -106,7 +106,7 @@ Friend Module modMain
                 If Not IO.Directory.Exists(gsPathAppData) Then
                     IO.Directory.CreateDirectory(gsPathAppData)
                 End If
-                goEventLog = New TGI.EventLog(gsPathAppData & "EventLog.xml")
+                goEventLog = New LORDATIX.EventLog(gsPathAppData & "EventLog.xml")
                 Options.LoadOptions()
                 gsDefaultPath = goOptions.DefaultPath
                 goEventLog.TraceEnabled = goOptions.Trace

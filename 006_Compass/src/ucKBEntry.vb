@@ -81,7 +81,7 @@ Public Class ucKBEntry
                         Exit Do
                     End If
                 Catch ex As Exception
-                    goEventLog.AddEvent("UI.ucKBEntry", "LoadData", moEntry.ID.ToString, TGI.EventLog.eEventType.Error, ex.Message, ex.StackTrace)
+                    goEventLog.AddEvent("UI.ucKBEntry", "LoadData", moEntry.ID.ToString, LORDATIX.EventLog.eEventType.Error, ex.Message, ex.StackTrace)
                 End Try
             Loop
         End With

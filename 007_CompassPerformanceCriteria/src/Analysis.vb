@@ -231,7 +231,7 @@ Friend NotInheritable Class Analysis
     Dim loKBEntry As KBEntry
     ' First pass: entries whose ProjectLevel equals the project importance and that pass both the
     ' condition and property checks.
-    For Each loKBEntry In KnowledgeBase.Entries.Items(eKBApplication.PerformanceCriteria)
+    For Each loKBEntry In KnowledgeBase.Entries.Items(eKBApplication.Performance)
       If loKBEntry.ProjectLevel.Value = aoProject.ProjectImportance.GetValue AndAlso _
           loKBEntry.MatchesConditions(lmoConditions) AndAlso _
           CheckKBEntryProperties(aoProject, loKBEntry) Then
@@ -247,7 +247,7 @@ Friend NotInheritable Class Analysis
     ' Second pass, for general guidance. It takes only ProjectLevel 0 entries with no test
     ' methods, whatever the project importance.
     GeneralRecommendationEntries.SetArraySize(0, False)
-    For Each loKBEntry In KnowledgeBase.Entries.Items(eKBApplication.PerformanceCriteria)
+    For Each loKBEntry In KnowledgeBase.Entries.Items(eKBApplication.Performance)
       If loKBEntry.MatchesConditions(lmoConditions) AndAlso _
           CheckKBEntryProperties(aoProject, loKBEntry) AndAlso _
           loKBEntry.TestMethods.Length = 0 Then
@@ -276,16 +276,16 @@ Friend NotInheritable Class Analysis
     Dim lafHourlyValues() As Single
     loConditions.Add(eKBConditions.StandardPlacement)
     If aoProject.Overlay.GetValue Then
-      loConditions.Add(eKBConditions.Overlay)
+      loConditions.Add(eKBConditions.BondedOverlay)
     End If
     If aoProject.PatchRepair.GetValue Then
       loConditions.Add(eKBConditions.PatchRepair)
     End If
     If aoProject.NewConstruction.GetValue Then
-      loConditions.Add(eKBConditions.ModeofConstruction_NewConstruction)
+      loConditions.Add(eKBConditions.NewConstruction)
     End If
     If aoProject.ReinforcementType.GetValue > 0 Then
-      loConditions.Add(eKBConditions.Reinforcement)
+      loConditions.Add(eKBConditions.StructuralReinforcement)
     End If
     ' ReinforcementType shares its numbering with eKBConditions, so epoxy-coated rebar adds both
     ' Reinforcement and EpoxyCoatedRebar.
@@ -294,22 +294,22 @@ Friend NotInheritable Class Analysis
     End If
     ' Exactly 4 and exactly 8 inches fall in the normal band. 3.9 is thin and 8.1 is thick.
     If aoProject.SlabThickness.GetValue(eUnit.Inch) < 4 Then
-      loConditions.Add(eKBConditions.Thin15to4Inches)
+      loConditions.Add(eKBConditions.SlabThicknessUnder4)
     ElseIf aoProject.SlabThickness.GetValue(eUnit.Inch) > 8 Then
-      loConditions.Add(eKBConditions.Thick8to15Inches)
+      loConditions.Add(eKBConditions.SlabThicknessOver8)
     Else
-      loConditions.Add(eKBConditions.Normal4to8Inches)
+      loConditions.Add(eKBConditions.SlabThickness4To8)
     End If
     If aoProject.FastTrackPaving.GetValue Then
       loConditions.Add(eKBConditions.FastTrackPaving)
     End If
     ' Durations of exactly 45 and 90 minutes fall in the middle band.
     If aoProject.TransportationDuration.GetValue < 45 Then
-      loConditions.Add(eKBConditions.LessThan45Minutes)
+      loConditions.Add(eKBConditions.TransportationDurationUnder45)
     ElseIf aoProject.TransportationDuration.GetValue > 90 Then
-      loConditions.Add(eKBConditions.MoreThan90Minutes)
+      loConditions.Add(eKBConditions.TransportationDurationOver90)
     Else
-      loConditions.Add(eKBConditions.TransportationDuration45to90Minutes)
+      loConditions.Add(eKBConditions.TransportationDuration45To90)
     End If
     ' Placement method and sulfate exposure are stored as eKBConditions codes and are added
     ' without translation.
@@ -320,31 +320,31 @@ Friend NotInheritable Class Analysis
     End If
     loConditions.Add(eKBConditions.SetTimeCondition)
     If aoProject.ExposureFreeze.GetValue Then
-      loConditions.Add(eKBConditions.FreezeThawCycles)
+      loConditions.Add(eKBConditions.FreezeThaw)
       loConditions.Add(eKBConditions.FreezeWhileSolid)
     End If
     ' With both freeze and deicer exposure, FreezeWhileSolid appears twice. Deicer exposure also
     ' adds ModerateSulfate alongside the project's own sulfate level.
     If aoProject.ExposureDeicers.GetValue Then
       loConditions.Add(eKBConditions.FreezeWhileSolid)
-      loConditions.Add(eKBConditions.DeicerChemical)
+      loConditions.Add(eKBConditions.AllDeicers)
       loConditions.Add(eKBConditions.ModerateSulfate)
     End If
     If aoProject.ExposureSeawater.GetValue Then
       loConditions.Add(eKBConditions.Seawater)
-      loConditions.Add(eKBConditions.SeawaterSplash)
+      loConditions.Add(eKBConditions.CoastalAreas)
     End If
     Dim loPlacementDate As System.DateTime
     loPlacementDate = aoProject.ConstructionDate.GetValue.AddHours(aoProject.ConstructionTime.GetValue)
     For Each loDateTime In aoProject.ConstructionDates
-      lfNewHigh = aoProject.Geography.VirtualStation.DailyHighTemperature.GetValue(Globals.ActualDayOfYear(loDateTime), eUnit.DegreeFahrenheit)
-      lfNewLow = aoProject.Geography.VirtualStation.DailyLowTemperature.GetValue(Globals.ActualDayOfYear(loDateTime), eUnit.DegreeFahrenheit)
+      lfNewHigh = aoProject.Geography.VirtualStation.DailyHighTemperature.GetValue(Globals.ActualDayOfYear(loDateTime) - 1, eUnit.DegreeFahrenheit)
+      lfNewLow = aoProject.Geography.VirtualStation.DailyLowTemperature.GetValue(Globals.ActualDayOfYear(loDateTime) - 1, eUnit.DegreeFahrenheit)
       ' A day counts as cold when the mean of its daily high and low is below 40 °F. A high of 45
       ' and a low of 30 give 37.5, which is cold.
       lbKBCold = ((0.5 * (lfNewLow + lfNewHigh)) < 40) 'Knowledge based cold condition indicator
       ' The air temperature series is indexed by hour, so the day and the construction hour give
       ' the start of the 24-hour window.
-      lafHourlyValues = CreateTemperatureWave(aoProject.Geography.VirtualStation.AirTemperature.GetValues, 24 * loDateTime.DayOfYear + aoProject.ConstructionTime.GetValue, lfNewHigh, lfNewLow)
+      lafHourlyValues = CreateTemperatureWave(aoProject.Geography.VirtualStation.AirTemperature.GetValues, Math.Min(24 * (Globals.ActualDayOfYear(loDateTime) - 1) + aoProject.ConstructionTime.GetValue, 8760), lfNewHigh, lfNewLow)
       If lbKBCold Then 'always check for the the amount of time above 50 degrees
         liNCold = 0
         For liIndex = 0 To 23
@@ -364,19 +364,19 @@ Friend NotInheritable Class Analysis
       End If
     Next loDateTime
     If lbKBCold Then 'Cold exposure
-      loConditions.Add(eKBConditions.ColdExposure)
+      loConditions.Add(eKBConditions.ColdWeather)
     End If
     ' HotWeather is added at most once. The first date whose high reaches 32 °C, or whose
     ' evaporation rate reaches 0.2, ends the loop.
     For Each loDateTime In aoProject.ConstructionDates
-      lfNewHigh = aoProject.Geography.VirtualStation.DailyHighTemperature.GetValue(Globals.ActualDayOfYear(loDateTime), eUnit.DegreeCelsius)
-      If aoProject.Geography.VirtualStation.DailyHighTemperature.GetValue(Globals.ActualDayOfYear(loDateTime), eUnit.DegreeCelsius) >= 32 Then
+      lfNewHigh = aoProject.Geography.VirtualStation.DailyHighTemperature.GetValue(Globals.ActualDayOfYear(loDateTime) - 1, eUnit.DegreeCelsius)
+      If aoProject.Geography.VirtualStation.DailyHighTemperature.GetValue(Globals.ActualDayOfYear(loDateTime) - 1, eUnit.DegreeCelsius) >= 32 Then
         loConditions.Add(eKBConditions.HotWeather)
         Exit For
       End If
       ' The daily high is read in Celsius to match the Celsius form of the vapour-pressure terms
       ' in CalcEvapRate. Wind is passed in miles per hour.
-      lfEvapRate = CalcEvapRate(lfNewHigh, aoProject.Geography.VirtualStation.DailyAverageHumidity.GetValue(Globals.ActualDayOfYear(loDateTime)), aoProject.Geography.VirtualStation.DailyAverageWindSpeed.GetValue(Globals.ActualDayOfYear(loDateTime), eUnit.MilesPerHour))
+      lfEvapRate = CalcEvapRate(lfNewHigh, aoProject.Geography.VirtualStation.DailyAverageHumidity.GetValue(Globals.ActualDayOfYear(loDateTime) - 1), aoProject.Geography.VirtualStation.DailyAverageWindSpeed.GetValue(Globals.ActualDayOfYear(loDateTime) - 1, eUnit.MilesPerHour))
       If (lfEvapRate >= 0.2) Then
         loConditions.Add(eKBConditions.HotWeather)
         Exit For
@@ -624,7 +624,7 @@ Friend NotInheritable Class Analysis
     Dim liID As Integer
     ' Collects the distinct performance properties of the selected entries. A material entry is
     ' kept only if its property is among them.
-    For Each liID In aoProject.KBEntries.GetValues
+    For Each liID In If(aoProject.KBEntries.GetValues, New Integer() {})
       loKBEntry = KnowledgeBase.Entries.Item(liID.ToString)
       If loMaterialPropertyList.IndexOf(loKBEntry.KBProperty.ID) = -1 Then
         loMaterialPropertyList.Add(loKBEntry.KBProperty.ID)
@@ -637,7 +637,7 @@ Friend NotInheritable Class Analysis
       laiMaterialPropertyList = DirectCast(loMaterialPropertyList.ToArray(GetType(Integer)), Integer())
       loMaterialPropertyList = Nothing
     End If
-    For Each loKBEntry In KnowledgeBase.Entries.Items(eKBApplication.MaterialSelection)
+    For Each loKBEntry In KnowledgeBase.Entries.Items(eKBApplication.MaterialsSelection)
       ' Plain And evaluates all three checks for every entry.
       If loKBEntry.MatchesConditions(lmoMatConds) And _
           CheckKBEntryProperties(aoProject, loKBEntry) And _
@@ -664,7 +664,7 @@ Friend NotInheritable Class Analysis
       ' Entries about the chosen water or water in general become warnings, and entries naming
       ' another type become recommendations. An entry naming generic Water but not the chosen type
       ' ends up in both.
-      If loKBEntry.HasMaterialCategory2(eKBMaterialCategory2.Water) Then
+      If loKBEntry.HasMaterialCategory2(eKBMaterialCategory2.WaterType) Then
         If Not loKBEntry.HasMaterial(WaterType.GetValue) Then
           moMSWaterEntries.AddRecommendation(loKBEntry)
         End If
@@ -674,7 +674,7 @@ Friend NotInheritable Class Analysis
       End If
       ' Generic Cement entries go to both lists. Otherwise an entry naming the chosen cement type
       ' is a warning and any other is a recommendation.
-      If loKBEntry.HasMaterialCategory2(eKBMaterialCategory2.Cements) Then
+      If loKBEntry.HasMaterialCategory2(eKBMaterialCategory2.CementType) Then
         If (loKBEntry.HasMaterial(eKBMaterials.Cement)) Then
           moMSCementEntries.AddRecommendation(loKBEntry)
           moMSCementEntries.AddWarning(loKBEntry)
@@ -686,7 +686,7 @@ Friend NotInheritable Class Analysis
           End If
         End If
       End If
-      If loKBEntry.HasMaterialCategory2(eKBMaterialCategory2.Aggregates) Then
+      If loKBEntry.HasMaterialCategory2(eKBMaterialCategory2.AggregateType) Then
         If loKBEntry.HasMaterialWithProperty(eKBMaterials.CoarseAggregate, 0) Then
           moMSAggregateEntries.AddRecommendation(loKBEntry)
           moMSAggregateEntries.AddWarning(loKBEntry)
@@ -698,7 +698,7 @@ Friend NotInheritable Class Analysis
         ' Here the flag means the entry names some coarse aggregate type. The same variable is
         ' reused later for maximum sizes.
         lbCoarseRequired = False
-        For Each loItem In Definitions.Item(Enumerations.eDefinitions.CoarseAggregateTypes).Items
+        For Each loItem In Definitions.Item(Enumerations.eDefinitions.MSAggregateTypes).Items
           If loKBEntry.HasMaterial(loItem.Value) Then
             lbCoarseRequired = True
             Exit For
@@ -801,7 +801,7 @@ Friend NotInheritable Class Analysis
         End If
         ' Reused: now true when the entry names any maximum aggregate size.
         lbCoarseRequired = False
-        For Each loItem In Definitions.Item(Enumerations.eDefinitions.MaximumAggregateSizes).Items
+        For Each loItem In Definitions.Item(Enumerations.eDefinitions.MSAggregateMaxSizeUSCS).Items
           If loKBEntry.HasMaterialProperty(loItem.Value) Then
             lbCoarseRequired = True
             Exit For
@@ -813,7 +813,7 @@ Friend NotInheritable Class Analysis
           moMSAggregateEntries.AddRecommendation(loKBEntry)
         End If
       End If
-      If loKBEntry.HasMaterialCategory2(eKBMaterialCategory2.SCMs) Then
+      If loKBEntry.HasMaterialCategory2(eKBMaterialCategory2.SCM) Then
         ' Generic SCM entries are warnings only. The specific ones below are warnings when that
         ' material is selected and recommendations when it is not.
         If loKBEntry.HasMaterial(eKBMaterials.SCM) Then

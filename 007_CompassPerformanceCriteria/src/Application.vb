@@ -33,21 +33,21 @@ Public NotInheritable Class Application
     Public Event SectionChange(ByVal aiSection As Integer) Implements Common.ICompassApplication.SectionChange
     Public Event StatusChanged() Implements Common.ICompassApplication.StatusChanged
 
-    Private WithEvents moContent As Common.IContentControl
+    Private WithEvents moContent As IContentControl
 
     Private msFile As String = ""
     Private moProject As Project
     Private moPanel As System.Windows.Forms.Panel
-    Private moGeneral As Common.IContentControl
-    Private moDesign As Common.IContentControl
-    Private moEnv As Common.IContentControl
-    Private moEnvGeneral As Common.IContentControl
-    Private moEnvLocation As Common.IContentControl
-    Private moEnvClimate As Common.IContentControl
-    Private moAnalysis As Common.IContentControl
-    Private moMaterialsInputs As Common.IContentControl
-    Private moMaterialsOutputs As Common.IContentControl
-    Private moMaterialsSummary As Common.IContentControl
+    Private moGeneral As IContentControl
+    Private moDesign As IContentControl
+    Private moEnv As IContentControl
+    Private moEnvGeneral As IContentControl
+    Private moEnvLocation As IContentControl
+    Private moEnvClimate As IContentControl
+    Private moAnalysis As IContentControl
+    Private moMaterialsInputs As IContentControl
+    Private moMaterialsOutputs As IContentControl
+    Private moMaterialsSummary As IContentControl
 
 
     Public ReadOnly Property Changed() As Boolean Implements Common.ICompassApplication.Changed
@@ -303,7 +303,7 @@ Public NotInheritable Class Application
     Private Sub StatusChangeHandler(ByVal aiEvent As Status.eStatusEvent)
         ' Only a property edit clears both analysis flags, so earlier results never stand
         ' against changed inputs. Every status event is still passed on.
-        If aiEvent = Status.eStatusEvent.PropertyChanged Then
+        If aiEvent = Status.eStatusEvent.Change Then
             moProject.Analyzed.SetValue(False)
             moProject.MaterialsAnalyzed.SetValue(False)
         End If

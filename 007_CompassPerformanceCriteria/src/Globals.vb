@@ -3,7 +3,7 @@ Friend Module Globals
 #Region "  Declarations  "
 
     Friend gsNewLine As String = System.Environment.NewLine
-    Friend goEventLog As TGI.EventLog
+    Friend goEventLog As LORDATIX.EventLog
     Friend goStatus As Compass.Common.Status
 
 #End Region
@@ -14,7 +14,7 @@ Friend Module Globals
     ''' Logging is silently dropped while goEventLog is Nothing, so calls made before it is
     ''' assigned leave no record.
     ''' </summary>
-    Friend Sub LogEvent(ByVal aoException As Exception, Optional ByVal aiEventType As TGI.EventLog.eEventType = TGI.EventLog.eEventType.eError)
+    Friend Sub LogEvent(ByVal aoException As Exception, Optional ByVal aiEventType As LORDATIX.EventLog.eEventType = LORDATIX.EventLog.eEventType.eError)
         If goEventLog IsNot Nothing Then
             goEventLog.AddEvent(aoException, aiEventType)
         End If

@@ -499,7 +499,7 @@ Friend NotInheritable Class Project
     ''' construction hour. The series list is cleared first, so repeated calls replace the
     ''' previous plot instead of adding to it.
     ''' </summary>
-    Friend Sub DrawHourlyChart(ByVal aoChart As TGI.ChartEx)
+    Friend Sub DrawHourlyChart(ByVal aoChart As LORDATIX.ChartEx)
         Dim iTime As Int32 = ConstructionHourOfYear
         Dim aValues As TGSingleArray = CurrentWeatherData
         Dim oDate As Date = ConstructionDate.GetValue.AddHours(ConstructionTime.GetValue)

@@ -16,7 +16,7 @@ Friend Module Report
     If GetFile(sFile) Then
       With oPDF
         .AddPage(False)
-        .AddParagraph("COMPASS Performance Criteria Report (" & Globals.VersionNumber & ")", LORDATIX.PDF.eStyle.Title)
+        .AddParagraph("COMPASS Performance Criteria Report (" & Compass.Common.Globals.VersionNumber & ")", LORDATIX.PDF.eStyle.Title)
         .MoveDown()
         .AddParagraph("Project Properties", LORDATIX.PDF.eStyle.Heading1)
         Dim oGrid As LORDATIX.GridEx = oPDFTable.GridEx

@@ -65,7 +65,7 @@ Friend NotInheritable Class ucAnalysis
            ' Cleared first so that a repeated LoadData does not add the buttons twice.
            tbProperties.Buttons.Clear()
 
-           Dim loDefinition As Definition = Compass.Common.Definitions.Item(Enumerations.eDefinitions.Property)
+           Dim loDefinition As Definition = Compass.Common.Definitions.Item(Enumerations.eDefinitions.KBProperty)
 
            AddButton(loDefinition.GetItem(Enumerations.eProperties.LongstandingDeficient))
            AddButton(loDefinition.GetItem(Enumerations.eProperties.CompositionalAndFunctional))
@@ -139,7 +139,7 @@ Friend NotInheritable Class ucAnalysis
 		ucRecommendations.Title = "General Recommendations"
 		Me.ucRecommendations.ClearItems()
 
-		For Each liEntryID In moProject.KBEntries.GetValues
+		For Each liEntryID In If(moProject.KBEntries.GetValues, New Integer() {})
 			loEntry = KnowledgeBase.Entries.Item(liEntryID.ToString)
 
 			' Deformation gathers the Rutting, RidingQuality and Bearing entries, so LoadEntry
@@ -296,7 +296,7 @@ Friend NotInheritable Class ucAnalysis
 			loKey.Close()
 			' "/n" asks for a new Acrobat instance and "/A page=" opens the PDF at the given
 			' page; the file is read from the Data folder next to the executable.
-			loStartInfo.Arguments = "/n /A ""page=" & asPage & """ """ & System.IO.Path.GetDirectoryName(Application.ExecutablePath) & "\Data\IMCP Dec2006.pdf"""
+			loStartInfo.Arguments = "/n /A ""page=" & asPage & """ """ & System.IO.Path.GetDirectoryName(System.Windows.Forms.Application.ExecutablePath) & "\Data\IMCP Dec2006.pdf"""
 
 			loProcess.StartInfo = loStartInfo
 			loProcess.Start()

@@ -22,7 +22,7 @@ Partial Class ucEnvClimateDay
     Dim pointer2 As Dundas.Gauges.WinControl.LinearPointer = New Dundas.Gauges.WinControl.LinearPointer
     Dim scale1 As Dundas.Gauges.WinControl.LinearScale = New Dundas.Gauges.WinControl.LinearScale
     Dim value1 As Dundas.Gauges.WinControl.InputValue = New Dundas.Gauges.WinControl.InputValue
-    Me.txtDay = New TGI.TextBoxEx
+    Me.txtDay = New LORDATIX.TextBoxEx
     Me.lblLowTemp = New System.Windows.Forms.Label
     Me.txtLowTemp = New System.Windows.Forms.TextBox
     Me.txtHighTemp = New System.Windows.Forms.TextBox
@@ -37,7 +37,7 @@ Partial Class ucEnvClimateDay
     '
     'txtDay
     '
-    Me.txtDay.AutoSize = TGI.TextBoxEx.eAutoSize.Horizontal
+    Me.txtDay.AutoSize = LORDATIX.TextBoxEx.eAutoSize.Horizontal
     Me.txtDay.Dock = System.Windows.Forms.DockStyle.Top
     Me.txtDay.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
     Me.txtDay.HideSelection = False
@@ -215,7 +215,7 @@ Partial Class ucEnvClimateDay
   Private WithEvents txtWindSpeed As System.Windows.Forms.TextBox
   Private WithEvents txtHumidity As System.Windows.Forms.TextBox
   Private WithEvents gcTemperatures As Dundas.Gauges.WinControl.GaugeContainer
-  Private WithEvents txtDay As TGI.TextBoxEx
+  Private WithEvents txtDay As LORDATIX.TextBoxEx
   Private WithEvents lblLowTemp As System.Windows.Forms.Label
   Private WithEvents lblHighTemp As System.Windows.Forms.Label
   Private WithEvents lblWindSpeed As System.Windows.Forms.Label

@@ -2,7 +2,7 @@
 Imports System.Data.SqlClient
 Imports Dundas.Gauges.WinControl
 Imports Compass.Common
-Imports TGI
+Imports LORDATIX
 #End Region
 
 Friend NotInheritable Class ucEnvClimateDay
@@ -122,8 +122,8 @@ Friend NotInheritable Class ucEnvClimateDay
     Ready = False
     moVirtualStation = aoVirtualStation
     txtDay.Text = adDate.ToString("D")
-    ' Day of year indexes the station series, for example 1 February gives 32.
-    miDay = adDate.DayOfYear
+    ' The day's zero-based index in the station's 366-day series, for example 1 February gives 31.
+    miDay = Globals.ActualDayOfYear(adDate) - 1
 
     lblHighTemp.Text = "High Temp " & moVirtualStation.DailyHighTemperature.Unit.ToString(True)
     lblLowTemp.Text = "Low Temp " & moVirtualStation.DailyLowTemperature.Unit.ToString(True)

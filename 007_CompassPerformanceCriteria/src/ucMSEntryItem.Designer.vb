@@ -14,18 +14,18 @@ Partial Class ucMSEntryItem
     'Required by the Windows Form Designer
     Private components As System.ComponentModel.IContainer
 
-    Friend WithEvents txtItem As TGI.TextBoxEx
+    Friend WithEvents txtItem As LORDATIX.TextBoxEx
     'NOTE: The following procedure is required by the Windows Form Designer
     'It can be modified using the Windows Form Designer.  
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Me.txtItem = New TGI.TextBoxEx
+        Me.txtItem = New LORDATIX.TextBoxEx
         Me.SuspendLayout()
         '
         'txtItem
         '
-        Me.txtItem.AutoSize = TGI.TextBoxEx.eAutoSize.VertBounds
+        Me.txtItem.AutoSize = LORDATIX.TextBoxEx.eAutoSize.VertBounds
         Me.txtItem.BackColor = System.Drawing.SystemColors.Control
         Me.txtItem.BorderStyle = System.Windows.Forms.BorderStyle.None
         Me.txtItem.Dock = System.Windows.Forms.DockStyle.Top

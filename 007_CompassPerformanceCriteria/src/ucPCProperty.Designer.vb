@@ -14,7 +14,7 @@ Partial Class ucPCProperty
     'Required by the Windows Form Designer
     Private components As System.ComponentModel.IContainer
 
-  Friend WithEvents txtDefinition As TGI.TextBoxEx
+  Friend WithEvents txtDefinition As LORDATIX.TextBoxEx
   Friend WithEvents pnlTop As System.Windows.Forms.Panel
   Friend WithEvents lnkMore As System.Windows.Forms.LinkLabel
   Friend WithEvents sp1 As System.Windows.Forms.Splitter
@@ -24,7 +24,7 @@ Partial Class ucPCProperty
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-    Me.txtDefinition = New TGI.TextBoxEx
+    Me.txtDefinition = New LORDATIX.TextBoxEx
     Me.pnlTop = New System.Windows.Forms.Panel
     Me.lnkMore = New System.Windows.Forms.LinkLabel
     Me.sp1 = New System.Windows.Forms.Splitter
@@ -34,7 +34,7 @@ Partial Class ucPCProperty
     '
     'txtDefinition
     '
-    Me.txtDefinition.AutoSize = TGI.TextBoxEx.eAutoSize.Vertical
+    Me.txtDefinition.AutoSize = LORDATIX.TextBoxEx.eAutoSize.Vertical
     Me.txtDefinition.BorderStyle = System.Windows.Forms.BorderStyle.None
     Me.txtDefinition.Dock = System.Windows.Forms.DockStyle.Top
     Me.txtDefinition.Font = New System.Drawing.Font("Microsoft Sans Serif", 11.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))

@@ -14,7 +14,7 @@ Friend NotInheritable Class ucPCProperty
     ' The page is kept in the Tag and passed to OpenPDF when Read More is clicked.
     lnkMore.Tag = loProp.Page
 
-    txtDefinition.AutoSize = TGI.TextBoxEx.eAutoSize.None
+    txtDefinition.AutoSize = LORDATIX.TextBoxEx.eAutoSize.None
     txtDefinition.Text = loProp.Definition
     ' The definition starts hidden; clicking the property name toggles it and recalculates the
     ' height.
@@ -57,7 +57,7 @@ Friend NotInheritable Class ucPCProperty
       ' Quotes are removed so the page cannot end the quoted argument early. Page 12 gives: /n /A
       ' "page=12" "<exe folder>\Data\IMCP Dec2006.pdf".
       loPSI.Arguments = "/n /A ""page=" & Replace(asPage, """", "") & """ """ & _
-           Path.GetDirectoryName(Application.ExecutablePath) & "\Data\IMCP Dec2006.pdf"""
+           Path.GetDirectoryName(System.Windows.Forms.Application.ExecutablePath) & "\Data\IMCP Dec2006.pdf"""
       loProcess.StartInfo = loPSI
       loProcess.Start()
     Else

@@ -26,9 +26,9 @@ Friend NotInheritable Class ucPerformanceItem
   End Property
 
   Friend Sub AddItem(ByVal asText As String)
-    Dim loText As New TGI.TextBoxEx
+    Dim loText As New LORDATIX.TextBoxEx
 
-    loText.AutoSize = TGI.TextBoxEx.eAutoSize.VertBounds
+    loText.AutoSize = LORDATIX.TextBoxEx.eAutoSize.VertBounds
     loText.BorderStyle = Windows.Forms.BorderStyle.None
     loText.Dock = DockStyle.Top
     loText.Font = New Drawing.Font(loText.Font.FontFamily, 10)

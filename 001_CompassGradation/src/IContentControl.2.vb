@@ -1,0 +1,8 @@
+''' <summary>
+''' The rest of the IContentControl class: the project the page shows and edits.
+''' </summary>
+Partial Friend Class IContentControl
+
+   Protected moProject As Project
+
+End Class

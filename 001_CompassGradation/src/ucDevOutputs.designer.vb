@@ -1,0 +1,30 @@
+Partial Class ucDevOutputs
+    Inherits IContentControl
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing Then
+            If Not (components Is Nothing) Then
+                components.Dispose()
+            End If
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
+        Me.SuspendLayout()
+        '
+        'ucDevOutputs
+        '
+        Me.AutoScroll = True
+        Me.Name = "ucDevOutputs"
+        Me.Size = New System.Drawing.Size(485, 440)
+        Me.ResumeLayout(False)
+
+    End Sub
+End Class
