@@ -494,10 +494,10 @@ Friend NotInheritable Class Optimization
                 End If
                 If oCriterion.Type.GetValue = eCriterionType.Slump Then
                     For j = 0 To moProject.Batches.Length - 1
-                        ' Slump comes from the water content in oz/ft3 and is stored in
-                        ' centimeters.
-                        lSlump = VirtualBatching.VirtualBatchingSlump(True, oCriterion.SlumpMaxAggSize.GetValue, moProject.Batches.Item(j).MixComponents.ItemByType(eMixComponentType.Water).Gravimetric.GetValue(eUnit.Gravimetric_oz_ft3))
-                        oCriterion.BatchResults.SetValue(lSlump, j, eUnit.Length_centimeters)
+                        ' Slump comes from the water content in lb/yd3 and is given in inches,
+                        ' the units of the formula's constants.
+                        lSlump = VirtualBatching.VirtualBatchingSlump(True, oCriterion.SlumpMaxAggSize.GetValue, moProject.Batches.Item(j).MixComponents.ItemByType(eMixComponentType.Water).Gravimetric.GetValue(eUnit.lbsPerCubicYard))
+                        oCriterion.BatchResults.SetValue(lSlump, j, eUnit.Inches)
                     Next j
                 End If
                 If oCriterion.Type.GetValue = eCriterionType.DryingShrinkage Then

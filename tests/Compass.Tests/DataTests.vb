@@ -10,6 +10,10 @@ Imports Compass.Common
 
 Public Class DataTests
 
+  Public Sub New()
+    TestData.UseProgramData()
+  End Sub
+
   ' KnowledgeBase.Entries loads every entry, each section taken from the parent when its flag says so.
   <Fact>
   Public Sub KnowledgeBase_Entries_LoadWithInheritedSections()

@@ -8,6 +8,10 @@ Imports vbAccelerator.Components.Controls
 
 Public Class MainWindowTests
 
+  Public Sub New()
+    UseProgramData()
+  End Sub
+
   ' ---------------------------------------------------------------------------------------------
   ' The window, as Main starts it, with its own options folder.
   ' ---------------------------------------------------------------------------------------------

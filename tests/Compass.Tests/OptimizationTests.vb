@@ -61,7 +61,7 @@ Public Class OptimizationTests
     End Function
 
     Public Function Errors() As String()
-      Return Log.Entries(False).Select(Function(e) e.ToString()).ToArray()
+      Return Log.Entries(False).Select(Function(e) e.Source & ": " & e.Message & " " & e.Detail).ToArray()
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -161,17 +161,20 @@ Public Class OptimizationTests
       Click(loHost.Find(Of Button)("btnNew"))
       lsOut.AppendLine(String.Join("|", Texts(loHost.Find(Of ListView)("lvCriteria"))))
       loHost.Show(TrialBatches)
+      lsOut.AppendLine("tb page; msg " & loHost.Find(Of TextBox)("txtMessage").Text)
+      AnswerNextMessageBox(DialogResult.OK)
       Click(loHost.Find(Of Button)("btnRun"))
+      lsOut.AppendLine("Errors: " & String.Join(" // ", loHost.Errors()))
       Dim g = loHost.Find(Of C1FlexGrid)("grdResults")
       lsOut.AppendLine("rows " & g.Rows.Count & " " & String.Join("|", Captions(g)))
-      For r = 1 To Math.Min(3, g.Rows.Count - 1)
+      For r = 1 To Math.Min(20, g.Rows.Count - 1)
         lsOut.AppendLine(String.Join("|", Enumerable.Range(0, g.Cols.Count).Select(Function(c) Cell(g, r, c))))
       Next
       loHost.Show(Batching)
       Click(loHost.Find(Of Button)("btnRun"))
       g = loHost.Find(Of C1FlexGrid)("grdResults")
       lsOut.AppendLine("rows " & g.Rows.Count & " " & String.Join("|", Captions(g)))
-      For r = 1 To Math.Min(3, g.Rows.Count - 1)
+      For r = 1 To Math.Min(20, g.Rows.Count - 1)
         lsOut.AppendLine(String.Join("|", Enumerable.Range(0, g.Cols.Count).Select(Function(c) Cell(g, r, c))))
       Next
       loHost.Show(Desirability)
@@ -179,7 +182,7 @@ Public Class OptimizationTests
       Click(loHost.Find(Of Button)("btnAnalyze"))
       g = loHost.Find(Of C1FlexGrid)("grdGravimetric")
       lsOut.AppendLine("opt rows " & g.Rows.Count & " " & String.Join("|", Captions(g)))
-      For r = 1 To Math.Min(3, g.Rows.Count - 1)
+      For r = 1 To Math.Min(20, g.Rows.Count - 1)
         lsOut.AppendLine(String.Join("|", Enumerable.Range(0, g.Cols.Count).Select(Function(c) Cell(g, r, c))))
       Next
       g = loHost.Find(Of C1FlexGrid)("grdResponses")
