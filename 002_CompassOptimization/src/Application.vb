@@ -280,8 +280,8 @@ Public NotInheritable Class Application
         moProject.SetUnitSystem(abMetric)
     End Sub
     Private Sub StatusChangeHandler(ByVal aiEvent As Compass.Common.Status.eStatusEvent)
-        ' Only Change is forwarded. Other status events are ignored here.
-        If aiEvent = Common.Status.eStatusEvent.Change Then RaiseEvent StatusChanged()
+        ' Only NotSaved is forwarded: it comes with every first change, and with each NotSaved.
+        If aiEvent = Common.Status.eStatusEvent.NotSaved Then RaiseEvent StatusChanged()
     End Sub
     Public Sub Unload() Implements ICompassApplication.Unload
 

@@ -99,14 +99,14 @@ End Enum
 ''' W/CM factors.
 ''' </summary>
 Friend Enum eCementitiousType
-    TypeI = 50
-    TypeII = 51
-    TypeIII = 52
-    TypeIV = 53
-    TypeV = 54
-    TypeIP = 55
-    TypeIS = 56
-    FA = 57
+    TypeI = 11
+    TypeII = 12
+    TypeIII = 13
+    TypeIV = 15
+    TypeV = 14
+    TypeIP = 16
+    TypeIS = 17
+    FA = 18
 End Enum
 
 ''' <summary>

@@ -116,6 +116,7 @@ INSERT INTO tbl_DefMaterialCategories VALUES
 INSERT INTO tbl_DefMaterials VALUES
  (1,'Water',15,12),(2,'Potable water',15,12),(3,'Non-potable water',15,12),
  (10,'Portland cement',16,1),(11,'Type I cement',16,1),(12,'Type II cement',16,1),(13,'Type III cement',16,1),(14,'Type V cement',16,1),
+ (15,'Type IV cement',16,1),(16,'Type IP cement',16,1),(17,'Type IS cement',16,1),(18,'Fly-ash blended cement',16,1),
  (20,'Coarse aggregate',17,14),(21,'Intermediate aggregate',17,14),(22,'Fine aggregate',17,14),
  (23,'Crushed stone',17,14),(24,'Gravel',17,14),(25,'Recycled concrete aggregate',17,14),
  (30,'Supplementary cementitious material',18,5),(31,'Fly ash',18,5),(32,'Class F fly ash',18,5),(33,'Class C fly ash',18,5),
@@ -130,7 +131,11 @@ INSERT INTO tbl_DefMaterials VALUES
 INSERT INTO tbl_DefMaterialProperties VALUES
  (1,'Standard'),(2,'Cubical'),(3,'Rounded'),(4,'Angular'),(5,'Flat'),(6,'Elongated'),(7,'Very smooth'),(8,'Smooth'),
  (9,'Well graded'),(10,'Open graded'),(11,'Gap graded'),(12,'Low abrasion loss'),(13,'Moderate abrasion loss'),
- (14,'Marginal'),(15,'With impurities'),(16,'High absorption'),(17,'Very high absorption');
+ (14,'Marginal'),(15,'With impurities'),(16,'High absorption'),(17,'Very high absorption'),
+ (18,'Flat and elongated'),(19,'Rough'),(20,'High abrasion loss'),(21,'Normal absorption'),(22,'Manufactured sand'),
+ (23,'Lightweight sand'),(24,'Not flat or elongated'),(30,'3/8 in. maximum size'),(31,'1/2 in. maximum size'),
+ (32,'3/4 in. maximum size'),(33,'1 in. maximum size'),(34,'1 1/2 in. maximum size'),(35,'2 in. maximum size'),
+ (36,'3 in. maximum size'),(37,'6 in. maximum size');
 
 INSERT INTO tbl_DefConditions VALUES
  (1,'Bonded overlay'),(5,'Patch repair'),(16,'Cold weather'),(26,'Hot weather'),(28,'ACI 318 mild exposure'),
@@ -160,13 +165,19 @@ INSERT INTO tbl_DefTests VALUES
 INSERT INTO tbl_KBEntry (IDKB, IDKBParent, IDEffect, IDProjectLevel, IDProperty, sTitle) VALUES
  (10, NULL, 3, 2, 105, 'Strength for low-volume pavements'),
  (11, NULL, 3, 2, 104, 'Workability for slipform paving'),
+ (12, NULL, 3, 2, 124, 'Cement type for low-volume pavements'),
+ (13, NULL, 3, 2, 132, 'Coarse aggregate type for low-volume pavements'),
  (20, 10,   3, 3, 105, 'Strength for medium-volume pavements'),
  (21, NULL, 3, 3, 108, 'Air-void system for freeze-thaw durability'),
  (22, NULL, 3, 3, 103, 'Density and consolidation of the slab'),
+ (23, 12,   0, 3, 0,   'Cement type for medium-volume pavements'),
+ (24, 13,   0, 3, 0,   'Coarse aggregate type for medium-volume pavements'),
  (30, 10,   3, 4, 105, 'Strength for high-volume pavements'),
  (31, NULL, 3, 4, 113, 'Resistance to rutting under studded tires'),
  (32, NULL, 3, 4, 109, 'Bearing capacity of the slab'),
  (33, NULL, 3, 4, 108, 'Scaling resistance where deicers are used'),
+ (34, 12,   0, 4, 0,   'Cement type for high-volume pavements'),
+ (35, 13,   0, 4, 0,   'Coarse aggregate type for high-volume pavements'),
  (40, NULL, 3, 1, 105, 'Placing concrete in hot weather'),
  (41, NULL, 3, 1, 105, 'Protecting concrete in cold weather'),
  (42, NULL, 3, 1, 105, 'Curing of paving concrete'),
@@ -178,14 +189,19 @@ INSERT INTO tbl_KBEntry (IDKB, IDKBParent, IDEffect, IDProjectLevel, IDProperty,
  (54, NULL, 3, 1, 133, 'Hard coarse aggregate for abrasion resistance'),
  (55, NULL, 4, 1, 105, 'Smooth rounded gravel and bond'),
  (56, 52,   0, 0, 0,   'Slag cement to control alkali-silica reaction'),
- (57, NULL, 3, 1, 105, 'Set-accelerating admixture in cold weather');
+ (57, NULL, 3, 1, 105, 'Set-accelerating admixture in cold weather'),
+ (58, NULL, 3, 1, 124, 'Type III cement for early opening to traffic'),
+ (59, NULL, 3, 1, 132, 'Crushed stone coarse aggregate for flexural strength');
 UPDATE tbl_KBEntry SET bInheritMethods = 1 WHERE IDKB IN (20, 30);
 UPDATE tbl_KBEntry SET bInheritApplications = 1, bInheritEffect = 1, bInheritProjectLevel = 1,
   bInheritProperty = 1, bInheritReferences = 1, bInheritConditions = 1 WHERE IDKB = 56;
+UPDATE tbl_KBEntry SET bInheritApplications = 1, bInheritEffect = 1, bInheritProperty = 1,
+  bInheritRecommendations = 1, bInheritReferences = 1 WHERE IDKB IN (23, 24, 34, 35);
 
 INSERT INTO tbl_KBApplications VALUES
  (10,1),(11,1),(20,1),(21,1),(22,1),(30,1),(31,1),(32,1),(33,1),(40,1),(41,1),(42,1),(43,1),
- (50,2),(51,2),(52,2),(53,2),(54,2),(55,2),(57,2);
+ (50,2),(51,2),(52,2),(53,2),(54,2),(55,2),(57,2),
+ (12,1),(13,1),(58,2),(59,2);
 
 INSERT INTO tbl_KBConditions VALUES
  (11,49),(21,154),(33,153),(40,26),(41,16),(51,164),(53,154),(57,16);
@@ -225,7 +241,11 @@ INSERT INTO tbl_KBRecommendations (IDKB, iOrder, sRecommendation) VALUES
  (53,0,'Use an air-entraining admixture meeting ASTM C260 and adjust the dosage to the target air content.'),
  (54,0,'Select coarse aggregate with a Los Angeles abrasion loss below 40 percent.'),
  (56,0,'Replace 35 to 50 percent of the cement with slag cement when the aggregate is reactive.'),
- (57,0,'Use a non-chloride accelerator in reinforced pavements placed in cold weather.');
+ (57,0,'Use a non-chloride accelerator in reinforced pavements placed in cold weather.'),
+ (12,0,'Specify portland cement meeting ASTM C150 or blended cement meeting ASTM C595, of the type the exposure calls for.'),
+ (13,0,'Specify coarse aggregate meeting ASTM C33 for the weathering region, sound and free of deleterious particles.'),
+ (58,0,'Use Type III cement where the pavement must carry traffic within one to three days of placement.'),
+ (59,0,'Consider crushed stone coarse aggregate where a high flexural strength is required; its rough, angular particles bond well with the paste.');
 
 INSERT INTO tbl_KBObservations (IDKB, sObservation) VALUES
  (21,'Inadequate air-void systems are the most common cause of freeze-thaw damage in pavements.'),
@@ -233,11 +253,14 @@ INSERT INTO tbl_KBObservations (IDKB, sObservation) VALUES
  (50,'Impurities in non-potable water can change setting time and reduce strength.'),
  (52,'Some Class C fly ashes are less effective against alkali-silica reaction than Class F fly ash.'),
  (55,'Smooth, rounded gravel may reduce the bond between paste and aggregate and lower flexural strength.'),
- (57,'Calcium chloride accelerators increase the risk of corrosion of embedded steel.');
+ (57,'Calcium chloride accelerators increase the risk of corrosion of embedded steel.'),
+ (58,'Type III cement releases its heat faster and raises the risk of early-age cracking, above all in hot weather.'),
+ (59,'Angular crushed stone needs more paste, or a water reducer, than rounded gravel for the same workability.');
 
 INSERT INTO tbl_KBReferences VALUES
  (10,1),(10,2),(11,1),(20,1),(20,2),(21,1),(21,3),(22,2),(30,1),(31,1),(32,6),(33,3),
- (40,4),(41,5),(42,1),(43,3),(50,2),(51,2),(51,7),(52,8),(52,1),(53,3),(54,1),(55,2),(57,5);
+ (40,4),(41,5),(42,1),(43,3),(50,2),(51,2),(51,7),(52,8),(52,1),(53,3),(54,1),(55,2),(57,5),
+ (12,2),(13,1),(58,2),(59,1);
 
 INSERT INTO tbl_KBMaterials VALUES
  (50,1,0,1),(50,3,0,0),
@@ -247,4 +270,6 @@ INSERT INTO tbl_KBMaterials VALUES
  (54,20,12,1),(54,23,0,0),
  (55,24,3,1),
  (56,30,0,0),(56,34,0,0),
- (57,40,0,1),(57,41,0,0);
+ (57,40,0,1),(57,41,0,0),
+ (58,13,0,0),
+ (59,23,0,0);

@@ -44,7 +44,7 @@ Friend NotInheritable Class ucEnvClimateDay
                 moVirtualStation.DailyHighTemperature.SetValue(CSng(e.Value), miDay)
                 txtHighTemp.Text = moVirtualStation.DailyHighTemperature.ToString(miDay)
             End If
-            goStatus.NotSaved = True
+            goStatus.Changed = True
             Ready = True
         End If
     End Sub

@@ -146,7 +146,7 @@ namespace Dundas.Maps.WinControl
         {
             ArrayList list = new ArrayList();
             BindingFlags flags = BindingFlags.Public | BindingFlags.Instance;
-            if (isMap) flags |= BindingFlags.DeclaredOnly;
+            if (isMap) { flags |= BindingFlags.DeclaredOnly; t = typeof(MapControl); }
             foreach (PropertyInfo p in t.GetProperties(flags))
             {
                 if (p.GetIndexParameters().Length > 0) continue;

@@ -18,7 +18,7 @@ Public Class DataTests
   <Fact>
   Public Sub KnowledgeBase_Entries_LoadWithInheritedSections()
     Dim loEntries As KBEntries = KnowledgeBase.Entries
-    Assert.Equal(21, loEntries.Count)
+    Assert.Equal(29, loEntries.Count)
 
     Dim lo10 As KBEntry = loEntries("10")
     Assert.Equal("Strength for low-volume pavements", lo10.Title)
@@ -71,7 +71,7 @@ Public Class DataTests
   Public Sub KnowledgeBase_UnknownKey_FindsNothing()
     Assert.Null(KnowledgeBase.Entries("9999"))
     Assert.Empty(KnowledgeBase.Entries.Items(eKBApplication.Gradation))
-    Assert.Equal(13, KnowledgeBase.Entries.Items(eKBApplication.Performance).Length)
+    Assert.Equal(19, KnowledgeBase.Entries.Items(eKBApplication.Performance).Length)
   End Sub
 
   <Fact>

@@ -300,7 +300,7 @@ Public Class GradationTests
 
   <Fact>
   Public Sub Analysis_TwoAggregates_ModelRecommendationGaugeAndResults()
-    Using loHost As New Host(True, MakeProject("3", Pile("Stone", 1, Stone), Pile("Sand", 3, Sand)))
+    Using loHost As New Host(True, MakeProject("3", Pile("Pit", 3, Sand), Pile("Pit", 1, Stone)))
       loHost.Show(2)
       Dim loGrid As C1FlexGrid = loHost.Find(Of C1FlexGrid)("grdProportions")
       Assert.Equal(New String() {"tbpBinaryVoids", "tbpBinaryPacking", "tbpWorkability", "tbpPercentRetained", "tbpPowerChart"}, Tabs(loHost))
@@ -308,7 +308,7 @@ Public Class GradationTests
       ' Recommended proportions from the optimizer, summing to 100.
       Dim loRecommended = Proportions(loGrid, 1)
       Assert.InRange(loRecommended.Values.Sum(), 99.0, 101.0)
-      Assert.True(loRecommended("Sand (Fine)") > 0 AndAlso loRecommended("Stone (Coarse)") > 0)
+      Assert.True(loRecommended("Pit (Fine)") > 0 AndAlso loRecommended("Pit (Coarse)") > 0)
       Dim lfPacking As Double = Number(loHost.Find(Of TextBox)("txtBinaryPacking").Text)
       Dim lfVoids As Double = Number(loHost.Find(Of TextBox)("txtBinaryVoids").Text)
       Assert.InRange(lfPacking, 0.5, 0.95)
@@ -321,21 +321,23 @@ Public Class GradationTests
       System.Windows.Forms.Application.DoEvents()
       Assert.NotEqual(lfPacking, Number(loHost.Find(Of TextBox)("txtBinaryPacking").Text))
 
-      ' Custom proportions typed in the grid: 60 % stone, 40 % sand.
+      ' Two piles of one name: the grid lists them by name and type, the analysis by name only.
+      ' Custom proportions typed in the grid: 60 % coarse (stone), 40 % fine (sand).
       loHost.Find(Of CheckBox)("chkUserDefined").Checked = True
-      EditCell(loGrid, RowOf(loGrid, "Stone"), 2, "60")
-      EditCell(loGrid, RowOf(loGrid, "Sand"), 2, "40")
+      EditCell(loGrid, RowOf(loGrid, "Pit (Coarse)"), 2, "60")
+      EditCell(loGrid, RowOf(loGrid, "Pit (Fine)"), 2, "40")
       ' Blend retained on 9.5 mm and up: 0.6 x 75 = 45; on 2.36 mm and up: 0.6 x 98 + 0.4 x 15 = 64.8.
       Assert.Equal(100 * 45 / 64.8, Number(loHost.Find(Of TextBox)("txtCoarseness").Text), 1)
       Assert.Equal(35.2, Number(loHost.Find(Of TextBox)("txtWorkability").Text), 1)
-      ' The marker on the packing chart sits at the share of the finer pile (sand), 40 %.
+      ' The marker on the packing chart sits at the share of the finer pile (sand, the first pile), 40 %.
       Dim loMarker = loHost.Find(Of C1.Win.C1Chart.C1Chart)("chartBinaryPacking").ChartGroups.Group0.ChartData.SeriesList(1)
       Assert.Equal(40.0, CDbl(loMarker.X(0)), 3)
 
-      ' The gauge moved by the user to 30 % for the second aggregate (Stone).
+      ' The gauge moved by the user to 30 % for the second aggregate (the coarse one).
       Raise(loHost.Find(Of Control)("gcBinary"), "OnValueChanged", New Dundas.Gauges.WinControl.ValueChangedEventArgs(30))
-      Assert.Equal(30.0, Proportions(loGrid, 2)("Stone (Coarse)"))
-      Assert.Equal(70.0, Proportions(loGrid, 2)("Sand (Fine)"))
+      Assert.Equal(30.0, Proportions(loGrid, 2)("Pit (Coarse)"))
+      Assert.Equal(70.0, Proportions(loGrid, 2)("Pit (Fine)"))
+      loMarker = loHost.Find(Of C1.Win.C1Chart.C1Chart)("chartBinaryPacking").ChartGroups.Group0.ChartData.SeriesList(1)
       Assert.Equal(70.0, CDbl(loMarker.X(0)), 3)
 
       ' Results: percent retained and 0.45 power charts and tables.
@@ -477,35 +479,31 @@ Public Class GradationTests
 
   <Fact>
   Public Sub Print_ReportWithProjectAggregatesAnalysisAndTernaryCharts()
-    ' The report is opened with the desktop's viewer (xdg-open); here a stand-in viewer keeps a copy.
-    Dim lsBin As String = Path.Combine(Path.GetTempPath(), "GradationTests_" & Guid.NewGuid.ToString("N"))
-    Directory.CreateDirectory(lsBin)
-    Dim lsCopy As String = Path.Combine(lsBin, "report.pdf")
-    File.WriteAllText(Path.Combine(lsBin, "xdg-open"), "#!/bin/sh" & vbLf & "cp ""$1"" """ & lsCopy & """" & vbLf)
-    Process.Start("chmod", "+x " & Path.Combine(lsBin, "xdg-open")).WaitForExit()
-    Dim lsPath As String = Environment.GetEnvironmentVariable("PATH")
-    Environment.SetEnvironmentVariable("PATH", lsBin & ":" & lsPath)
-    Try
-      Using loHost As New Host(True, MakeProject("3", Pile("Stone", 1, Stone), Pile("Pea Gravel", 2, PeaGravel), Pile("Sand", 3, Sand)))
-        loHost.Find(Of TextBox)("txtProjectName").Text = "Printed"
-        loHost.Show(2)
+    Dim lsReport As String = Nothing
+    Using loHost As New Host(True, MakeProject("3", Pile("Stone", 1, Stone), Pile("Pea Gravel", 2, PeaGravel), Pile("Sand", 3, Sand)))
+      loHost.Find(Of TextBox)("txtProjectName").Text = "Printed"
+      loHost.Show(2)
+      Dim ldStart As Date = Date.Now.AddSeconds(-1)
+      ' The report is saved to a temporary PDF and handed to the shell to open. Mono's shell
+      ' execute only runs executable files, so there the last step throws "Access denied".
+      Try
         Assert.True(loHost.App.Print())
-        Dim ldWait As Date = Date.Now.AddSeconds(20)
-        While Not File.Exists(lsCopy) AndAlso Date.Now < ldWait
-          Threading.Thread.Sleep(100)
-        End While
-        Assert.Empty(loHost.Errors())
-      End Using
-    Finally
-      Environment.SetEnvironmentVariable("PATH", lsPath)
-    End Try
-    Threading.Thread.Sleep(500)
-    Dim loText As Process = Process.Start(New ProcessStartInfo("pdftotext", """" & lsCopy & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+      Catch ex As System.ComponentModel.Win32Exception
+      End Try
+      lsReport = Directory.GetFiles(Path.GetTempPath(), "Gradation??.pdf").Where(Function(f) File.GetLastWriteTime(f) >= ldStart).Single()
+      Assert.Empty(loHost.Errors())
+    End Using
+    Dim loText As Process = Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & lsReport & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
     Dim lsText As String = loText.StandardOutput.ReadToEnd()
     loText.WaitForExit()
     For Each lsExpected As String In {"COMPASS Gradation Report", "Printed", "Stone (Coarse)", "Pea Gravel (Intermediate)", "Sand (Fine)", "Compacted Unit Weight", "Proportions as Percentage of Mass", "Packing", "Voids Ratio", "Coarseness Factor Chart"}
       Assert.Contains(lsExpected, lsText)
     Next
+    ' One page per aggregate, the analysis pages and the two ternary charts as images.
+    Dim loImages As Process = Process.Start(New ProcessStartInfo("pdfimages", "-list """ & lsReport & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+    Dim lsImages As String = loImages.StandardOutput.ReadToEnd()
+    loImages.WaitForExit()
+    Assert.True(lsImages.Split(ChrW(10)).Count(Function(l) l.Contains(" image ")) >= 2, lsImages)
   End Sub
 
   ' =============================================================================================
@@ -601,7 +599,7 @@ Public Class GradationTests
       loHost.Show(2)
       Assert.Equal(3, loHost.Find(Of C1FlexGrid)("grdProportions").Rows.Count)
       Assert.Equal("", loHost.Find(Of TextBox)("txtCoarseness").Text)
-      Assert.Equal("", loHost.Find(Of TextBox)("txtBinaryPacking").Text)
+      Assert.Equal(New String() {"tbpWorkability", "tbpPercentRetained", "tbpPowerChart"}, Tabs(loHost))
       Assert.Empty(loHost.Errors())
     End Using
   End Sub

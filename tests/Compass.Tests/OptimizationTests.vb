@@ -2,6 +2,7 @@
 ' way frmMain drives it (EventLog, ContentPanel, InitTreeView, Open, NodeClick, Save, Print,
 ' SetUnitSystem, DigitGrouping), with a person's edits made on the pages' own controls. The
 ' native libraries are the stand-ins stubs/native/BRAVAREN_PCCMixOpt.c and TGF_PCCMixopt.c.
+Imports System.Diagnostics
 Imports System.Drawing
 Imports System.Linq
 Imports System.Reflection
@@ -130,67 +131,606 @@ Public Class OptimizationTests
     System.Windows.Forms.Application.DoEvents()
   End Sub
 
-  Private Class Progress
-    Public Sub AppendLine(ByVal s As String)
-      File.AppendAllText("/tmp/optgen/explore.txt", s & vbLf)
-    End Sub
-  End Class
+  ''' <summary>Types into a cell of the batching grid, as its editor stores the text.</summary>
+  Private Shared Sub EditCell(ByVal aoGrid As C1FlexGrid, ByVal aiRow As Integer, ByVal aiCol As Integer, ByVal asValue As String)
+    aoGrid.Row = aiRow
+    aoGrid.Col = aiCol
+    aoGrid.Item(aiRow, aiCol) = asValue
+    System.Windows.Forms.Application.DoEvents()
+  End Sub
+
+  ''' <summary>Calls a control's protected On... method: the event a person's action raises.</summary>
+  Private Shared Sub Raise(ByVal aoControl As Control, ByVal asMethod As String, ByVal aoArgs As Object)
+    Dim loMethod As MethodInfo = Nothing
+    Dim loType As Type = aoControl.GetType()
+    While loMethod Is Nothing AndAlso loType IsNot Nothing
+      loMethod = loType.GetMethod(asMethod, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.DeclaredOnly)
+      loType = loType.BaseType
+    End While
+    loMethod.Invoke(aoControl, New Object() {aoArgs})
+    System.Windows.Forms.Application.DoEvents()
+  End Sub
+
+  ''' <summary>Types a value into a cell through the grid's own editor and presses Enter (AfterEdit).</summary>
+  Private Shared Sub TypeInCell(ByVal aoGrid As C1FlexGrid, ByVal aiRow As Integer, ByVal aiCol As Integer, ByVal asValue As String)
+    aoGrid.Row = aiRow
+    aoGrid.Col = aiCol
+    Raise(aoGrid, "OnKeyPress", New KeyPressEventArgs(asValue(0)))
+    Dim loEditor As TextBox = aoGrid.Controls.OfType(Of TextBox)().First()
+    loEditor.Text = asValue
+    Raise(loEditor, "OnKeyDown", New KeyEventArgs(Keys.Enter))
+  End Sub
+
+  Private Shared Function Column(ByVal aoGrid As C1FlexGrid, ByVal asCaptionStart As String) As Integer
+    Return Array.FindIndex(Captions(aoGrid), Function(c) c IsNot Nothing AndAlso c.StartsWith(asCaptionStart))
+  End Function
+
+  Private Shared Function Values(ByVal aoGrid As C1FlexGrid, ByVal aiCol As Integer) As Double()
+    Return Enumerable.Range(1, aoGrid.Rows.Count - 1).Select(Function(r) Number(Cell(aoGrid, r, aiCol))).ToArray()
+  End Function
+
+  ''' <summary>Adds criteria with the new-criterion dialog: pairs of (radio button, name or Nothing).</summary>
+  Private Shared Sub AddCriteria(ByVal aoHost As Host, ByVal ParamArray asChoices() As String)
+    aoHost.Show(Criteria)
+    For i As Integer = 0 To asChoices.Length - 1 Step 2
+      AnswerNewDialog(asChoices(i), asChoices(i + 1))
+      Click(aoHost.Find(Of Button)("btnNew"))
+    Next
+  End Sub
+
+  ''' <summary>Creates the trial batches and runs the virtual batching of the project's criteria.</summary>
+  Private Shared Sub RunBatches(ByVal aoHost As Host)
+    aoHost.Show(TrialBatches)
+    Click(aoHost.Find(Of Button)("btnRun"))
+    aoHost.Show(Batching)
+    Click(aoHost.Find(Of Button)("btnRun"))
+  End Sub
+
+  ''' <summary>Strength, cost and slump criteria, batched and optimized.</summary>
+  Private Shared Sub Optimize(ByVal aoHost As Host)
+    AddCriteria(aoHost, "rbStrength", Nothing, "rbCost", "Cost", "rbSlump", Nothing)
+    RunBatches(aoHost)
+    aoHost.Show(Analysis)
+    Click(aoHost.Find(Of Button)("btnAnalyze"))
+  End Sub
+
+
+  ' =============================================================================================
+  ' Job 1: a new project and its general page.
+  ' =============================================================================================
 
   <Fact>
-  Public Sub Explore()
-    File.WriteAllText("/tmp/optgen/explore.txt", "")
-    Dim lsOut As New Progress()
+  Public Sub NewProject_TreeFoldersAndGeneralPage()
     Using loHost As New Host(False)
-      lsOut.AppendLine(String.Join("|", loHost.Tree.Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text)))
-      lsOut.AppendLine("opened")
+      Assert.Equal(New String() {"General Information", "Trial Batches", "Mix Optimization"}, loHost.Tree.Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text).ToArray())
+      Assert.Equal(New String() {"Materials", "Analysis"}, loHost.Tree.Nodes(1).Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text).ToArray())
+      Assert.Equal(New String() {"Mix Design Criteria", "Batching", "Desirability", "Analysis"}, loHost.Tree.Nodes(2).Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text).ToArray())
+      Assert.Equal("", loHost.App.Title)
+      Assert.Equal("Proportioning Optimization Project (*.cmpopt)|*.cmpopt", loHost.App.FileFilter)
+      Assert.False(loHost.App.Changed)
+
+      Assert.Equal("ucGeneral", loHost.Panel.Controls(0).Name)
+      Assert.Equal("Tester", loHost.Find(Of TextBox)("txtUserName").Text)
+      loHost.Find(Of TextBox)("txtProjectName").Text = "Runway 9"
+      loHost.Find(Of TextBox)("txtProjectID").Text = "R9-2"
+      loHost.Find(Of TextBox)("txtComments").Text = "Paving mix"
+      Assert.True(loHost.App.Changed)
+      Assert.True(loHost.StatusChanges > 0)
+
+      ' The folder pages' links ask the host for another section.
+      Dim liAsked As Integer
+      AddHandler loHost.App.SectionChange, Sub(s) liAsked = s
+      loHost.Show(2)
+      Raise(loHost.Find(Of LinkLabel)("lnkMaterials"), "OnLinkClicked", New LinkLabelLinkClickedEventArgs(Nothing))
+      Assert.Equal(Materials, liAsked)
+      loHost.Show(5)
+      Raise(loHost.Find(Of LinkLabel)("lnkBatching"), "OnLinkClicked", New LinkLabelLinkClickedEventArgs(Nothing))
+      Assert.Equal(Batching, liAsked)
+
+      loHost.Show(General)
+      Assert.Equal("Runway 9", loHost.Find(Of TextBox)("txtProjectName").Text)
+      Assert.Equal("R9-2", loHost.Find(Of TextBox)("txtProjectID").Text)
+      Assert.Equal("Paving mix", loHost.Find(Of TextBox)("txtComments").Text)
+      Assert.Empty(loHost.Errors())
+    End Using
+  End Sub
+
+  ' =============================================================================================
+  ' Job 2: materials (input factors).
+  ' =============================================================================================
+
+  <Fact>
+  Public Sub Materials_AddEditAndRemoveFactors()
+    Using loHost As New Host(False)
       loHost.Show(Materials)
-      lsOut.AppendLine(String.Join("|", Texts(loHost.Find(Of ListView)("lvFactors"))))
-      For Each it As ListViewItem In loHost.Find(Of ListView)("lvFactors").Items
-        lsOut.AppendLine(it.SubItems(1).Text & " / " & it.SubItems(2).Text)
-      Next
-      lsOut.AppendLine("min " & loHost.Find(Of TextBox)("txtMin").Text)
-      lsOut.AppendLine("to criteria")
+      Dim loList As ListView = loHost.Find(Of ListView)("lvFactors")
+      Assert.Equal(New String() {"Water-Cement Ratio", "Coarse Aggregate", "Fine Aggregate", "Air Content"}, Texts(loList))
+      ' The first factor is shown in the editor.
+      Assert.True(loList.Items(0).Selected)
+      Assert.Equal("0.40", loHost.Find(Of TextBox)("txtMin").Text)
+      Assert.Equal("0.50", loHost.Find(Of TextBox)("txtMax").Text)
+      Assert.Equal("Cement Type", loHost.Find(Of Label)("lblSubType").Text)
+      Assert.Equal("Type I", loHost.Find(Of ComboBox)("cboSubType").Text)
+      Assert.False(loHost.Find(Of TextBox)("txtMessage").Visible)
+
+      ' A new admixture from the dialog, its range in fl oz/cwt.
+      AnswerNewDialog("rbAdmixture", "Water Reducer")
+      Click(loHost.Find(Of Button)("btnNew"))
+      Assert.Equal(5, loList.Items.Count)
+      Dim loItem As ListViewItem = loList.Items(4)
+      Assert.Equal("Water Reducer", loItem.Text)
+      Assert.Equal("Admixture", loItem.SubItems(1).Text)
+      loHost.Find(Of TextBox)("txtMin").Text = "3"
+      loHost.Find(Of TextBox)("txtMax").Text = "5"
+      Assert.Equal("3.00 to 5.00 fl oz/cwt", loItem.SubItems(2).Text)
+      loHost.Find(Of TextBox)("txtSG").Text = "1.1"
+      loHost.Find(Of TextBox)("txtCost").Text = "12"
+
+      ' Another range unit converts the limits: 3 fl oz/cwt = 3 x 29.57 mL / 45.36 kg = 195.6 mL/100 kg.
+      Dim loRangeUnit As ComboBox = loHost.Find(Of ComboBox)("cboRangeUnit")
+      loRangeUnit.SelectedIndex = loRangeUnit.Items.Cast(Of Object)().ToList().FindIndex(Function(u) u.ToString() = "mL/100 kg")
+      Assert.Equal(195.6, Number(loHost.Find(Of TextBox)("txtMin").Text), 0)
+      Assert.Equal(326.0, Number(loHost.Find(Of TextBox)("txtMax").Text), 0)
+      ' Another cost unit converts the cost: 12 $/gal = 3.17 $/L.
+      Dim loCostUnit As ComboBox = loHost.Find(Of ComboBox)("unitCost")
+      loCostUnit.SelectedIndex = loCostUnit.Items.Cast(Of Object)().ToList().FindIndex(Function(u) u.ToString() = "$/L")
+      Assert.Equal(3.17, Number(loHost.Find(Of TextBox)("txtCost").Text), 2)
+
+      ' Fixed: one value instead of the range.
+      loHost.Find(Of CheckBox)("chkFixed").Checked = True
+      Assert.True(loHost.Find(Of TextBox)("txtFixedValue").Enabled)
+      Assert.False(loHost.Find(Of TextBox)("txtMin").Enabled)
+      loHost.Find(Of TextBox)("txtFixedValue").Text = "250"
+      Assert.Equal("250.00 mL/100 kg", loItem.SubItems(2).Text)
+
+      ' An aggregate's type and the unit shared by aggregates.
+      SelectItem(loList, "Fine Aggregate")
+      Assert.Equal("Fine", loHost.Find(Of ComboBox)("cboSubType").Text)
+      Assert.Equal("24.00 to 30.00 % by volume", loList.Items(2).SubItems(2).Text)
+
+      ' Removing the admixture after confirming.
+      SelectItem(loList, "Water Reducer")
+      AnswerNextMessageBox(DialogResult.Yes)
+      Click(loHost.Find(Of Button)("btnRemove"))
+      Assert.Equal(New String() {"Water-Cement Ratio", "Coarse Aggregate", "Fine Aggregate", "Air Content"}, Texts(loList))
+      Assert.Empty(loHost.Errors())
+    End Using
+  End Sub
+
+  ' =============================================================================================
+  ' Job 3: mix design criteria and their desirability.
+  ' =============================================================================================
+
+  <Fact>
+  Public Sub Criteria_AddWithSourcesAndEditDesirability()
+    Using loHost As New Host(False)
+      AddCriteria(loHost, "rbStrength", Nothing, "rbSlump", Nothing, "rbShrinkage", Nothing, "rbCost", "Cost", "rbCustom", "Finishability")
+      Dim loList As ListView = loHost.Find(Of ListView)("lvCriteria")
+      Assert.Equal(New String() {"28-day Compressive Strength", "Cost", "Drying Shrinkage", "Finishability", "Slump"}, Texts(loList).OrderBy(Function(t) t).ToArray())
+      Assert.Equal("Lab Testing", loList.Items.Cast(Of ListViewItem)().First(Function(i) i.Text = "Finishability").SubItems(1).Text)
+      Assert.Equal("Virtual Batching", loList.Items.Cast(Of ListViewItem)().First(Function(i) i.Text = "Slump").SubItems(1).Text)
+
+      ' Strength: age and type; calibrating on a test batch needs the lab and virtual source.
+      SelectItem(loList, "28-day Compressive Strength")
+      Assert.True(loHost.Find(Of GroupBox)("grpStrength").Visible)
+      Assert.False(loHost.Find(Of ComboBox)("cboTestBatch").Enabled)
+      loHost.Find(Of TextBox)("txtStrengthAge").Text = "56"
+      Assert.Contains("56-day Compressive Strength", Texts(loList))
+      Dim loSource As ComboBox = loHost.Find(Of ComboBox)("cboSource")
+      loSource.SelectedIndex = loSource.Items.Cast(Of Object)().ToList().FindIndex(Function(i) i.ToString() = "Lab and Virtual")
+      Assert.True(loHost.Find(Of ComboBox)("cboTestBatch").Enabled)
+
+      ' Slump: the maximum aggregate size.
+      SelectItem(loList, "Slump")
+      Assert.False(loHost.Find(Of GroupBox)("grpStrength").Visible)
+      Assert.True(loHost.Find(Of ComboBox)("cboSlumpMaxAggSize").Enabled)
+      Assert.Equal("3/4 in (19 mm)", loHost.Find(Of ComboBox)("cboSlumpMaxAggSize").Text)
+
+      ' Desirability: one editor per criterion; the slump curve gets a fourth point and an importance.
+      loHost.Show(Desirability)
+      Dim loTabs As TabControl = loHost.Find(Of TabControl)("tabCriteria")
+      Assert.Equal(5, loTabs.TabPages.Count)
+      Dim loPage As TabPage = loTabs.TabPages.Cast(Of TabPage)().First(Function(p) p.Text = "Slump")
+      loTabs.SelectedTab = loPage
+      System.Windows.Forms.Application.DoEvents()
+      Dim loGrid As C1FlexGrid = CType(loPage.Controls.Find("grdDesirability", True)(0), C1FlexGrid)
+      Assert.Equal(New String() {"Value (in)", "Desirability"}, Captions(loGrid))
+      Assert.Equal(New Double() {1, 3, 6}, Values(loGrid, 0))
+      CType(loPage.Controls.Find("udNumPoints", True)(0), NumericUpDown).Value = 4
+      System.Windows.Forms.Application.DoEvents()
+      Assert.Equal(5, loGrid.Rows.Count)
+      TypeInCell(loGrid, 4, 0, "8")
+      TypeInCell(loGrid, 4, 1, "0")
+      TypeInCell(loGrid, 3, 1, "80")
+      Dim loChart As C1.Win.C1Chart.C1Chart = CType(loPage.Controls.Find("chartDesirability", True)(0), C1.Win.C1Chart.C1Chart)
+      Dim loCurve = loChart.ChartGroups.Group0.ChartData.SeriesList(0)
+      Assert.Equal(4, loCurve.PointData.Length)
+      Assert.Equal(8.0, CDbl(loCurve.X(3)))
+      Assert.Equal(80.0, CDbl(loCurve.Y(2)))
+      CType(loPage.Controls.Find("txtImportance", True)(0), TextBox).Text = "3"
+
+      ' The edits are kept: the page reloads them from the project.
       loHost.Show(Criteria)
-      AnswerNewDialog("rbStrength")
-      Click(loHost.Find(Of Button)("btnNew"))
-      AnswerNewDialog("rbSlump")
-      Click(loHost.Find(Of Button)("btnNew"))
-      AnswerNewDialog("rbShrinkage")
-      Click(loHost.Find(Of Button)("btnNew"))
-      AnswerNewDialog("rbCost", "Cost")
-      Click(loHost.Find(Of Button)("btnNew"))
-      lsOut.AppendLine(String.Join("|", Texts(loHost.Find(Of ListView)("lvCriteria"))))
+      loHost.Show(Desirability)
+      loPage = loHost.Find(Of TabControl)("tabCriteria").TabPages.Cast(Of TabPage)().First(Function(p) p.Text = "Slump")
+      loGrid = CType(loPage.Controls.Find("grdDesirability", True)(0), C1FlexGrid)
+      Assert.Equal(New Double() {1, 3, 6, 8}, Values(loGrid, 0))
+      Assert.Equal(New Double() {0, 100, 80, 0}, Values(loGrid, 1))
+      Assert.Equal("3.0", CType(loPage.Controls.Find("txtImportance", True)(0), TextBox).Text)
+      Assert.Empty(loHost.Errors())
+    End Using
+  End Sub
+
+  ' =============================================================================================
+  ' Job 4: trial batches and the batching results.
+  ' =============================================================================================
+
+  <Fact>
+  Public Sub TrialBatches_GravimetricVolumetric_ThenVirtualAndLabResults()
+    Using loHost As New Host(False)
       loHost.Show(TrialBatches)
-      lsOut.AppendLine("tb page; msg " & loHost.Find(Of TextBox)("txtMessage").Text)
-      AnswerNextMessageBox(DialogResult.OK)
       Click(loHost.Find(Of Button)("btnRun"))
-      lsOut.AppendLine("Errors: " & String.Join(" // ", loHost.Errors()))
-      Dim g = loHost.Find(Of C1FlexGrid)("grdResults")
-      lsOut.AppendLine("rows " & g.Rows.Count & " " & String.Join("|", Captions(g)))
-      For r = 1 To Math.Min(20, g.Rows.Count - 1)
-        lsOut.AppendLine(String.Join("|", Enumerable.Range(0, g.Cols.Count).Select(Function(c) Cell(g, r, c))))
-      Next
+      Dim loGrid As C1FlexGrid = loHost.Find(Of C1FlexGrid)("grdResults")
+      ' Three free factors: a face-centred design of 8 + 6 + 3 runs.
+      Assert.Equal(18, loGrid.Rows.Count)
+      Assert.Equal(New String() {"Batch ID", "Water (lb/yd³)", "Cement (lb/yd³)", "Coarse Aggregate (lb/yd³)", "Fine Aggregate (lb/yd³)", "Total (lb/yd³)", "Total Cost "}, Captions(loGrid))
+      Dim laWater As Double() = Values(loGrid, 1), laCement As Double() = Values(loGrid, 2)
+      Assert.All(Enumerable.Range(0, 17), Sub(i) Assert.InRange(laWater(i) / laCement(i), 0.395, 0.505))
+      ' The factors of the current batch and its pie chart.
+      Dim loFactors As C1FlexGrid = loHost.Find(Of C1FlexGrid)("grdFactors")
+      Assert.Equal("Coarse Aggregate", Cell(loFactors, 2, 0))
+      Assert.Equal("% by volume", Cell(loFactors, 2, 2))
+      Assert.Equal("Air Content", loHost.Find(Of C1.Win.C1Chart.C1Chart)("chartBatch").ChartGroups.Group0.ChartData.SeriesList(4).Label)
+
+      ' The volumetric view: the components' volumes, air included, make up the cubic metre.
+      Dim loView As ComboBox = loHost.Find(Of ComboBox)("cboView")
+      loView.SelectedIndex = 1
+      System.Windows.Forms.Application.DoEvents()
+      Assert.Equal(New String() {"Batch ID", "Water (%)", "Cement (%)", "Coarse Aggregate (%)", "Fine Aggregate (%)", "Air Content (%)"}, Captions(loGrid))
+      Assert.Equal(100.0, Enumerable.Range(1, 5).Sum(Function(c) Number(Cell(loGrid, 1, c))), 0)
+
+      ' Batching: virtual strength, shrinkage and slump; a lab criterion typed in.
+      AddCriteria(loHost, "rbStrength", Nothing, "rbShrinkage", Nothing, "rbSlump", Nothing, "rbCustom", "Finishability")
       loHost.Show(Batching)
       Click(loHost.Find(Of Button)("btnRun"))
-      g = loHost.Find(Of C1FlexGrid)("grdResults")
-      lsOut.AppendLine("rows " & g.Rows.Count & " " & String.Join("|", Captions(g)))
-      For r = 1 To Math.Min(20, g.Rows.Count - 1)
-        lsOut.AppendLine(String.Join("|", Enumerable.Range(0, g.Cols.Count).Select(Function(c) Cell(g, r, c))))
+      loGrid = loHost.Find(Of C1FlexGrid)("grdResults")
+      Assert.Equal(18, loGrid.Rows.Count)
+      Dim laStrength As Double() = Values(loGrid, Column(loGrid, "28-day"))
+      Dim laSlump As Double() = Values(loGrid, Column(loGrid, "Slump (in)"))
+      Assert.All(laStrength, Sub(v) Assert.InRange(v, 2500, 8000))
+      Assert.All(Values(loGrid, Column(loGrid, "Drying Shrinkage")), Sub(v) Assert.InRange(v, 200, 1000))
+      Assert.All(laSlump, Sub(v) Assert.InRange(v, 0.05, 12))
+      ' More water, more slump; a higher water-cement ratio, less strength.
+      Dim liWet As Integer = Array.IndexOf(laWater, laWater.Max()), liDry As Integer = Array.IndexOf(laWater, laWater.Min())
+      Assert.True(laSlump(liWet) > laSlump(liDry))
+      Dim laRatio As Double() = Enumerable.Range(0, 17).Select(Function(i) laWater(i) / laCement(i)).ToArray()
+      Assert.True(laStrength(Array.IndexOf(laRatio, laRatio.Max())) < laStrength(Array.IndexOf(laRatio, laRatio.Min())))
+      Dim liFinish As Integer = Column(loGrid, "Finishability")
+      Assert.All(Values(loGrid, liFinish), Sub(v) Assert.Equal(0.0, v))
+      EditCell(loGrid, 1, liFinish, "7")
+      Dim loBars = loHost.Find(Of C1.Win.C1Chart.C1Chart)("chartResults").ChartGroups.Group0.ChartData.SeriesList(0)
+      Assert.Equal(17, loBars.PointData.Length)
+      Assert.Equal(7.0, CDbl(loBars.Y(0)))
+
+      loHost.Show(Criteria)
+      loHost.Show(Batching)
+      loGrid = loHost.Find(Of C1FlexGrid)("grdResults")
+      Assert.Equal(7.0, Number(Cell(loGrid, 1, Column(loGrid, "Finishability"))))
+      Assert.Equal(laStrength, Values(loGrid, Column(loGrid, "28-day")))
+      Assert.Empty(loHost.Errors())
+    End Using
+  End Sub
+
+  <Fact>
+  Public Sub Batching_PasteOverTwoColumns_EachColumnKeepsItsValues()
+    Using loHost As New Host(False)
+      AddCriteria(loHost, "rbCustom", "Bleeding", "rbCustom", "Finishability")
+      RunBatches(loHost)
+      Dim loGrid As C1FlexGrid = loHost.Find(Of C1FlexGrid)("grdResults")
+      Dim liLeft As Integer = 1
+      Dim lsLeft As String = Cell(loGrid, 0, 1), lsRight As String = Cell(loGrid, 0, 2)
+      ' Two rows by two columns copied from a spreadsheet, pasted with Ctrl+V over a selection.
+      Clipboard.SetText("1.5" & vbTab & "2.5" & vbCrLf & "3.5" & vbTab & "4.5")
+      loGrid.Row = 1
+      loGrid.Col = liLeft
+      Raise(loGrid, "OnKeyDown", New KeyEventArgs(Keys.Shift Or Keys.Down))
+      Raise(loGrid, "OnKeyDown", New KeyEventArgs(Keys.Shift Or Keys.Right))
+      Raise(loGrid, "OnKeyDown", New KeyEventArgs(Keys.Control Or Keys.V))
+
+      ' Reloaded from the project: each criterion holds its own column.
+      loHost.Show(Criteria)
+      loHost.Show(Batching)
+      loGrid = loHost.Find(Of C1FlexGrid)("grdResults")
+      Assert.Equal(New Double() {1.5, 3.5, 0}, Values(loGrid, Column(loGrid, lsLeft)).Take(3).ToArray())
+      Assert.Equal(New Double() {2.5, 4.5, 0}, Values(loGrid, Column(loGrid, lsRight)).Take(3).ToArray())
+      Assert.Empty(loHost.Errors())
+    End Using
+  End Sub
+
+  ' =============================================================================================
+  ' Job 5: optimize.
+  ' =============================================================================================
+
+  <Fact>
+  Public Sub Optimize_ModelFitsAndOptimizedMixes()
+    Using loHost As New Host(False)
+      ' Factors W/C, coarse and fine aggregate: air is left out.
+      loHost.Show(Materials)
+      loHost.Find(Of ListView)("lvFactors").Items(3).Checked = False
+      System.Windows.Forms.Application.DoEvents()
+      Optimize(loHost)
+      Assert.True(loHost.Find(Of TabControl)("tabAnalysis").Enabled)
+      Assert.False(loHost.Find(Of TextBox)("txtMessage").Visible)
+
+      ' The optimized mixes with their proportions, desirability and cost.
+      Dim loGrid As C1FlexGrid = loHost.Find(Of C1FlexGrid)("grdGravimetric")
+      Assert.Equal(New String() {"Mix ID", "Desirability", "Water (lb/yd³)", "Cement (lb/yd³)", "Coarse Aggregate (lb/yd³)", "Fine Aggregate (lb/yd³)", "Total (lb/yd³)", "Total Cost "}, Captions(loGrid))
+      Assert.InRange(loGrid.Rows.Count, 2, 11)
+      For liRow As Integer = 1 To loGrid.Rows.Count - 1
+        Assert.InRange(Number(Cell(loGrid, liRow, 1)), 1, 100)
+        ' Cost: cement 0.06 $/lb, aggregates 0.006 $/lb; water costs nothing.
+        Dim lfCost As Double = 0.06 * Number(Cell(loGrid, liRow, 3)) + 0.006 * (Number(Cell(loGrid, liRow, 4)) + Number(Cell(loGrid, liRow, 5)))
+        Assert.Equal(lfCost, Number(Cell(loGrid, liRow, 7)), 0)
       Next
-      loHost.Show(Desirability)
+      Dim loResponses As C1FlexGrid = loHost.Find(Of C1FlexGrid)("grdResponses")
+      Assert.Equal(loGrid.Rows.Count, loResponses.Rows.Count)
+      Dim loFactors As C1FlexGrid = loHost.Find(Of C1FlexGrid)("grdFactors")
+      Assert.Equal("Water-Cement Ratio", Cell(loFactors, 0, 2))
+      Assert.InRange(Number(Cell(loFactors, 1, 2)), 0.4, 0.5)
+
+      ' Model fits: R2, standard error, actual against predicted for each trial batch.
+      Dim loCriterion As ComboBox = loHost.Find(Of ComboBox)("cboCriterion")
+      Assert.Equal(3, loCriterion.Items.Count)
+      Dim loFit As C1FlexGrid = loHost.Find(Of C1FlexGrid)("grdModelFit")
+      Assert.Equal(18, loFit.Rows.Count)
+      For Each liIndex As Integer In {0, 1, 2}
+        loCriterion.SelectedIndex = liIndex
+        System.Windows.Forms.Application.DoEvents()
+        ' R2 = 1 - SSE / SST over the actual and predicted values shown.
+        Dim laActual As Double() = Values(loFit, 1), laPredicted As Double() = Values(loFit, 2)
+        Dim lfMean As Double = laActual.Average()
+        Dim lfR2 As Double = 1 - Enumerable.Range(0, 17).Sum(Function(i) (laActual(i) - laPredicted(i)) ^ 2) / laActual.Sum(Function(a) (a - lfMean) ^ 2)
+        Assert.InRange(Number(loHost.Find(Of TextBox)("txtR2").Text), 0.5, 1)
+        Assert.Equal(lfR2, Number(loHost.Find(Of TextBox)("txtR2").Text), 1)
+      Next
+      ' The criterion chosen for the model fit stays chosen when optimizing again.
+      loCriterion.SelectedIndex = 1
+      System.Windows.Forms.Application.DoEvents()
+      Dim lsChosen As String = loCriterion.Text
+      Click(loHost.Find(Of Button)("btnAnalyze"))
+      Assert.Equal(lsChosen, loHost.Find(Of ComboBox)("cboCriterion").Text)
+      Assert.Empty(loHost.Errors())
+    End Using
+  End Sub
+
+  ' =============================================================================================
+  ' Job 6: Save As and open again; an older file through the import.
+  ' =============================================================================================
+
+  <Fact>
+  Public Sub SaveAs_ThenOpen_GivesTheSameProject()
+    Dim lsFile As String = Path.Combine(Path.GetTempPath(), "OptimizationTests_" & Guid.NewGuid.ToString("N") & ".cmpopt")
+    Dim lsMixes As String, lsBatches As String
+    Using loHost As New Host(False)
+      loHost.Find(Of TextBox)("txtProjectName").Text = "Saved"
+      Optimize(loHost)
+      lsMixes = String.Join(";", Values(loHost.Find(Of C1FlexGrid)("grdGravimetric"), 7))
+      loHost.Show(Batching)
+      lsBatches = String.Join(";", Values(loHost.Find(Of C1FlexGrid)("grdResults"), 1))
+      Assert.True(loHost.App.Save(lsFile))
+      Assert.False(loHost.App.Changed)
+      Assert.Equal(Path.GetFileNameWithoutExtension(lsFile), loHost.App.Title)
+    End Using
+    Assert.True(C1.C1Zip.C1ZipFile.IsZipFile(lsFile))
+
+    Using loHost As New Host(False, lsFile)
+      Assert.Equal("Saved", loHost.Find(Of TextBox)("txtProjectName").Text)
+      Assert.False(loHost.App.Changed)
+      loHost.Show(Materials)
+      Assert.Equal(4, loHost.Find(Of ListView)("lvFactors").Items.Count)
+      loHost.Show(TrialBatches)
+      Assert.Equal(18, loHost.Find(Of C1FlexGrid)("grdResults").Rows.Count)
+      loHost.Show(Batching)
+      Assert.Equal(lsBatches, String.Join(";", Values(loHost.Find(Of C1FlexGrid)("grdResults"), 1)))
+      loHost.Show(Analysis)
+      Assert.Equal(lsMixes, String.Join(";", Values(loHost.Find(Of C1FlexGrid)("grdGravimetric"), 7)))
+      Assert.Empty(loHost.Errors())
+    End Using
+  End Sub
+
+  <Fact>
+  Public Sub Open_OlderPlainXmlFile_IsImported()
+    ' A version 1 project (plain XML) whose cost units list only $/lb and $/kg.
+    Dim loDoc As New XmlDocument()
+    Using loStream As Stream = GetType(Compass.Optimization.Application).Assembly.GetManifestResourceStream("Compass.Optimization.Project.xml")
+      loDoc.Load(loStream)
+    End Using
+    loDoc.DocumentElement.SetAttribute("Version", "1")
+    For Each loUnits As XmlElement In loDoc.SelectNodes("Project/InputFactors/InputFactor/Property[@ID=10]/Units")
+      loUnits.SetAttribute("List", "168,189")
+      loUnits.SetAttribute("Default", "168")
+    Next
+    loDoc.SelectSingleNode("Project/InputFactors/InputFactor[@Key='FACTOR1']/Property[@ID=6]/Value").InnerText = "Old w/c"
+    Dim lsOld As String = Path.Combine(Path.GetTempPath(), "OptimizationTests_" & Guid.NewGuid.ToString("N") & ".xml")
+    loDoc.Save(lsOld)
+
+    Using loHost As New Host(False, lsOld)
+      loHost.Show(Materials)
+      Assert.Equal("Old w/c", loHost.Find(Of ListView)("lvFactors").Items(0).Text)
+      ' Version 2 adds $/ton to the cost units.
+      Assert.Equal(New String() {"$/lb", "$/kg", "$/ton"}, loHost.Find(Of ComboBox)("unitCost").Items.Cast(Of Object)().Select(Function(u) u.ToString()).ToArray())
+      Assert.Empty(loHost.Errors())
+    End Using
+  End Sub
+
+  ' =============================================================================================
+  ' Job 7: the printed report.
+  ' =============================================================================================
+
+  <Fact>
+  Public Sub Print_ReportWithMaterialsCriteriaBatchesAndOptimization()
+    ' The report is opened with the desktop's viewer (xdg-open); here a stand-in viewer keeps a copy.
+    Dim lsBin As String = Path.Combine(Path.GetTempPath(), "OptimizationTests_" & Guid.NewGuid.ToString("N"))
+    Directory.CreateDirectory(lsBin)
+    Dim lsCopy As String = Path.Combine(lsBin, "report.pdf")
+    File.WriteAllText(Path.Combine(lsBin, "xdg-open"), "#!/bin/sh" & vbLf & "cp ""$1"" """ & lsCopy & """" & vbLf)
+    Process.Start("chmod", "+x " & Path.Combine(lsBin, "xdg-open")).WaitForExit()
+    Dim lsPath As String = Environment.GetEnvironmentVariable("PATH")
+    Environment.SetEnvironmentVariable("PATH", lsBin & ":" & lsPath)
+    Try
+      Using loHost As New Host(False)
+        loHost.Find(Of TextBox)("txtProjectName").Text = "Printed"
+        Optimize(loHost)
+        Try
+          Assert.True(loHost.App.Print())
+          Dim ldWait As Date = Date.Now.AddSeconds(20)
+          While Not File.Exists(lsCopy) AndAlso Date.Now < ldWait
+            Threading.Thread.Sleep(100)
+          End While
+        Catch ex As System.ComponentModel.Win32Exception
+          ' Mono here hands no file to a viewer ("Access denied"); the report is written before.
+          lsCopy = Directory.GetFiles(Path.GetTempPath(), "Optimization??.pdf").OrderBy(Function(f) File.GetLastWriteTime(f)).Last()
+        End Try
+        Assert.Empty(loHost.Errors())
+      End Using
+    Finally
+      Environment.SetEnvironmentVariable("PATH", lsPath)
+    End Try
+    Threading.Thread.Sleep(500)
+    Dim loText As Process = Process.Start(New ProcessStartInfo("pdftotext", """" & lsCopy & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+    Dim lsText As String = loText.StandardOutput.ReadToEnd()
+    loText.WaitForExit()
+    For Each lsExpected As String In {"COMPASS Optimization Report", "Printed", "Trial Batches - Materials", "Coarse Aggregate", "Trial Batches - Analysis",
+                                      "Mix Optimization - Mix Design Criteria", "Compressive Strength", "Mix Optimization - Batching", "Mix Optimization - Analysis",
+                                      "Gravimetric", "Volumetric", "Factors", "Responses", "Model Fit"}
+      Assert.Contains(lsExpected, lsText)
+    Next
+  End Sub
+
+  ' =============================================================================================
+  ' Job 8: units and digit grouping.
+  ' =============================================================================================
+
+  <Fact>
+  Public Sub Units_SwitchBetweenUSAndMetric_AndDigitGrouping()
+    Using loHost As New Host(True)
+      loHost.Show(Materials)
+      Assert.Equal("$/kg", loHost.Find(Of ComboBox)("unitCost").Text)
+      Assert.Equal(0.132, Number(loHost.Find(Of TextBox)("txtCost").Text), 3)
+      loHost.Show(TrialBatches)
+      Click(loHost.Find(Of Button)("btnRun"))
+      Dim loGrid As C1FlexGrid = loHost.Find(Of C1FlexGrid)("grdResults")
+      Assert.Equal("Cement (kg/m³)", Cell(loGrid, 0, 2))
+      Dim lfCement As Double = Number(Cell(loGrid, 1, 2))
+      Dim lsTotal As String = Cell(loGrid, 1, 5)
+      Assert.Contains(",", lsTotal)
+
+      loHost.App.SetUnitSystem(False)
+      loHost.App.ReloadSelection()
+      loGrid = loHost.Find(Of C1FlexGrid)("grdResults")
+      Assert.Equal("Cement (lb/yd³)", Cell(loGrid, 0, 2))
+      Assert.Equal(lfCement / 0.5933, Number(Cell(loGrid, 1, 2)), 0)
+      loHost.Show(Materials)
+      Assert.Equal("$/lb", loHost.Find(Of ComboBox)("unitCost").Text)
+      Assert.Equal(0.06, Number(loHost.Find(Of TextBox)("txtCost").Text), 3)
+
+      loHost.App.SetUnitSystem(True)
+      loHost.App.DigitGrouping = False
+      loHost.Show(TrialBatches)
+      loGrid = loHost.Find(Of C1FlexGrid)("grdResults")
+      Assert.Equal(lsTotal.Replace(",", ""), Cell(loGrid, 1, 5))
+      loHost.App.DigitGrouping = True
+      Assert.Empty(loHost.Errors())
+    End Using
+  End Sub
+
+  ' =============================================================================================
+  ' The rules the jobs rest on.
+  ' =============================================================================================
+
+  <Fact>
+  Public Sub Factor_MinimumAboveMaximum_TheDesignSpansTheRangeBetweenThem()
+    Using loHost As New Host(False)
+      loHost.Show(Materials)
+      loHost.Find(Of TextBox)("txtMin").Text = "0.55"
+      loHost.Find(Of TextBox)("txtMax").Text = "0.35"
+      Assert.Equal("0.55 to 0.35", loHost.Find(Of ListView)("lvFactors").Items(0).SubItems(2).Text)
+      loHost.Show(TrialBatches)
+      Click(loHost.Find(Of Button)("btnRun"))
+      Dim loGrid As C1FlexGrid = loHost.Find(Of C1FlexGrid)("grdResults")
+      Dim laRatio As Double() = Enumerable.Range(1, loGrid.Rows.Count - 1).Select(Function(r) Number(Cell(loGrid, r, 1)) / Number(Cell(loGrid, r, 2))).ToArray()
+      Assert.Equal(0.35, laRatio.Min(), 2)
+      Assert.Equal(0.55, laRatio.Max(), 2)
+      Assert.Empty(loHost.Errors())
+    End Using
+  End Sub
+
+  <Fact>
+  Public Sub Optimization_RefusedWithoutResultsOrWithTooFewTrialBatches()
+    Dim lsFile As String = Path.Combine(Path.GetTempPath(), "OptimizationTests_" & Guid.NewGuid.ToString("N") & ".cmpopt")
+    Using loHost As New Host(False)
+      AddCriteria(loHost, "rbStrength", Nothing)
+      ' No trial batches: nothing to batch, nothing to analyze.
+      loHost.Show(Batching)
+      Assert.False(loHost.Find(Of Button)("btnRun").Enabled)
+      loHost.Show(Analysis)
+      Assert.False(loHost.Find(Of Button)("btnAnalyze").Enabled)
+      ' Trial batches without their results: still nothing to analyze.
+      loHost.Show(TrialBatches)
+      Click(loHost.Find(Of Button)("btnRun"))
+      loHost.Show(Analysis)
+      Assert.False(loHost.Find(Of Button)("btnAnalyze").Enabled)
+      loHost.Show(Batching)
+      Click(loHost.Find(Of Button)("btnRun"))
+      Assert.True(loHost.App.Save(lsFile))
+    End Using
+
+    ' The saved project cut down to 3 of its 17 trial batches, too few for three free factors.
+    Dim loZip As New C1.C1Zip.C1ZipFile()
+    loZip.Open(lsFile)
+    Dim loDoc As New XmlDocument()
+    Using loStream As Stream = loZip.Entries("Project.xml").OpenReader()
+      loDoc.Load(loStream)
+    End Using
+    loZip.Close()
+    Dim loBatches As XmlNodeList = loDoc.SelectNodes("Project/Mixes/Batch")
+    For i As Integer = 3 To loBatches.Count - 1
+      loBatches(i).ParentNode.RemoveChild(loBatches(i))
+    Next
+    For Each loArray As XmlNode In loDoc.SelectNodes("Project/Optimization/Criteria/Criterion/Property[@ID=9 or @ID=10]/Array")
+      While loArray.ChildNodes.Count > 3
+        loArray.RemoveChild(loArray.LastChild)
+      End While
+    Next
+    Dim lsFew As String = Path.Combine(Path.GetTempPath(), "OptimizationTests_" & Guid.NewGuid.ToString("N") & ".xml")
+    loDoc.Save(lsFew)
+
+    Using loHost As New Host(False, lsFew)
+      loHost.Show(Analysis)
+      AnswerNextMessageBox(DialogResult.OK)
+      Click(loHost.Find(Of Button)("btnAnalyze"))
+      Assert.False(loHost.Find(Of TabControl)("tabAnalysis").Enabled)
+      Assert.Contains(loHost.Errors(), Function(e) e.Contains("3 trial batches are too few for 3 free factors"))
+    End Using
+  End Sub
+
+  <Fact>
+  Public Sub Desirability_OfAnOptimizedMix_IsReadFromTheCriterionCurve()
+    Using loHost As New Host(False)
+      ' One criterion, cost, with the curve 50 -> 100, 100 -> 50, 150 -> 0.
+      AddCriteria(loHost, "rbCost", "Cost")
+      RunBatches(loHost)
       loHost.Show(Analysis)
       Click(loHost.Find(Of Button)("btnAnalyze"))
-      g = loHost.Find(Of C1FlexGrid)("grdGravimetric")
-      lsOut.AppendLine("opt rows " & g.Rows.Count & " " & String.Join("|", Captions(g)))
-      For r = 1 To Math.Min(20, g.Rows.Count - 1)
-        lsOut.AppendLine(String.Join("|", Enumerable.Range(0, g.Cols.Count).Select(Function(c) Cell(g, r, c))))
+      Dim loMixes As C1FlexGrid = loHost.Find(Of C1FlexGrid)("grdGravimetric")
+      Dim loResponses As C1FlexGrid = loHost.Find(Of C1FlexGrid)("grdResponses")
+      Assert.True(loMixes.Rows.Count > 1)
+      For liRow As Integer = 1 To loMixes.Rows.Count - 1
+        Dim lfCost As Double = Number(Cell(loResponses, liRow, 2))
+        Dim lfExpected As Double = Math.Max(0, Math.Min(100, 100 - (lfCost - 50)))
+        Assert.Equal(lfExpected, Number(Cell(loMixes, liRow, 1)), 0)
       Next
-      g = loHost.Find(Of C1FlexGrid)("grdResponses")
-      For r = 0 To Math.Min(3, g.Rows.Count - 1)
-        lsOut.AppendLine(String.Join("|", Enumerable.Range(0, g.Cols.Count).Select(Function(c) Cell(g, r, c))))
-      Next
-      lsOut.AppendLine("R2 " & loHost.Find(Of TextBox)("txtR2").Text)
-      lsOut.AppendLine("Errors: " & String.Join(" // ", loHost.Errors()))
+      Assert.Empty(loHost.Errors())
     End Using
   End Sub
 

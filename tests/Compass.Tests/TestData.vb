@@ -1,4 +1,3 @@
-Imports System.Diagnostics
 Imports System.Windows.Forms
 
 ' The program finds its Data folder beside its executable (Application.ExecutablePath). Under the
