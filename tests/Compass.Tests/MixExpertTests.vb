@@ -354,8 +354,25 @@ Public Class MixExpertTests
 
       ' Dragged: the third day's low pointer.
       loGauge = CType(laDays(2).Controls.Find("gcTemperatures", True)(0), Dundas.Gauges.WinControl.GaugeContainer)
-      Raise(loGauge, "OnPointerPositionChange", New Dundas.Gauges.WinControl.PointerPositionChangeArg("ptrLow", 48))
-      Assert.Equal(48.0F, loHost.VirtualStation.DailyLowTemperature.GetValue(187))
+      Dim loLow = loGauge.LinearGauges(0).Pointers("ptrLow")
+      Dim ldBefore As Double = loLow.Value
+      ' The pointer is where the gauge is painted in the designer's DodgerBlue.
+      Dim loSpots As New List(Of Point)
+      Using loBitmap As New Bitmap(loGauge.Width, loGauge.Height)
+        loGauge.DrawToBitmap(loBitmap, New Rectangle(Point.Empty, loGauge.Size))
+        For x As Integer = 0 To loBitmap.Width - 1
+          For y As Integer = 0 To loBitmap.Height - 1
+            If loBitmap.GetPixel(x, y).ToArgb() = Color.DodgerBlue.ToArgb() Then loSpots.Add(New Point(x, y))
+          Next
+        Next
+      End Using
+      Assert.NotEmpty(loSpots)
+      Dim loAt As New Point(CInt(loSpots.Average(Function(p) p.X)), CInt(loSpots.Average(Function(p) p.Y)))
+      Raise(loGauge, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, loAt.X, loAt.Y, 0))
+      Raise(loGauge, "OnMouseMove", New MouseEventArgs(MouseButtons.Left, 0, loAt.X - 40, loAt.Y, 0))
+      Raise(loGauge, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, loAt.X - 40, loAt.Y, 0))
+      Assert.True(loLow.Value < ldBefore)
+      Assert.Equal(CSng(loLow.Value), loHost.VirtualStation.DailyLowTemperature.GetValue(187))
       Assert.Equal(loHost.VirtualStation.DailyLowTemperature.ToString(187), laDays(2).Controls.Find("txtLowTemp", True)(0).Text)
       Assert.Empty(loHost.Errors())
     End Using
