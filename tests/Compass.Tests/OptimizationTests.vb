@@ -169,6 +169,11 @@ Public Class OptimizationTests
     Return Enumerable.Range(1, aoGrid.Rows.Count - 1).Select(Function(r) Number(Cell(aoGrid, r, aiCol))).ToArray()
   End Function
 
+  ' The criteria are held in a dictionary, so their columns may come back in another order.
+  Private Shared Function CriterionColumns(ByVal aoGrid As C1FlexGrid) As String
+    Return String.Join("|", Enumerable.Range(1, aoGrid.Cols.Count - 1).Select(Function(c) Cell(aoGrid, 0, c) & "=" & String.Join(";", Enumerable.Range(1, aoGrid.Rows.Count - 1).Select(Function(r) Cell(aoGrid, r, c)))).OrderBy(Function(t) t))
+  End Function
+
   ''' <summary>Adds criteria with the new-criterion dialog: pairs of (radio button, name or Nothing).</summary>
   Private Shared Sub AddCriteria(ByVal aoHost As Host, ByVal ParamArray asChoices() As String)
     aoHost.Show(Criteria)
@@ -516,7 +521,7 @@ Public Class OptimizationTests
       Optimize(loHost)
       lsMixes = String.Join(";", Values(loHost.Find(Of C1FlexGrid)("grdGravimetric"), 7))
       loHost.Show(Batching)
-      lsBatches = String.Join(";", Values(loHost.Find(Of C1FlexGrid)("grdResults"), 1))
+      lsBatches = CriterionColumns(loHost.Find(Of C1FlexGrid)("grdResults"))
       Assert.True(loHost.App.Save(lsFile))
       Assert.False(loHost.App.Changed)
       Assert.Equal(Path.GetFileNameWithoutExtension(lsFile), loHost.App.Title)
@@ -531,7 +536,7 @@ Public Class OptimizationTests
       loHost.Show(TrialBatches)
       Assert.Equal(18, loHost.Find(Of C1FlexGrid)("grdResults").Rows.Count)
       loHost.Show(Batching)
-      Assert.Equal(lsBatches, String.Join(";", Values(loHost.Find(Of C1FlexGrid)("grdResults"), 1)))
+      Assert.Equal(lsBatches, CriterionColumns(loHost.Find(Of C1FlexGrid)("grdResults")))
       loHost.Show(Analysis)
       Assert.Equal(lsMixes, String.Join(";", Values(loHost.Find(Of C1FlexGrid)("grdGravimetric"), 7)))
       Assert.Empty(loHost.Errors())
