@@ -480,7 +480,7 @@ Public NotInheritable Class KBEntries
   End Property
 
   ''' <summary>
-  ''' Returns Nothing, not an empty array, when no entry matches the application.
+  ''' Returns an empty array when no entry matches the application.
   ''' </summary>
   Public ReadOnly Property Items(ByVal aiApplication As eKBApplication) As KBEntry()
     Get
