@@ -68,55 +68,6 @@ Public Class GradationTests
   ' Helpers: the clicks and keystrokes of a person, and a project file made from the template.
   ' ---------------------------------------------------------------------------------------------
 
-  ''' <summary>Answers the next message box the program shows with the given button.</summary>
-  Private Shared Sub AnswerNextMessageBox(ByVal aeResult As DialogResult)
-    Dim loTimer As New Timer With {.Interval = 100}
-    AddHandler loTimer.Tick, Sub()
-                               For Each loForm As Form In System.Windows.Forms.Application.OpenForms
-                                 If loForm.Modal Then
-                                   loTimer.Stop()
-                                   loForm.DialogResult = aeResult
-                                   Return
-                                 End If
-                               Next
-                             End Sub
-    loTimer.Start()
-  End Sub
-
-  Private Shared Sub Click(ByVal aoButton As Button)
-    Assert.True(aoButton.Enabled, aoButton.Name & " is disabled")
-    aoButton.PerformClick()
-    System.Windows.Forms.Application.DoEvents()
-  End Sub
-
-  ''' <summary>Types a value into a grid cell, as the grid's editor does when the edit ends.</summary>
-  Private Shared Sub EditCell(ByVal aoGrid As C1FlexGrid, ByVal aiRow As Integer, ByVal aiCol As Integer, ByVal asValue As String)
-    aoGrid.Row = aiRow
-    aoGrid.Col = aiCol
-    aoGrid.Item(aiRow, aiCol) = asValue
-    System.Windows.Forms.Application.DoEvents()
-  End Sub
-
-  Private Shared Function Cell(ByVal aoGrid As C1FlexGrid, ByVal aiRow As Integer, ByVal aiCol As Integer) As String
-    Return CStr(aoGrid.Item(aiRow, aiCol))
-  End Function
-
-  Private Shared Function Number(ByVal asText As String) As Double
-    Return Double.Parse(asText, Globalization.NumberStyles.Any, Globalization.CultureInfo.CurrentCulture)
-  End Function
-
-  ''' <summary>Calls a control's protected On... method: the event a person's action raises.</summary>
-  Private Shared Sub Raise(ByVal aoControl As Control, ByVal asMethod As String, ByVal aoArgs As Object)
-    Dim loMethod As MethodInfo = Nothing
-    Dim loType As Type = aoControl.GetType()
-    While loMethod Is Nothing AndAlso loType IsNot Nothing
-      loMethod = loType.GetMethod(asMethod, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.DeclaredOnly)
-      loType = loType.BaseType
-    End While
-    loMethod.Invoke(aoControl, New Object() {aoArgs})
-    System.Windows.Forms.Application.DoEvents()
-  End Sub
-
   ' Gradations (percent passing on 37.5, 25, 19, 12.5, 9.5, 4.75, 2.36, 1.18, 0.6, 0.3, 0.15,
   ' 0.075 mm) of the piles the analysis tests blend.
   Private Shared ReadOnly Stone As Single() = {100, 97, 80, 45, 25, 6, 2, 1, 0, 0, 0, 0}
@@ -493,9 +444,7 @@ Public Class GradationTests
       lsReport = Directory.GetFiles(Path.GetTempPath(), "Gradation??.pdf").Where(Function(f) File.GetLastWriteTime(f) >= ldStart).Single()
       Assert.Empty(loHost.Errors())
     End Using
-    Dim loText As Process = Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & lsReport & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-    Dim lsText As String = loText.StandardOutput.ReadToEnd()
-    loText.WaitForExit()
+    Dim lsText As String = PdfToText(lsReport, "-layout ")
     For Each lsExpected As String In {"COMPASS Gradation Report", "Printed", "Stone (Coarse)", "Pea Gravel (Intermediate)", "Sand (Fine)", "Compacted Unit Weight", "Proportions as Percentage of Mass", "Packing", "Voids Ratio", "Coarseness Factor Chart"}
       Assert.Contains(lsExpected, lsText)
     Next

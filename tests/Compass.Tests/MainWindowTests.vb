@@ -22,7 +22,7 @@ Public Class MainWindowTests
     Public ReadOnly Form As Compass.frmMain
 
     Public Sub New(Optional ByVal asFolder As String = Nothing, Optional ByVal asCommandLineFile As String = Nothing)
-      Folder = If(asFolder, NewFolder())
+      Folder = If(asFolder, NewFolder("MainWindowTests_"))
       Compass.modMain.gsPathAppData = Folder & Path.DirectorySeparatorChar
       Compass.modMain.goEventLog = New LORDATIX.EventLog(Compass.modMain.gsPathAppData & "EventLog.xml")
       Compass.Options.LoadOptions()
@@ -67,12 +67,6 @@ Public Class MainWindowTests
     End Sub
   End Class
 
-  Private Shared Function NewFolder() As String
-    Dim lsFolder As String = Path.Combine(Path.GetTempPath(), "MainWindowTests_" & Guid.NewGuid.ToString("N"))
-    Directory.CreateDirectory(lsFolder)
-    Return lsFolder
-  End Function
-
   ''' <summary>
   ''' Runs aoAction and answers, in order, the modal windows the program opens on this thread
   ''' meanwhile (one with no answer left gets No). Returns what each said: a message box's text,
@@ -87,8 +81,7 @@ Public Class MainWindowTests
       Sub()
         For Each loForm As Form In Application.OpenForms.Cast(Of Form)().ToList()
           If loForm.Modal AndAlso Not loForm.InvokeRequired AndAlso loDone.Add(loForm) Then
-            Dim loText As FieldInfo = loForm.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
-            loSeen.Add(If(loText Is Nothing, loForm.Text, CStr(loText.GetValue(loForm))))
+            loSeen.Add(DialogText(loForm))
             If loAnswers.Count > 0 Then loAnswers.Dequeue()(loForm) Else loForm.DialogResult = DialogResult.No
             Exit For
           End If
@@ -129,23 +122,12 @@ Public Class MainWindowTests
 
   ''' <summary>A new project of the bar's kind, saved through File > Save As and closed.</summary>
   Private Shared Function SavedProject(ByVal aoWindow As MainWindow, ByVal aiBar As Integer, ByVal asExtension As String) As String
-    Dim lsFile As String = Path.Combine(NewFolder(), "Mix" & aiBar & asExtension)
+    Dim lsFile As String = Path.Combine(NewFolder("MainWindowTests_"), "Mix" & aiBar & asExtension)
     aoWindow.ClickLink(aiBar, 0)
     Answering(Sub() aoWindow.Form.mnuFileSaveAs.PerformClick(), ChooseFile(lsFile))
     Assert.True(File.Exists(lsFile), lsFile)
     Answering(Sub() aoWindow.Form.mnuFileClose.PerformClick())
     Return lsFile
-  End Function
-
-  Private Shared Function SavedXml(ByVal asFile As String) As XmlDocument
-    Dim loDoc As New XmlDocument()
-    Dim loZip As New C1.C1Zip.C1ZipFile()
-    loZip.Open(asFile)
-    Using loStream As Stream = loZip.Entries("Project.xml").OpenReader()
-      loDoc.Load(loStream)
-    End Using
-    loZip.Close()
-    Return loDoc
   End Function
 
   ' =============================================================================================
@@ -154,7 +136,7 @@ Public Class MainWindowTests
 
   <Fact>
   Public Sub Start_FourBarsWithNewProjectAndRecentFilesAndATipOfTheDay()
-    Dim lsFolder As String = NewFolder()
+    Dim lsFolder As String = NewFolder("MainWindowTests_")
     Dim loOptions As New Compass.Options With {.MRUFiles = {"/data/Deck.cmppfc", "/data/Sand.cmpgrd", "/data/Slab.cmppro", "/data/Trial.cmpopt"}}
     Using loWriter As New StreamWriter(Path.Combine(lsFolder, "Options.xml"))
       Dim loSerializer As New Serialization.XmlSerializer(GetType(Compass.Options))
@@ -255,7 +237,7 @@ Public Class MainWindowTests
 
   <Fact>
   Public Sub Open_UnknownExtensionAndMissingFileGiveTheirMessageAndTheProgramGoesOn()
-    Dim lsUnknown As String = Path.Combine(NewFolder(), "Mix.cmpxyz")
+    Dim lsUnknown As String = Path.Combine(NewFolder("MainWindowTests_"), "Mix.cmpxyz")
     File.WriteAllText(lsUnknown, "<Project/>")
     Dim loWindow As MainWindow = Nothing
     Dim loSeen As List(Of String) = Answering(Sub() loWindow = New MainWindow(asCommandLineFile:=lsUnknown), Answer(DialogResult.OK))
@@ -334,7 +316,7 @@ Public Class MainWindowTests
       Assert.Equal({"Save Project"}, loSeen.ToArray())
       Assert.Equal("Untitled * - COMPASS", loWindow.Form.Text)
 
-      Dim lsFile As String = Path.Combine(NewFolder(), "Bridge.cmpgrd")
+      Dim lsFile As String = Path.Combine(NewFolder("MainWindowTests_"), "Bridge.cmpgrd")
       Answering(Sub() loWindow.Form.mnuFileSave.PerformClick(), ChooseFile(lsFile))
       Assert.Equal("Bridge - COMPASS", loWindow.Form.Text)
       Assert.Equal("Bridge", SavedXml(lsFile).SelectSingleNode("Project/Properties/Property[@ID=1]/Value").InnerText)
@@ -343,7 +325,7 @@ Public Class MainWindowTests
 
   <Fact>
   Public Sub Exit_StoresWindowRecentFilesAndTreeWidthInOptions()
-    Dim lsFolder As String = NewFolder()
+    Dim lsFolder As String = NewFolder("MainWindowTests_")
     Dim lsFile As String
     Dim loBounds As New Drawing.Rectangle(40, 30, 820, 610)
     Dim liWidth As Integer
@@ -394,7 +376,7 @@ Public Class MainWindowTests
   <Fact>
   Public Sub Options_SavedToOptionsXmlAndAppliedToTheOpenProject()
     Using loWindow As New MainWindow()
-      Dim lsData As String = NewFolder()
+      Dim lsData As String = NewFolder("MainWindowTests_")
       loWindow.ClickLink(1, 0)
       Answering(Sub() loWindow.Form.mnuFileOptions.PerformClick(),
         Sub(f)
@@ -496,7 +478,7 @@ Public Class MainWindowTests
   <Fact>
   Public Sub Help_UpdateKnowledgeBaseFetchesTheZipFromTheSourceSetInOptionsAndReloads()
     Dim lsZip As String = Path.Combine(Path.GetDirectoryName(Application.ExecutablePath), "Data", "KnowledgeBase.zip")
-    Dim lsSource As String = Path.Combine(NewFolder(), "KnowledgeBase.zip")
+    Dim lsSource As String = Path.Combine(NewFolder("MainWindowTests_"), "KnowledgeBase.zip")
     File.Copy(lsZip, lsSource)
     Using loWindow As New MainWindow()
       Dim loSeen As List(Of String) = Answering(Sub() loWindow.Form.mnuHelpUpdateKB.PerformClick(), Answer(DialogResult.OK))
@@ -511,7 +493,7 @@ Public Class MainWindowTests
       Assert.NotSame(loBefore, Compass.Common.KnowledgeBase.Entries)
       Assert.Equal(loBefore.Count, Compass.Common.KnowledgeBase.Entries.Count)
 
-      Compass.modMain.goOptions.KnowledgeBaseSource = New Uri(Path.Combine(NewFolder(), "None.zip")).AbsoluteUri
+      Compass.modMain.goOptions.KnowledgeBaseSource = New Uri(Path.Combine(NewFolder("MainWindowTests_"), "None.zip")).AbsoluteUri
       loSeen = Answering(Sub() loWindow.Form.mnuHelpUpdateKB.PerformClick(), Answer(DialogResult.OK))
       Assert.Equal({"Could not update the Knowledge Base. Please view the Event Log."}, loSeen.ToArray())
       Assert.True(File.Exists(lsZip))

@@ -46,8 +46,7 @@ Public Class MixExpertTests
     Private Sub AnswerMessageBoxes(ByVal sender As Object, ByVal e As EventArgs)
       For Each loForm As Form In System.Windows.Forms.Application.OpenForms
         If loForm.Modal Then
-          Dim loText As FieldInfo = loForm.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
-          Messages.Add(If(loText Is Nothing, loForm.Text, CStr(loText.GetValue(loForm))))
+          Messages.Add(DialogText(loForm))
           loForm.DialogResult = DialogResult.OK
         End If
       Next
@@ -126,28 +125,10 @@ Public Class MixExpertTests
   ' Helpers: the clicks and choices of a person, and a look into the module's own objects.
   ' ---------------------------------------------------------------------------------------------
 
-  Private Shared Sub Click(ByVal aoButton As Button)
-    Assert.True(aoButton.Enabled, aoButton.Name & " is disabled")
-    aoButton.PerformClick()
-    System.Windows.Forms.Application.DoEvents()
-  End Sub
-
   ''' <summary>Chooses the drop-down item with this text.</summary>
   Private Shared Sub Choose(ByVal aoCombo As ComboBox, ByVal asText As String)
     Dim loItem As Object = aoCombo.Items.Cast(Of Object)().First(Function(i) i.ToString() = asText)
     aoCombo.SelectedItem = loItem
-    System.Windows.Forms.Application.DoEvents()
-  End Sub
-
-  ''' <summary>Calls a control's protected On... method: the event a person's action raises.</summary>
-  Private Shared Sub Raise(ByVal aoControl As Object, ByVal asMethod As String, ByVal aoArgs As Object)
-    Dim loMethod As MethodInfo = Nothing
-    Dim loType As Type = aoControl.GetType()
-    While loMethod Is Nothing AndAlso loType IsNot Nothing
-      loMethod = loType.GetMethod(asMethod, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.DeclaredOnly)
-      loType = loType.BaseType
-    End While
-    loMethod.Invoke(aoControl, New Object() {aoArgs})
     System.Windows.Forms.Application.DoEvents()
   End Sub
 
@@ -193,25 +174,8 @@ Public Class MixExpertTests
     Raise(loBar, "OnButtonClick", New ToolBarButtonClickEventArgs(loButton))
   End Sub
 
-  Private Shared Function Number(ByVal asText As String) As Double
-    Return Double.Parse(asText, Globalization.NumberStyles.Any, Globalization.CultureInfo.CurrentCulture)
-  End Function
-
-  ''' <summary>The Project.xml inside a saved .cmppfc.</summary>
-  Private Shared Function SavedProject(ByVal asFile As String) As XmlDocument
-    Dim loZip As New C1.C1Zip.C1ZipFile()
-    loZip.Open(asFile)
-    Dim loDoc As New XmlDocument()
-    Using loStream As Stream = loZip.Entries("Project.xml").OpenReader()
-      loDoc.Load(loStream)
-    End Using
-    Return loDoc
-  End Function
-
   Private Shared Function NewFile(ByVal asName As String) As String
-    Dim lsDir As String = Path.Combine(Path.GetTempPath(), "MixExpertTests_" & Guid.NewGuid.ToString("N"))
-    Directory.CreateDirectory(lsDir)
-    Return Path.Combine(lsDir, asName)
+    Return Path.Combine(NewFolder("MixExpertTests_"), asName)
   End Function
 
   ' =============================================================================================
@@ -270,7 +234,7 @@ Public Class MixExpertTests
       Assert.Empty(loHost.Errors())
     End Using
 
-    Dim loDoc As XmlDocument = SavedProject(lsFile)
+    Dim loDoc As XmlDocument = SavedXml(lsFile)
     Dim lsValue = Function(aiID As Integer) loDoc.SelectSingleNode("Project/Properties/Property[@ID=" & aiID & "]/Value").InnerText
     Assert.Equal("True", lsValue(8))      ' overlay
     Assert.Equal("False", lsValue(40))    ' new construction
@@ -537,9 +501,7 @@ Public Class MixExpertTests
       lsCopy = Directory.GetFiles(Path.GetTempPath(), "Performance Criteria??.pdf").Where(Function(f) File.GetLastWriteTime(f) >= ldStart).Single()
       Assert.Empty(loHost.Errors())
     End Using
-    Dim loText As Process = Process.Start(New ProcessStartInfo("pdftotext", """" & lsCopy & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-    Dim lsText As String = loText.StandardOutput.ReadToEnd()
-    loText.WaitForExit()
+    Dim lsText As String = PdfToText(lsCopy)
     For Each lsExpected As String In {"COMPASS Performance Criteria Report", "Project Properties", "Printed Pavement", "Tester", "Pavement Design", "Slab Thickness", "Construction", "Transportation Duration", "Environment", "Exposure Conditions", "Location", "Elevation", "Selected Stations", "Denver, CO"}
       Assert.Contains(lsExpected, lsText)
     Next

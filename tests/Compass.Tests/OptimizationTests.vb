@@ -76,25 +76,6 @@ Public Class OptimizationTests
   ' Helpers: the clicks and keystrokes of a person.
   ' ---------------------------------------------------------------------------------------------
 
-  ''' <summary>Runs aoAnswer on the next modal window the program shows (a dialog or a message box).</summary>
-  Private Shared Sub AnswerNextDialog(ByVal aoAnswer As Action(Of Form))
-    Dim loTimer As New Timer With {.Interval = 100}
-    AddHandler loTimer.Tick, Sub()
-                               For Each loForm As Form In System.Windows.Forms.Application.OpenForms
-                                 If loForm.Modal Then
-                                   loTimer.Stop()
-                                   aoAnswer(loForm)
-                                   Return
-                                 End If
-                               Next
-                             End Sub
-    loTimer.Start()
-  End Sub
-
-  Private Shared Sub AnswerNextMessageBox(ByVal aeResult As DialogResult)
-    AnswerNextDialog(Sub(f) f.DialogResult = aeResult)
-  End Sub
-
   ''' <summary>Picks a choice in the new-factor or new-criterion dialog, types the name and clicks OK.</summary>
   Private Shared Sub AnswerNewDialog(ByVal asChoice As String, Optional ByVal asName As String = Nothing)
     AnswerNextDialog(Sub(f)
@@ -103,20 +84,6 @@ Public Class OptimizationTests
                        CType(f.Controls.Find("btnOK", True)(0), Button).PerformClick()
                      End Sub)
   End Sub
-
-  Private Shared Sub Click(ByVal aoButton As Button)
-    Assert.True(aoButton.Enabled, aoButton.Name & " is disabled")
-    aoButton.PerformClick()
-    System.Windows.Forms.Application.DoEvents()
-  End Sub
-
-  Private Shared Function Cell(ByVal aoGrid As C1FlexGrid, ByVal aiRow As Integer, ByVal aiCol As Integer) As String
-    Return CStr(aoGrid.Item(aiRow, aiCol))
-  End Function
-
-  Private Shared Function Number(ByVal asText As String) As Double
-    Return Double.Parse(asText, Globalization.NumberStyles.Any, Globalization.CultureInfo.CurrentCulture)
-  End Function
 
   Private Shared Function Texts(ByVal aoList As ListView) As String()
     Return aoList.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text).ToArray()
@@ -128,26 +95,6 @@ Public Class OptimizationTests
 
   Private Shared Sub SelectItem(ByVal aoList As ListView, ByVal asText As String)
     aoList.Items.Cast(Of ListViewItem)().First(Function(i) i.Text = asText).Selected = True
-    System.Windows.Forms.Application.DoEvents()
-  End Sub
-
-  ''' <summary>Types into a cell of the batching grid, as its editor stores the text.</summary>
-  Private Shared Sub EditCell(ByVal aoGrid As C1FlexGrid, ByVal aiRow As Integer, ByVal aiCol As Integer, ByVal asValue As String)
-    aoGrid.Row = aiRow
-    aoGrid.Col = aiCol
-    aoGrid.Item(aiRow, aiCol) = asValue
-    System.Windows.Forms.Application.DoEvents()
-  End Sub
-
-  ''' <summary>Calls a control's protected On... method: the event a person's action raises.</summary>
-  Private Shared Sub Raise(ByVal aoControl As Control, ByVal asMethod As String, ByVal aoArgs As Object)
-    Dim loMethod As MethodInfo = Nothing
-    Dim loType As Type = aoControl.GetType()
-    While loMethod Is Nothing AndAlso loType IsNot Nothing
-      loMethod = loType.GetMethod(asMethod, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.DeclaredOnly)
-      loType = loType.BaseType
-    End While
-    loMethod.Invoke(aoControl, New Object() {aoArgs})
     System.Windows.Forms.Application.DoEvents()
   End Sub
 
@@ -575,8 +522,7 @@ Public Class OptimizationTests
   <Fact>
   Public Sub Print_ReportWithMaterialsCriteriaBatchesAndOptimization()
     ' The report is opened with the desktop's viewer (xdg-open); here a stand-in viewer keeps a copy.
-    Dim lsBin As String = Path.Combine(Path.GetTempPath(), "OptimizationTests_" & Guid.NewGuid.ToString("N"))
-    Directory.CreateDirectory(lsBin)
+    Dim lsBin As String = NewFolder("OptimizationTests_")
     Dim lsCopy As String = Path.Combine(lsBin, "report.pdf")
     File.WriteAllText(Path.Combine(lsBin, "xdg-open"), "#!/bin/sh" & vbLf & "cp ""$1"" """ & lsCopy & """" & vbLf)
     Process.Start("chmod", "+x " & Path.Combine(lsBin, "xdg-open")).WaitForExit()
@@ -602,9 +548,7 @@ Public Class OptimizationTests
       Environment.SetEnvironmentVariable("PATH", lsPath)
     End Try
     Threading.Thread.Sleep(500)
-    Dim loText As Process = Process.Start(New ProcessStartInfo("pdftotext", """" & lsCopy & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-    Dim lsText As String = loText.StandardOutput.ReadToEnd()
-    loText.WaitForExit()
+    Dim lsText As String = PdfToText(lsCopy)
     For Each lsExpected As String In {"COMPASS Optimization Report", "Printed", "Trial Batches - Materials", "Coarse Aggregate", "Trial Batches - Analysis",
                                       "Mix Optimization - Mix Design Criteria", "Compressive Strength", "Mix Optimization - Batching", "Mix Optimization - Analysis",
                                       "Gravimetric", "Volumetric", "Factors", "Responses", "Model Fit"}
