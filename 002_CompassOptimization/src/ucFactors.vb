@@ -81,6 +81,7 @@ Friend NotInheritable Class ucFactors : Inherits IContentControl
             If lvFactors.Items.Count = 0 Then btnRemove.Enabled = False
             ' Selects another row, if there is one, so the editor does not keep showing the
             ' removed factor.
+            moProject.CurrentFactor.SetValue("")
             LVSetSelectedItem()
             moProject.ClearBatches()
         End If
@@ -211,7 +212,6 @@ Friend NotInheritable Class ucFactors : Inherits IContentControl
             Globals.LogTrace(Me.Name, DirectCast(sender, Control).Name, lvFactors.SelectedItems(0).Tag.ToString)
 
             moFactor = moProject.InputFactors(lvFactors.SelectedItems(0).Tag.ToString)
-            moProject.CurrentFactor.SetValue(moFactor.Key)
 
             LoadSelectedFactor()
         End If
@@ -387,8 +387,6 @@ Friend NotInheritable Class ucFactors : Inherits IContentControl
             AddListItem(loFactor, False)
         Next
 
-        LVSetSelectedItem()
-
         ' When several aggregate or fiber factors exist, the last one's unit wins. They normally
         ' share one unit, because cboAggFiberUnit sets them all.
         For Each loFactor2 In moProject.InputFactors.Items
@@ -404,6 +402,7 @@ Friend NotInheritable Class ucFactors : Inherits IContentControl
         If liAggUnit = 0 Then liAggUnit = 1
 
         cboAggFiberUnit.SelectedItem = Definitions.Item(eDefinitions.AggregateUnits).GetItem(liAggUnit)
+        LVSetSelectedItem()
 
         CheckMessage()
         Ready = True

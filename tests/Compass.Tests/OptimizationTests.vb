@@ -193,6 +193,7 @@ Public Class OptimizationTests
 
   <Fact>
   Public Sub Materials_AddEditAndRemoveFactors()
+    Dim lsFile As String = Path.Combine(Path.GetTempPath(), "OptimizationTests_" & Guid.NewGuid.ToString("N") & ".cmpopt")
     Using loHost As New Host(False)
       loHost.Show(Materials)
       Dim loList As ListView = loHost.Find(Of ListView)("lvFactors")
@@ -245,6 +246,22 @@ Public Class OptimizationTests
       AnswerNextMessageBox(DialogResult.Yes)
       Click(loHost.Find(Of Button)("btnRemove"))
       Assert.Equal(New String() {"Water-Cement Ratio", "Coarse Aggregate", "Fine Aggregate", "Air Content"}, Texts(loList))
+
+      ' Removing the current factor selects another, which the editor then edits.
+      AnswerNextMessageBox(DialogResult.Yes)
+      Click(loHost.Find(Of Button)("btnRemove"))
+      Assert.True(loList.Items(0).Selected)
+      loHost.Find(Of TextBox)("txtMin").Text = "36"
+      Assert.Equal("36.00 to 44.00 % by volume", loList.Items(0).SubItems(2).Text)
+      Assert.True(loHost.App.Save(lsFile))
+      Assert.Empty(loHost.Errors())
+    End Using
+
+    ' Opened again, the page shows the saved current factor, an aggregate, with its unit.
+    Using loHost As New Host(False, lsFile)
+      loHost.Show(Materials)
+      Assert.True(loHost.Find(Of ListView)("lvFactors").Items(0).Selected)
+      Assert.Equal("% by volume", loHost.Find(Of ComboBox)("cboRangeUnit").Text)
       Assert.Empty(loHost.Errors())
     End Using
   End Sub
