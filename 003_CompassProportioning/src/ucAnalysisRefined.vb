@@ -276,6 +276,7 @@ Friend NotInheritable Class ucAnalysisRefined
     txtWCRatio.Text = moProject.RefinedAnalysis.Adjustment(ePropMixAdjustment.WaterCementitiousRatio).ToString()
     txtCement.Text = moProject.RefinedAnalysis.Adjustment(ePropMixAdjustment.Cement).ToString()
     txtBatchSize.Text = moProject.RefinedAnalysis.BatchSize.ToString()
+    chkMoisture.Checked = moProject.RefinedAnalysis.Moisture.GetValue
 
     'choose which adjustment values are editable
     EnableAdjustments()

@@ -187,7 +187,7 @@ Partial Friend Class frmMain
     End If
 
     'Set the width of the contents.
-    tvContents.Width = loOptions.ContentsWidth
+    pnlNavigation.Width = loOptions.ContentsWidth
 
     'Set location of form
     loBounds = loOptions.WindowBounds
@@ -343,6 +343,12 @@ Partial Friend Class frmMain
     End Select
 
   End Sub
+
+  Protected Overrides Function ProcessCmdKey(ByRef msg As System.Windows.Forms.Message, ByVal keyData As Keys) As Boolean
+    ' Mono raises no Popup of the Edit menu before its shortcut, so Copy Grid's grid is looked up here.
+    If keyData = CType(mnuEditCopyGrid.Shortcut, Keys) Then SetActiveControl()
+    Return MyBase.ProcessCmdKey(msg, keyData)
+  End Function
 
 #End Region
 
@@ -748,6 +754,7 @@ Partial Friend Class frmMain
     lbSuccess = moApplication.Open(goOptions.Metric, asFile, goOptions.UserName)
 
     If lbSuccess Then
+      moApplication.DigitGrouping = goOptions.DigitGrouping
       ' A new project has no file yet, so nothing is added to the recent lists.
       If asFile.Length > 0 Then
         ' The MRU list is written to the options at once, not only when the window closes.

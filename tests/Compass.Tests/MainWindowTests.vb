@@ -333,6 +333,8 @@ Public Class MainWindowTests
       lsFile = SavedProject(loWindow, 1, ".cmpgrd")
       loWindow.ClickLink(1, 1)
       loWindow.Form.DesktopBounds = loBounds
+      ' The splitter dragged 60 pixels to the right.
+      loWindow.Form.pnlNavigation.Width += 60
       Application.DoEvents()
       liWidth = loWindow.Form.tvContents.Width
       loBounds = loWindow.Form.DesktopBounds
@@ -349,6 +351,12 @@ Public Class MainWindowTests
     Assert.Equal(FormWindowState.Normal, loStored.WindowState)
     Assert.Equal(liWidth, loStored.ContentsWidth)
     Assert.Equal({lsFile}, loStored.MRUFiles)
+
+    ' The next start shows the tree as wide as it was left.
+    Using loWindow As New MainWindow(lsFolder)
+      loWindow.ClickLink(1, 1)
+      Assert.Equal(liWidth, loWindow.Form.tvContents.Width)
+    End Using
   End Sub
 
   ' =============================================================================================
@@ -410,6 +418,11 @@ Public Class MainWindowTests
       Answering(Sub() loWindow.Form.mnuFileClose.PerformClick())
       loWindow.ClickLink(1, 0)
       Assert.Equal("Tester", loWindow.Find(Of TextBox)("txtUserName").Text)
+      loWindow.Form.tvContents.SelectedNode = loWindow.Form.tvContents.Nodes(1)
+      Application.DoEvents()
+      Dim lsWeight As String = loWindow.Find(Of TextBox)("txtCompactedWeight").Text
+      Assert.True(Number(lsWeight) >= 1000, lsWeight)
+      Assert.DoesNotContain(Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberGroupSeparator, lsWeight)
     End Using
   End Sub
 
@@ -432,10 +445,10 @@ Public Class MainWindowTests
       With loWindow.Form.pnlContent.Controls
         CType(.Item(.Count - 1), ContainerControl).ActiveControl = loGrid
       End With
-      GetType(MenuItem).GetMethod("OnPopup", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(loWindow.Form.mnuEdit, {EventArgs.Empty})
-      Assert.True(loWindow.Form.mnuEditCopyGrid.Enabled)
+      ' Ctrl+Shift+C pressed in the grid; the Edit menu is never opened.
       Clipboard.Clear()
-      loWindow.Form.mnuEditCopyGrid.PerformClick()
+      GetType(Control).GetMethod("ProcessCmdKey", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(loGrid,
+        {Message.Create(loGrid.Handle, &H100, New IntPtr(Keys.C), IntPtr.Zero), Keys.Control Or Keys.Shift Or Keys.C})
       Dim lsCopied As String = Clipboard.GetText()
       Assert.Contains(CStr(loGrid.Item(loGrid.Rows.Fixed, 1)), lsCopied)
       Assert.Equal(loGrid.Rows.Count, lsCopied.TrimEnd().Split(ControlChars.Lf).Length)

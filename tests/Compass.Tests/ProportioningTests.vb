@@ -260,6 +260,7 @@ Public Class ProportioningTests
     EnableSCM(1, "15")
     Slider("ucAdjAggregateGrading").Value = 4
     Type(RefinedAnalysis, "txtBatchSize", "3")
+    CType(Find(Page(RefinedAnalysis), "chkMoisture"), CheckBox).Checked = True
     Dim lasInitial As String() = Grid(InitialAnalysis), lasRefined As String() = Grid(RefinedAnalysis)
 
     Assert.True(moApp.Save(lsFile))
@@ -272,6 +273,7 @@ Public Class ProportioningTests
       Assert.Equal("Deck", CType(Find(loApp.Page(General), "txtProjectName"), TextBox).Text)
       Assert.Equal(lasInitial, loApp.Grid(InitialAnalysis))
       Assert.Equal(lasRefined, loApp.Grid(RefinedAnalysis))
+      Assert.True(CType(Find(loApp.Page(RefinedAnalysis), "chkMoisture"), CheckBox).Checked)
       Assert.False(loApp.moApp.Changed)
     End Using
     File.Delete(lsFile)
