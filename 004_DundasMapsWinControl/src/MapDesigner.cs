@@ -630,8 +630,8 @@ namespace Dundas.Maps.WinControl
                         map.Serializer.Content = SerializationContent.All;
                         // Appends to the existing list with a ':' separator, keeping
                         // ShapeFieldsTable and GroupFieldsTable out of the reset. An empty
-                        // SerializableContent is set to "none", so that only the non-serializable
-                        // list applies.
+                        // SerializableContent is set to "none", no serializable content, so that
+                        // the reset leaves the map's content alone.
                         if( map.Serializer.NonSerializableContent.Length > 0 )
                         {
                             map.Serializer.NonSerializableContent += ":";

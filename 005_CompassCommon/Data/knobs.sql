@@ -167,41 +167,50 @@ INSERT INTO tbl_KBEntry (IDKB, IDKBParent, IDEffect, IDProjectLevel, IDProperty,
  (11, NULL, 3, 2, 104, 'Workability for slipform paving'),
  (12, NULL, 3, 2, 124, 'Cement type for low-volume pavements'),
  (13, NULL, 3, 2, 132, 'Coarse aggregate type for low-volume pavements'),
+ (14, NULL, 3, 2, 122, 'Mixing water for low-volume pavements'),
+ (15, NULL, 3, 2, 126, 'Supplementary cementitious materials for low-volume pavements'),
+ (16, NULL, 3, 2, 120, 'Admixtures for low-volume pavements'),
  (20, 10,   3, 3, 105, 'Strength for medium-volume pavements'),
  (21, NULL, 3, 3, 108, 'Air-void system for freeze-thaw durability'),
  (22, NULL, 3, 3, 103, 'Density and consolidation of the slab'),
  (23, 12,   0, 3, 0,   'Cement type for medium-volume pavements'),
  (24, 13,   0, 3, 0,   'Coarse aggregate type for medium-volume pavements'),
+ (25, 14,   0, 3, 0,   'Mixing water for medium-volume pavements'),
+ (26, 15,   0, 3, 0,   'Supplementary cementitious materials for medium-volume pavements'),
+ (27, 16,   0, 3, 0,   'Admixtures for medium-volume pavements'),
  (30, 10,   3, 4, 105, 'Strength for high-volume pavements'),
  (31, NULL, 3, 4, 113, 'Resistance to rutting under studded tires'),
  (32, NULL, 3, 4, 109, 'Bearing capacity of the slab'),
  (33, NULL, 3, 4, 108, 'Scaling resistance where deicers are used'),
  (34, 12,   0, 4, 0,   'Cement type for high-volume pavements'),
  (35, 13,   0, 4, 0,   'Coarse aggregate type for high-volume pavements'),
+ (36, 14,   0, 4, 0,   'Mixing water for high-volume pavements'),
+ (37, 15,   0, 4, 0,   'Supplementary cementitious materials for high-volume pavements'),
+ (38, 16,   0, 4, 0,   'Admixtures for high-volume pavements'),
  (40, NULL, 3, 1, 105, 'Placing concrete in hot weather'),
  (41, NULL, 3, 1, 105, 'Protecting concrete in cold weather'),
  (42, NULL, 3, 1, 105, 'Curing of paving concrete'),
  (43, NULL, 3, 1, 108, 'Finishing and weathering of the surface'),
- (50, NULL, 4, 1, 105, 'Mixing water quality'),
- (51, NULL, 3, 1, 105, 'Cement type where sulfates are present'),
- (52, NULL, 3, 1, 105, 'Class F fly ash to control alkali-silica reaction'),
- (53, NULL, 3, 1, 108, 'Air-entraining admixture for freeze-thaw exposure'),
- (54, NULL, 3, 1, 133, 'Hard coarse aggregate for abrasion resistance'),
- (55, NULL, 4, 1, 105, 'Smooth rounded gravel and bond'),
+ (50, NULL, 4, 1, 122, 'Mixing water quality'),
+ (51, NULL, 3, 1, 124, 'Cement type where sulfates are present'),
+ (52, NULL, 3, 1, 126, 'Class F fly ash to control alkali-silica reaction'),
+ (53, NULL, 3, 1, 120, 'Air-entraining admixture for freeze-thaw exposure'),
+ (54, NULL, 3, 1, 132, 'Hard coarse aggregate for abrasion resistance'),
+ (55, NULL, 4, 1, 132, 'Smooth rounded gravel and bond'),
  (56, 52,   0, 0, 0,   'Slag cement to control alkali-silica reaction'),
- (57, NULL, 3, 1, 105, 'Set-accelerating admixture in cold weather'),
+ (57, NULL, 3, 1, 120, 'Set-accelerating admixture in cold weather'),
  (58, NULL, 3, 1, 124, 'Type III cement for early opening to traffic'),
  (59, NULL, 3, 1, 132, 'Crushed stone coarse aggregate for flexural strength');
 UPDATE tbl_KBEntry SET bInheritMethods = 1 WHERE IDKB IN (20, 30);
 UPDATE tbl_KBEntry SET bInheritApplications = 1, bInheritEffect = 1, bInheritProjectLevel = 1,
   bInheritProperty = 1, bInheritReferences = 1, bInheritConditions = 1 WHERE IDKB = 56;
 UPDATE tbl_KBEntry SET bInheritApplications = 1, bInheritEffect = 1, bInheritProperty = 1,
-  bInheritRecommendations = 1, bInheritReferences = 1 WHERE IDKB IN (23, 24, 34, 35);
+  bInheritRecommendations = 1, bInheritReferences = 1 WHERE IDKB IN (23, 24, 25, 26, 27, 34, 35, 36, 37, 38);
 
 INSERT INTO tbl_KBApplications VALUES
  (10,1),(11,1),(20,1),(21,1),(22,1),(30,1),(31,1),(32,1),(33,1),(40,1),(41,1),(42,1),(43,1),
  (50,2),(51,2),(52,2),(53,2),(54,2),(55,2),(57,2),
- (12,1),(13,1),(58,2),(59,2);
+ (12,1),(13,1),(14,1),(15,1),(16,1),(58,2),(59,2);
 
 INSERT INTO tbl_KBConditions VALUES
  (11,49),(21,154),(33,153),(40,26),(41,16),(51,164),(53,154),(57,16);
@@ -244,6 +253,9 @@ INSERT INTO tbl_KBRecommendations (IDKB, iOrder, sRecommendation) VALUES
  (57,0,'Use a non-chloride accelerator in reinforced pavements placed in cold weather.'),
  (12,0,'Specify portland cement meeting ASTM C150 or blended cement meeting ASTM C595, of the type the exposure calls for.'),
  (13,0,'Specify coarse aggregate meeting ASTM C33 for the weathering region, sound and free of deleterious particles.'),
+ (14,0,'Specify mixing water meeting ASTM C1602, with limits on chlorides, sulfates and alkalis.'),
+ (15,0,'Specify fly ash meeting ASTM C618 and slag cement meeting ASTM C989 where they are used.'),
+ (16,0,'Specify air-entraining admixtures meeting ASTM C260 and chemical admixtures meeting ASTM C494.'),
  (58,0,'Use Type III cement where the pavement must carry traffic within one to three days of placement.'),
  (59,0,'Consider crushed stone coarse aggregate where a high flexural strength is required; its rough, angular particles bond well with the paste.');
 
@@ -260,7 +272,7 @@ INSERT INTO tbl_KBObservations (IDKB, sObservation) VALUES
 INSERT INTO tbl_KBReferences VALUES
  (10,1),(10,2),(11,1),(20,1),(20,2),(21,1),(21,3),(22,2),(30,1),(31,1),(32,6),(33,3),
  (40,4),(41,5),(42,1),(43,3),(50,2),(51,2),(51,7),(52,8),(52,1),(53,3),(54,1),(55,2),(57,5),
- (12,2),(13,1),(58,2),(59,1);
+ (12,2),(13,1),(14,2),(15,1),(16,1),(58,2),(59,1);
 
 INSERT INTO tbl_KBMaterials VALUES
  (50,1,0,1),(50,3,0,0),

@@ -349,6 +349,7 @@ Public NotInheritable Class WeatherStation
 
     Public Sub SetUnitSystem(ByVal abMetric As Boolean)
         moProperties.SetUnitSystem(abMetric)
+        moLocation.SetUnitSystem(abMetric)
     End Sub
 
 #End Region

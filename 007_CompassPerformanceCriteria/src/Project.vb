@@ -434,6 +434,8 @@ Friend NotInheritable Class Project
         moGeography = New Geography(aoNode.SelectSingleNode("Geography"))
         moKB = New KnowledgeBase
         moAnalysis = New Analysis(aoNode.SelectSingleNode("Analysis"))
+        ' The materials advice lists are not saved, so an opened project builds them again.
+        MaterialsAnalyzed.SetValue(False)
 
         If EstimateAirTemperature.GetValue Then moGeography.EstimateClimate(Common.eClimateData.AirTemperature)
         If EstimateHumidity.GetValue Then moGeography.EstimateClimate(Common.eClimateData.Humidity)

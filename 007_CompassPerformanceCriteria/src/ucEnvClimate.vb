@@ -65,7 +65,7 @@ Partial Friend Class ucEnvClimate
         For Each d As DateTime In Me.moProject.ConstructionDates
             Dim cpd As New ucEnvClimateDay
             cpd.Dock = DockStyle.Top
-            cpd.LoadData(d, Me.moProject.Geography.VirtualStation)
+            cpd.LoadData(d, Me.moProject)
             Me.pnlDays.Controls.Add(cpd)
             ' Docked to Top, index 0 lays out last, so each new day lands below earlier ones,
             ' keeping list order.

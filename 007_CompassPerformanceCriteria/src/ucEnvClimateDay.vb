@@ -21,6 +21,7 @@ Friend NotInheritable Class ucEnvClimateDay
 #Region " MEMBER VARIABLES "
   Private miDay As Integer
   Private moVirtualStation As WeatherStation
+  Private moProject As Project
   Private moReady As New BooleanStack(True)
 #End Region
 
@@ -44,6 +45,7 @@ Friend NotInheritable Class ucEnvClimateDay
                 moVirtualStation.DailyHighTemperature.SetValue(CSng(e.Value), miDay)
                 txtHighTemp.Text = moVirtualStation.DailyHighTemperature.ToString(miDay)
             End If
+            moProject.EstimateAirTemperature.SetValue(False)
             goStatus.Changed = True
             Ready = True
         End If
@@ -59,6 +61,7 @@ Friend NotInheritable Class ucEnvClimateDay
         moVirtualStation.DailyLowTemperature.SetValue(CSng(loText.Text), miDay)
         ' Pointers(0) is ptrLow and Pointers(1) is ptrHigh, in the order the designer adds them.
         gcTemperatures.LinearGauges(0).Pointers(0).Value = moVirtualStation.DailyLowTemperature.GetValue(miDay)
+        moProject.EstimateAirTemperature.SetValue(False)
         goStatus.Changed = True
       End If
     End If
@@ -71,6 +74,7 @@ Friend NotInheritable Class ucEnvClimateDay
       If IsNumeric(loText.Text) Then
         moVirtualStation.DailyHighTemperature.SetValue(CSng(loText.Text), miDay)
         gcTemperatures.LinearGauges(0).Pointers(1).Value = moVirtualStation.DailyHighTemperature.GetValue(miDay)
+        moProject.EstimateAirTemperature.SetValue(False)
         goStatus.Changed = True
       End If
     End If
@@ -82,6 +86,7 @@ Friend NotInheritable Class ucEnvClimateDay
       LogTrace(Me.Name, loText.Name, loText.Text)
       If IsNumeric(loText.Text) Then
         moVirtualStation.DailyAverageWindSpeed.SetValue(CSng(loText.Text), miDay)
+        moProject.EstimateWindSpeed.SetValue(False)
         goStatus.Changed = True
       End If
     End If
@@ -93,6 +98,7 @@ Friend NotInheritable Class ucEnvClimateDay
       LogTrace(Me.Name, loText.Name, loText.Text)
       If IsNumeric(loText.Text) Then
         moVirtualStation.DailyAverageHumidity.SetValue(CSng(loText.Text), miDay)
+        moProject.EstimateHumidity.SetValue(False)
         goStatus.Changed = True
       End If
     End If
@@ -117,10 +123,11 @@ Friend NotInheritable Class ucEnvClimateDay
     End Set
   End Property
 
-  Friend Sub LoadData(ByVal adDate As Date, ByVal aoVirtualStation As WeatherStation)
+  Friend Sub LoadData(ByVal adDate As Date, ByVal aoProject As Project)
     ' Keeps the text box writes below from marking the data as changed.
     Ready = False
-    moVirtualStation = aoVirtualStation
+    moProject = aoProject
+    moVirtualStation = aoProject.Geography.VirtualStation
     txtDay.Text = adDate.ToString("D")
     ' The day's zero-based index in the station's 366-day series, for example 1 February gives 31.
     miDay = Globals.ActualDayOfYear(adDate) - 1

@@ -37,7 +37,7 @@ namespace Dundas.Maps.WinControl
         public SerializationFormat Format { get { return format; } set { format = value; } }
         public bool ResetWhenLoading { get { return resetWhenLoading; } set { resetWhenLoading = value; } }
         public bool IgnoreUnknownXmlAttributes { get { return ignoreUnknownXmlAttributes; } set { ignoreUnknownXmlAttributes = value; } }
-        /// <summary>Comma/colon separated property names to write ("" or "none" = no restriction besides NonSerializableContent).</summary>
+        /// <summary>Comma/colon separated property names to write ("" = no restriction besides NonSerializableContent; "none" = nothing).</summary>
         public string SerializableContent { get { return serializableContent; } set { serializableContent = value ?? string.Empty; } }
         /// <summary>Comma/colon separated property names that are never written, loaded or reset.</summary>
         public string NonSerializableContent { get { return nonSerializableContent; } set { nonSerializableContent = value ?? string.Empty; } }
@@ -130,7 +130,7 @@ namespace Dundas.Maps.WinControl
                 if (t.StartsWith(name, StringComparison.OrdinalIgnoreCase)) return true;
             }
             string[] only = Split(serializableContent);
-            if (only.Length == 0 || (only.Length == 1 && only[0].Trim().Equals("none", StringComparison.OrdinalIgnoreCase))) return false;
+            if (only.Length == 0) return false;
             foreach (string s in only) if (s.Trim().StartsWith(name, StringComparison.OrdinalIgnoreCase)) return false;
             return true;
         }

@@ -18,7 +18,7 @@ Public Class DataTests
   <Fact>
   Public Sub KnowledgeBase_Entries_LoadWithInheritedSections()
     Dim loEntries As KBEntries = KnowledgeBase.Entries
-    Assert.Equal(29, loEntries.Count)
+    Assert.Equal(38, loEntries.Count)
 
     Dim lo10 As KBEntry = loEntries("10")
     Assert.Equal("Strength for low-volume pavements", lo10.Title)
@@ -36,7 +36,7 @@ Public Class DataTests
     Dim lo52 As KBEntry = loEntries("52"), lo56 As KBEntry = loEntries("56")
     Assert.Contains(eKBApplication.MaterialsSelection, lo56.Applications)
     Assert.Equal(lo52.References, lo56.References)
-    Assert.Equal(105, lo56.KBProperty.ID)
+    Assert.Equal(126, lo56.KBProperty.ID)
     Assert.Equal(0, lo56.ProjectLevel.Value)
     Assert.Contains("slag cement", lo56.Recommendations(0).ToString)
     Assert.True(lo56.HasMaterial(34))
@@ -71,7 +71,7 @@ Public Class DataTests
   Public Sub KnowledgeBase_UnknownKey_FindsNothing()
     Assert.Null(KnowledgeBase.Entries("9999"))
     Assert.Empty(KnowledgeBase.Entries.Items(eKBApplication.Gradation))
-    Assert.Equal(19, KnowledgeBase.Entries.Items(eKBApplication.Performance).Length)
+    Assert.Equal(28, KnowledgeBase.Entries.Items(eKBApplication.Performance).Length)
   End Sub
 
   <Fact>

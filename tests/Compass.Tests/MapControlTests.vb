@@ -117,6 +117,9 @@ Public Class MapControlTests
       Dim loMap As MapControl = CType(loHost.CreateComponent(GetType(MapControl)), MapControl)
       Dim loDesigner As MapDesigner = CType(loHost.GetDesigner(loMap), MapDesigner)
       Assert.Equal(7, loDesigner.Verbs.Count)
+      loMap.Shapes.Add(New Shape With {.Name = "Kept"})
+      loMap.BackColor = Color.Khaki
+      loMap.Font = New Font(FontFamily.GenericSerif, 20)
 
       ' The verb asks before it resets; the answer is given as a user would click it.
       Dim lsAsked As String = Nothing
@@ -133,6 +136,10 @@ Public Class MapControlTests
       loDesigner.Verbs(5).Invoke()
       loAnswer.Stop()
       Assert.Equal("Default Fonts", lsAsked)
+      ' "none" is no serializable content: the reset keeps the shapes and colours; the fonts are reset.
+      Assert.Equal(1, loMap.Shapes.Count)
+      Assert.Equal(Color.Khaki, loMap.BackColor)
+      Assert.NotEqual(20.0F, loMap.Font.Size)
     End Using
   End Sub
 

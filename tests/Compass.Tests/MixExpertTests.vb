@@ -283,6 +283,10 @@ Public Class MixExpertTests
       laRows = Enumerable.Range(1, loGrid.Rows.Count - 1).Where(Function(r) loGrid.Rows(r).Visible).ToArray()
       Assert.Equal("Atlanta, GA", CStr(loGrid(laRows(0), 0)))
       Assert.Equal("Selected", loMap.Symbols.GetByName("13874").Category)
+      ' Zoomed in, the land lies under the zoom panel; a click on the panel's track picks nothing.
+      loMap.Viewport.Zoom = 200
+      Raise(loMap, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, CInt(loMap.Width * 0.01 + 16), CInt(loMap.Height * 0.32 + 80), 0))
+      Assert.Equal(33.7, Number(loHost.Find(Of TextBox)("txtLatitude").Text), 0)
       Assert.True(loHost.App.Changed)
       Assert.Empty(loHost.Errors())
     End Using
@@ -411,6 +415,11 @@ Public Class MixExpertTests
       Assert.Equal("Aggregate - 1", loHost.Find(Of RadioButton)("rbAggregate").Text)
       Assert.Equal("Recommended Materials", Texts(loHost.Find(Of Panel)("pnlRecommendations"))(0))
       Assert.Equal("Materials to use with caution", Texts(loHost.Find(Of Panel)("pnlWarnings"))(0))
+      ' Each category's count is the number of entries its page shows.
+      For Each lsCategory As String In {"rbWater", "rbCement", "rbAggregate", "rbSCM", "rbAdmixtures"}
+        loHost.Find(Of RadioButton)(lsCategory).Checked = True
+        Assert.EndsWith(" - " & (EntryTitles(loHost, "pnlRecommendations").Length + EntryTitles(loHost, "pnlWarnings").Length), loHost.Find(Of RadioButton)(lsCategory).Text)
+      Next
       ' The aggregate-type and cement-type entries are shown as entry panels under their property.
       loHost.Find(Of RadioButton)("rbAggregate").Checked = True
       Assert.Equal({"Crushed stone coarse aggregate for flexural strength"}, EntryTitles(loHost, "pnlWarnings"))
@@ -438,8 +447,8 @@ Public Class MixExpertTests
       Assert.Contains(Texts(loHost.Find(Of Panel)("pnlWarnings")), Function(t) t.Contains("early-age cracking"))
       Assert.Empty(EntryTitles(loHost, "pnlRecommendations"))
       loHost.Find(Of RadioButton)("rbAggregate").Checked = True
-      Assert.Equal({"Crushed stone coarse aggregate for flexural strength"}, EntryTitles(loHost, "pnlRecommendations"))
-      Assert.Empty(EntryTitles(loHost, "pnlWarnings"))
+      Assert.Equal({"Crushed stone coarse aggregate for flexural strength", "Hard coarse aggregate for abrasion resistance"}, EntryTitles(loHost, "pnlRecommendations"))
+      Assert.Equal({"Smooth rounded gravel and bond"}, EntryTitles(loHost, "pnlWarnings"))
       Assert.Empty(loHost.Errors())
     End Using
   End Sub
@@ -453,7 +462,8 @@ Public Class MixExpertTests
     Dim lsFile As String = NewFile("Denver.cmppfc")
     Dim lsLatitude, lsElevation As String
     Dim laStations As String()
-    Dim laButtons As String()
+    Dim laButtons, laClimate, laAdvice As String()
+    Dim laCategories As String() = {"rbWater", "rbCement", "rbAggregate", "rbSCM", "rbAdmixtures"}
     Using loHost As New Host(False)
       loHost.SetLocation("39.8", "-104.7")
       lsLatitude = loHost.Find(Of TextBox)("txtLatitude").Text
@@ -462,6 +472,18 @@ Public Class MixExpertTests
       laStations = Enumerable.Range(1, loGrid.Rows.Count - 1).Where(Function(r) loGrid.Rows(r).Visible).Select(Function(r) CStr(loGrid(r, 0)) & "=" & CStr(loGrid(r, 1))).ToArray()
       loHost.Show("Performance Criteria")
       laButtons = Buttons(loHost)
+      ' Climate values edited by hand, typed or dragged, and the materials advice.
+      loHost.SetDate(New Date(2007, 7, 4))
+      Dim laDays As Control() = loHost.Days()
+      laDays(0).Controls.Find("txtHighTemp", True)(0).Text = "101"
+      laDays(1).Controls.Find("txtHumidity", True)(0).Text = "12"
+      laDays(2).Controls.Find("txtWindSpeed", True)(0).Text = "30"
+      Raise(laDays(3).Controls.Find("gcTemperatures", True)(0), "OnPointerPositionChange", New Dundas.Gauges.WinControl.PointerPositionChangeArg("ptrLow", 33))
+      loHost.Show("Climate")
+      laClimate = loHost.Days().SelectMany(Function(d) Texts(d)).ToArray()
+      loHost.Show("Materials Advice")
+      laAdvice = laCategories.Select(Function(n) loHost.Find(Of RadioButton)(n).Text).ToArray()
+      Assert.Contains("Water - 2", laAdvice)
       Assert.True(loHost.App.Save(lsFile))
       Assert.Equal("Denver", loHost.App.Title)
       Assert.False(loHost.App.Changed)
@@ -476,6 +498,10 @@ Public Class MixExpertTests
       Assert.Equal(laStations, Enumerable.Range(1, loGrid.Rows.Count - 1).Where(Function(r) loGrid.Rows(r).Visible).Select(Function(r) CStr(loGrid(r, 0)) & "=" & CStr(loGrid(r, 1))).ToArray())
       loHost.Show("Performance Criteria")
       Assert.Equal(laButtons, Buttons(loHost))
+      loHost.Show("Climate")
+      Assert.Equal(laClimate, loHost.Days().SelectMany(Function(d) Texts(d)).ToArray())
+      loHost.Show("Materials Advice")
+      Assert.Equal(laAdvice, laCategories.Select(Function(n) loHost.Find(Of RadioButton)(n).Text).ToArray())
       Assert.Empty(loHost.Errors())
     End Using
   End Sub
@@ -515,6 +541,8 @@ Public Class MixExpertTests
   Public Sub Units_SwitchBetweenUSAndMetric_AndDigitGrouping()
     Using loHost As New Host(True)
       loHost.SetLocation("39.8", "-104.7")
+      Assert.Equal("Elevation (m)", loHost.Find(Of Label)("lblElevation").Text.Replace("&", ""))
+      Assert.InRange(Number(loHost.Find(Of TextBox)("txtElevation").Text), 300.0, 1800.0)
       loHost.SetDate(New Date(2007, 7, 4))
       Dim loDay As Control = loHost.Days()(0)
       Assert.Equal("High Temp (°C)", loDay.Controls.Find("lblHighTemp", True)(0).Text)
