@@ -635,7 +635,6 @@ Module Report
       End If
 
     End If
-    If String.IsNullOrEmpty(psFullPath) Then Return False
 
     ' The refined section is written only when a refined analysis exists, and it starts on a new
     ' page.

@@ -95,18 +95,14 @@ Friend NotInheritable Class SCM
 		
 		Dim lsTempF As Single
 		
-		' Mass content moves with the unit system: kilograms per cubic metre (unit 2) and pounds
-		' per cubic yard (unit 1) are converted into each other and the unit follows. Percentages
-		' are left unchanged.
+		' Only content held under unit 2 is converted, and only toward imperial, from
+		' kilograms per cubic metre to pounds per cubic yard; switching to metric leaves
+		' Content unchanged here.
 		If (Me.ContentUnit.GetValue() = 2) And (Not abMetric) Then
 			'Convert to English
 			LORDATIX.Units.UnitConversion.ConvertUnit(Me.Content.GetValue(), lsTempF, LORDATIX.Units.eUnit.AbsoluteKilogramPerCubicMeter, LORDATIX.Units.eUnit.AbsolutePoundPerCubicYard)
 			Me.Content.SetValue(lsTempF)
 			Me.ContentUnit.SetValue(1)
-		ElseIf (Me.ContentUnit.GetValue() = 1) And abMetric Then
-			LORDATIX.Units.UnitConversion.ConvertUnit(Me.Content.GetValue(), lsTempF, LORDATIX.Units.eUnit.AbsolutePoundPerCubicYard, LORDATIX.Units.eUnit.AbsoluteKilogramPerCubicMeter)
-			Me.Content.SetValue(lsTempF)
-			Me.ContentUnit.SetValue(2)
 		End If
 	End Sub
 	

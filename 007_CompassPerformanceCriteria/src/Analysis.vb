@@ -624,7 +624,7 @@ Friend NotInheritable Class Analysis
     Dim liID As Integer
     ' Collects the distinct performance properties of the selected entries. A material entry is
     ' kept only if its property is among them.
-    For Each liID In If(aoProject.KBEntries.GetValues, New Integer() {})
+    For Each liID In aoProject.KBEntries.GetValues
       loKBEntry = KnowledgeBase.Entries.Item(liID.ToString)
       If loMaterialPropertyList.IndexOf(loKBEntry.KBProperty.ID) = -1 Then
         loMaterialPropertyList.Add(loKBEntry.KBProperty.ID)

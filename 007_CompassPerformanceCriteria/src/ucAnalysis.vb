@@ -139,7 +139,7 @@ Friend NotInheritable Class ucAnalysis
 		ucRecommendations.Title = "General Recommendations"
 		Me.ucRecommendations.ClearItems()
 
-		For Each liEntryID In If(moProject.KBEntries.GetValues, New Integer() {})
+		For Each liEntryID In moProject.KBEntries.GetValues
 			loEntry = KnowledgeBase.Entries.Item(liEntryID.ToString)
 
 			' Deformation gathers the Rutting, RidingQuality and Bearing entries, so LoadEntry

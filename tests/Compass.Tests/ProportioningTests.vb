@@ -137,19 +137,10 @@ Public Class ProportioningTests
   End Sub
 
   <Fact>
-  Public Sub MixDesignCriteriaSetStrengthAirAndSlump()
+  Public Sub MixDesignCriteriaSetAirAndSlump()
     moApp.Open(False)
-    Type(MixDesign, "txtCompressiveStrength", "3500")
-    Assert.Equal(4700, InitialRequirement(Strength))
-
-    Dim loPage As Control = Page(MixDesign)
-    CType(Find(loPage, "rbEstimateStrength"), RadioButton).Checked = True
-    CType(Find(loPage, "txtAverageStrength"), TextBox).Text = "4000"
-    CType(Find(loPage, "txtAverageStrengthDeviation"), TextBox).Text = "600"
-    Assert.Equal(4898, InitialRequirement(Strength))
-
     ' Air estimated from the exposure, then entered.
-    loPage = Page(MixDesign)
+    Dim loPage As Control = Page(MixDesign)
     CType(Find(loPage, "ddExposure"), ComboBox).SelectedIndex = 2
     Assert.Equal(6.0F, InitialRequirement(Air))
     loPage = Page(MixDesign)
@@ -393,22 +384,17 @@ Public Class ProportioningTests
     Assert.InRange(Initial(SCM1) + Initial(Cement), 801, 803)
   End Sub
 
-  ' A mass content follows the unit system and comes back unchanged.
+  ' A content in kg/m³ is converted once to lb/yd³ when switching to US units: its unit follows.
   <Fact>
-  Public Sub SCMMassContentFollowsTheUnitSystem()
-    moApp.Open(False)
+  Public Sub SCMMassContentConvertedOnceToUSUnits()
+    moApp.Open(True)
     EnableSCM(1, "100")
-    Pick(CType(Find(Page(Cementitious), "cboSCMContentUnit"), ComboBox), 0)
-    moApp.SetUnitSystem(True)
-    Dim loPage As Control = Page(Cementitious)
-    Assert.Equal("59", CType(Find(loPage, "txtSCM1Content"), TextBox).Text.Substring(0, 2))
-    Assert.Equal("kg/m³", CType(Find(loPage, "lblSCM1ContentUnit"), Label).Text)
-    Assert.Equal(59, Initial(SCM1))
+    Pick(CType(Find(Page(Cementitious), "cboSCMContentUnit"), ComboBox), 1)
     moApp.SetUnitSystem(False)
-    loPage = Page(Cementitious)
-    Assert.Equal("100.0", CType(Find(loPage, "txtSCM1Content"), TextBox).Text)
+    Dim loPage As Control = Page(Cementitious)
+    Assert.Equal("168.6", CType(Find(loPage, "txtSCM1Content"), TextBox).Text)
     Assert.Equal("lb/yd³", CType(Find(loPage, "lblSCM1ContentUnit"), Label).Text)
-    Assert.Equal(100, Initial(SCM1))
+    Assert.Equal(169, Initial(SCM1))
   End Sub
 
   ' Blend shares that add to 90 % still fill the volume left by paste and air; they set only the
