@@ -236,6 +236,9 @@ Friend NotInheritable Class Analysis
 		Dim lfMeanSize() As Single
 		Dim lfPacking() As Single
 		lfMeanSize = BinaryMeanSize.GetValues()
+		' The marker takes the mass of the x axis's aggregate, the one of smaller mean size.
+		Dim liAxis As Integer = 0
+		If lfMeanSize(1) < lfMeanSize(0) Then liAxis = 1
 		lfPacking = BinaryPacking.GetValues()
 		loChart = aoChart
 		' Repaint is off while the chart is rebuilt and back on at the end, so the chart draws
@@ -310,9 +313,9 @@ Friend NotInheritable Class Analysis
 			' The marker shows the current blend at the ideal packing density. Masses are
 			' already percentages, so they are not scaled.
 			If UserDefinedProportions.GetValue() Then
-				.X(0) = UserDefinedMass.GetValue(If(lfMeanSize(1) < lfMeanSize(0), 1, 0))
+				.X(0) = UserDefinedMass.GetValue(liAxis)
 			Else
-				.X(0) = ModelMass.GetValue(If(lfMeanSize(1) < lfMeanSize(0), 1, 0))
+				.X(0) = ModelMass.GetValue(liAxis)
 			End If
 			.Y(0) = IdealPackingDensity.GetValue()
 		End With
@@ -358,6 +361,9 @@ Friend NotInheritable Class Analysis
 		Dim lfMeanSize() As Single
 		Dim lfVoids() As Single
 		lfMeanSize = BinaryMeanSize.GetValues()
+		' The marker takes the mass of the x axis's aggregate, the one of smaller mean size.
+		Dim liAxis As Integer = 0
+		If lfMeanSize(1) < lfMeanSize(0) Then liAxis = 1
 		lfVoids = BinaryVoids.GetValues()
 		loChart = aoChart
 		loChart.Repaint = False
@@ -426,9 +432,9 @@ Friend NotInheritable Class Analysis
 			.SymbolStyle.Shape = SymbolShapeEnum.Diamond
 			.PointData.Length = 1
 			If UserDefinedProportions.GetValue() Then
-				.X(0) = UserDefinedMass.GetValue(If(lfMeanSize(1) < lfMeanSize(0), 1, 0))
+				.X(0) = UserDefinedMass.GetValue(liAxis)
 			Else
-				.X(0) = ModelMass.GetValue(If(lfMeanSize(1) < lfMeanSize(0), 1, 0))
+				.X(0) = ModelMass.GetValue(liAxis)
 			End If
 			.Y(0) = IdealVoidsRatio.GetValue()
 		End With

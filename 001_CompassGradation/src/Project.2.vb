@@ -1,5 +1,3 @@
-Imports Compass.Common
-
 ''' <summary>
 ''' The rest of the Project class: its stored properties, its analysis, and the IDs of the
 ''' properties in the Project/Properties node of the template.

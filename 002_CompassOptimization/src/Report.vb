@@ -391,7 +391,11 @@ Friend Module Report
 
     'Create the table
     ' With no qualified mix the headers come from trial batch 0, which has the same components.
-    oBatch = If(aoProject.Optimization.Mixes.Length > 0, aoProject.Optimization.Mixes(0), aoProject.Batches(0))
+    If aoProject.Optimization.Mixes.Length > 0 Then
+      oBatch = aoProject.Optimization.Mixes(0)
+    Else
+      oBatch = aoProject.Batches(0)
+    End If
 
     aoPDF.AddParagraph("Gravimetric", LORDATIX.PDF.eStyle.Heading2)
     Dim sUnit As String

@@ -1,6 +1,5 @@
 ''' <summary>
-''' Navigation panel for the developer output pages; each link passes one fixed section to
-''' ChangeSection.
+''' Developer folder page. Open builds it, but the tree has no node for it, so it shows nothing.
 ''' </summary>
 Friend NotInheritable Class ucDeveloperFolder
     Inherits IContentControl
@@ -11,26 +10,6 @@ Friend NotInheritable Class ucDeveloperFolder
         'This call is required by the Windows Form Designer.
         InitializeComponent()
 
-    End Sub
-
-    Private Sub lnkTrialBatches_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkTrialBatches.LinkClicked
-        ChangeSection(Application.eSection.DevTrialBatches)
-    End Sub
-
-    Private Sub lnkOptimization_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkOptimization.LinkClicked
-        ChangeSection(Application.eSection.DevOptimization)
-    End Sub
-
-    Private Sub lnkStrengthNoData_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkStrengthNoData.LinkClicked
-        ChangeSection(Application.eSection.DevVBStrengthNoData)
-    End Sub
-
-    Private Sub lnkShrinkage_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkShrinkage.LinkClicked
-        ChangeSection(Application.eSection.DevVBShrinkage)
-    End Sub
-
-    Private Sub lnkStrengthWithData_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkStrengthWithData.LinkClicked
-        ChangeSection(Application.eSection.DevVBStrengthWithData)
     End Sub
 
 End Class

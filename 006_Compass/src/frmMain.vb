@@ -636,7 +636,7 @@ Partial Friend Class frmMain
       Case eAction.UpdateKB
         ' The address comes from Options.xml (KnowledgeBaseSource); Update replaces
         ' Data\KnowledgeBase.zip and reloads the entries from it.
-        If String.IsNullOrEmpty(goOptions.KnowledgeBaseSource) Then
+        If goOptions.KnowledgeBaseSource.Length = 0 Then
           MessageBox.Show("No address to update the Knowledge Base from is set (KnowledgeBaseSource in Options.xml).", _
                           "COMPASS", MessageBoxButtons.OK, MessageBoxIcon.Warning)
         Else
