@@ -1119,12 +1119,6 @@ Namespace C1.Win.C1Chart
                 Return moY.Extreme(False)
             End Get
         End Property
-
-        Friend ReadOnly Property MinX() As Double
-            Get
-                Return moX.Extreme(False)
-            End Get
-        End Property
     End Class
 
     ' ---------------------------------------------------------------------------------------------

@@ -220,9 +220,6 @@ Namespace C1.Win.C1FlexGrid
     ' Splits the designer's "Key:Value;Key:""quoted;value"";" strings.
     Friend NotInheritable Class StyleParser
 
-        Private Sub New()
-        End Sub
-
         Friend Shared Function Split(ByVal text As String) As List(Of KeyValuePair(Of String, String))
             Dim loResult As New List(Of KeyValuePair(Of String, String))
             Dim liPos As Integer = 0

@@ -19,7 +19,6 @@ namespace Dundas.Maps.Design
     [Flags]
     public enum WizardButtons
     {
-        None = 0,
         Back = 1,
         Next = 2,
         Finish = 4,
@@ -77,8 +76,8 @@ namespace Dundas.Maps.WinControl
 
     public enum GradientType { None, LeftRight, TopBottom, Center, DiagonalLeft, DiagonalRight, HorizontalCenter, VerticalCenter }
     public enum MapHatchStyle { None }
-    public enum MapImageWrapMode { Tile, TileFlipX, TileFlipXY, TileFlipY, Unscaled, Scaled }
-    public enum MapImageAlign { TopLeft, Top, TopRight, Right, BottomRight, Bottom, BottomLeft, Left, Center }
+    public enum MapImageWrapMode { Unscaled, Scaled }
+    public enum MapImageAlign { TopLeft, Center }
     public enum MapDashStyle { NotSet, Dash, DashDot, DashDotDot, Dot, Solid }
     public enum PanelButtonStyle { Rectangle, Circle, RoundedRectangle, Triangle }
 
@@ -99,10 +98,10 @@ namespace Dundas.Maps.WinControl
     public enum ShapeType { Null = 0, Point = 1, PolyLine = 3, Polygon = 5, MultiPoint = 8 }
     public enum ColumnImportMode { FirstValue, Sum, Average }
     public enum SerializationFormat { Xml, Binary }
-    public enum SerializationContent { All, Appearance }
+    public enum SerializationContent { All }
     public enum MarkerStyle { None, Rectangle, Circle, Diamond, Triangle, Star }
-    public enum Projection { Equirectangular, Mercator, Bonne }
-    public enum ColoringMode { DistinctColors, ColorRange, CustomColors }
+    public enum Projection { Equirectangular, Bonne }
+    public enum ColoringMode { ColorRange, CustomColors }
 
     /// <summary>A point in map coordinates (X = longitude, Y = latitude).</summary>
     [TypeConverter(typeof(MapPointConverter))]
@@ -127,7 +126,6 @@ namespace Dundas.Maps.WinControl
     {
         private double value;
         public MapCoordinate(double value) { this.value = value; }
-        internal double Value { get { return value; } }
         public static implicit operator double(MapCoordinate c) { return c == null ? 0.0 : c.value; }
         public override string ToString() { return value.ToString(CultureInfo.InvariantCulture); }
     }
@@ -139,13 +137,11 @@ namespace Dundas.Maps.WinControl
         private object parent;
         private float x;
         private float y;
-        public MapLocation() { }
         public MapLocation(object parent, float x, float y) { this.parent = parent; this.x = x; this.y = y; }
         public float X { get { return x; } set { x = value; Changed(); } }
         public float Y { get { return y; } set { y = value; Changed(); } }
         [Browsable(false)]
         public object Parent { get { return parent; } }
-        internal void SetParent(object p) { parent = p; }
         public object Clone() { return new MapLocation(parent, x, y); }
         private void Changed() { MapControl.InvalidateOwner(parent); }
         public override string ToString() { return x.ToString(CultureInfo.InvariantCulture) + ", " + y.ToString(CultureInfo.InvariantCulture); }
@@ -158,14 +154,11 @@ namespace Dundas.Maps.WinControl
         private object parent;
         private float width;
         private float height;
-        public MapSize() { }
         public MapSize(object parent, float width, float height) { this.parent = parent; this.width = width; this.height = height; }
         public float Width { get { return width; } set { width = value; MapControl.InvalidateOwner(parent); } }
         public float Height { get { return height; } set { height = value; MapControl.InvalidateOwner(parent); } }
         [Browsable(false)]
         public object Parent { get { return parent; } }
-        internal void SetParent(object p) { parent = p; }
-        public object Clone() { return new MapSize(parent, width, height); }
         public override string ToString() { return width.ToString(CultureInfo.InvariantCulture) + ", " + height.ToString(CultureInfo.InvariantCulture); }
     }
 
@@ -176,13 +169,9 @@ namespace Dundas.Maps.WinControl
         private object parent;
         private float x = 50f;
         private float y = 50f;
-        public ViewCenter() { }
         public ViewCenter(object parent, float x, float y) { this.parent = parent; this.x = x; this.y = y; }
         public float X { get { return x; } set { x = value; MapControl.InvalidateOwner(parent); } }
         public float Y { get { return y; } set { y = value; MapControl.InvalidateOwner(parent); } }
-        [Browsable(false)]
-        public object Parent { get { return parent; } }
-        internal void SetParent(object p) { parent = p; }
         public object Clone() { return new ViewCenter(parent, x, y); }
         public PointF ToPoint() { return new PointF(x, y); }
         public override string ToString() { return x.ToString(CultureInfo.InvariantCulture) + ", " + y.ToString(CultureInfo.InvariantCulture); }
@@ -195,7 +184,6 @@ namespace Dundas.Maps.WinControl
         private object parent;
         private float x;
         private float y;
-        public Offset() { }
         public Offset(object parent, float x, float y) { this.parent = parent; this.x = x; this.y = y; }
         public float X { get { return x; } set { x = value; } }
         public float Y { get { return y; } set { y = value; } }
@@ -208,7 +196,6 @@ namespace Dundas.Maps.WinControl
     public class PanelMargins
     {
         private int left, top, right, bottom;
-        public PanelMargins() { }
         public PanelMargins(int left, int top, int right, int bottom) { this.left = left; this.top = top; this.right = right; this.bottom = bottom; }
         public int Left { get { return left; } set { left = value; } }
         public int Top { get { return top; } set { top = value; } }

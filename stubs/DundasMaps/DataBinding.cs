@@ -16,7 +16,6 @@ namespace Dundas.Maps.WinControl
     public abstract class DataBindingRuleBase : Component
     {
         private string dataMember = string.Empty;
-        private readonly StringCollection dataFields = new StringCollection();
         internal MapControl owner;
 
         public string DataMember
@@ -25,13 +24,9 @@ namespace Dundas.Maps.WinControl
             set { dataMember = value ?? string.Empty; }
         }
 
-        /// <summary>The field names available for the selected member.</summary>
-        internal StringCollection DataFields { get { return dataFields; } }
-
         public void Reset()
         {
             dataMember = string.Empty;
-            dataFields.Clear();
         }
 
         /// <summary>Clears the member when it is no longer among the source's members.</summary>
@@ -43,13 +38,9 @@ namespace Dundas.Maps.WinControl
             }
         }
 
-        /// <summary>Takes the field list of 'member' when it is this rule's member (or, with no member set, when it is the selected one: flag 0).</summary>
+        /// <summary>Nothing in the program reads a rule's field list, so none is kept.</summary>
         public void UpdateDataFields(string member, int nonSelectedFlag, StringCollection fields)
         {
-            bool mine = dataMember.Length > 0 ? dataMember == member : nonSelectedFlag == 0;
-            if (!mine) return;
-            dataFields.Clear();
-            if (fields != null) foreach (string f in fields) dataFields.Add(f);
         }
 
         /// <summary>The data source of the map this rule belongs to.</summary>
@@ -78,18 +69,15 @@ namespace Dundas.Maps.WinControl
     /// <summary>A data source wrapped for the map.</summary>
     internal abstract class BoundDataSource : IDisposable
     {
-        protected readonly MapCore core;
         internal string DrillDownMember = string.Empty;
-        protected BoundDataSource(MapCore core) { this.core = core; }
         public virtual void Dispose() { }
     }
 
     internal class DataSetSource : BoundDataSource
     {
         private readonly DataSet dataSet;
-        public DataSetSource(MapCore core, DataSet dataSet) : base(core) { this.dataSet = dataSet; }
+        public DataSetSource(MapCore core, DataSet dataSet) { this.dataSet = dataSet; }
         public DataTableCollection Tables { get { return dataSet.Tables; } }
-        internal DataSet DataSet { get { return dataSet; } }
     }
 
     /// <summary>Any other object (a DataTable, a DataView, a list) wrapped as one table.</summary>
@@ -98,7 +86,7 @@ namespace Dundas.Maps.WinControl
         private readonly object source;
         private readonly DataTable table;
 
-        public ObjectDataSource(MapCore core, object source) : base(core)
+        public ObjectDataSource(MapCore core, object source)
         {
             this.source = source;
             if (source is DataTable) table = (DataTable)source;

@@ -17,7 +17,6 @@ namespace Dundas.Maps.WinControl
     {
         private Graphics graphics;
         private object common;
-        private SizeF areaSize = SizeF.Empty;
 
         public MapGraphics(object common)
         {
@@ -35,7 +34,6 @@ namespace Dundas.Maps.WinControl
         {
             get
             {
-                if (areaSize.Width > 0 && areaSize.Height > 0) return areaSize;
                 CommonElements ce = common as CommonElements;
                 if (ce != null && ce.Core != null && ce.Core.Control != null)
                 {
@@ -49,7 +47,6 @@ namespace Dundas.Maps.WinControl
                 }
                 return new SizeF(100f, 100f);
             }
-            set { areaSize = value; }
         }
 
         public Region Clip

@@ -356,6 +356,5 @@ namespace Dundas.Maps.WinControl
         private readonly object obj;
         internal HitTestResult(object obj) { this.obj = obj; }
         public bool Success { get { return obj != null; } }
-        internal object Object { get { return obj; } }
     }
 }

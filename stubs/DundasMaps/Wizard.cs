@@ -173,9 +173,6 @@ namespace Dundas.Maps.WinControl
             if (pages.Count > 0) Show(0, true);
         }
 
-        internal WizardState State { get { return state; } }
-        internal int CurrentIndex { get { return current; } }
-
         private void Show(int index, bool forward)
         {
             host.Controls.Clear();

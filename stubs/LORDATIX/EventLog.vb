@@ -49,12 +49,6 @@ Namespace LORDATIX
             End Get
         End Property
 
-        Public ReadOnly Property FileName() As String
-            Get
-                Return msFile
-            End Get
-        End Property
-
         ''' <summary>When False, AddTrace writes nothing.</summary>
         Public Property TraceEnabled() As Boolean
             Get

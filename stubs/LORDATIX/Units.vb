@@ -18,7 +18,6 @@ Namespace LORDATIX.Units
         Millimeter = 11
         Length_Large = 11
         Centimeter = 12
-        Length_centimeters = 12
         Micrometer = 13
         Thousandth = 13
         Foot = 14
@@ -312,10 +311,6 @@ Namespace LORDATIX.Units
         ''' beyond the shorter array are left alone). The last argument is always True in the
         ''' program; its meaning is not visible from the callers, so it is not used.
         ''' </summary>
-        Public Overloads Shared Function ConvertUnitArray(ByVal afValues() As Single, ByVal afResults() As Single, ByVal aeFrom As eUnit, ByVal aeTo As eUnit, ByVal abFlag As Boolean) As Boolean
-            Return ConvertUnitArray(afValues, afResults, Find(aeFrom), Find(aeTo), abFlag)
-        End Function
-
         Public Overloads Shared Function ConvertUnitArray(ByVal afValues() As Single, ByVal afResults() As Single, ByVal aoFrom As Unit, ByVal aeTo As eUnit, ByVal abFlag As Boolean) As Boolean
             Return ConvertUnitArray(afValues, afResults, aoFrom, Find(aeTo), abFlag)
         End Function

@@ -14,9 +14,6 @@ Namespace LORDATIX
     ' Controls stopped by WM_SETREDRAW 0.
     Private Shared moStopped As New List(Of Control)
 
-    Private Sub New()
-    End Sub
-
     ''' <summary>
     ''' Handles WM_SETREDRAW for the control behind hWnd through the control itself: wParam 0
     ''' suspends its layout, so children added or removed meanwhile are not arranged and redrawn
@@ -45,9 +42,6 @@ Namespace LORDATIX
 
   ''' <summary>File and window helpers of the main window.</summary>
   Public NotInheritable Class FileLibrary
-
-    Private Sub New()
-    End Sub
 
     ''' <summary>
     ''' Adds a file to the desktop's list of recently used documents: the freedesktop.org list

@@ -25,10 +25,11 @@
  *    free factors: 32-run D-optimal (Bayesian for potential interaction terms when the full
  *    quadratic has more than 32 terms) by coordinate exchange over levels -1, 0, +1.
  *  - Model: quadratic response surface in coded factors (-1..+1 over Minimum..Maximum), terms
- *    chosen by hierarchical stepwise regression (enter p < 0.05, leave p > 0.10) or the full
- *    quadratic (ModelSelection 2); optional Log / Power transformation of the response.
- *  - AnalysisVariances: 0 RegDOF, 1 ErrDOF, 2 TotDOF, 3 RegSS, 4 ErrSS, 5 TotSS, 6 RegMS, 7 ErrMS,
- *    8 F, 9 p, 10 R2 (%), 11 adjusted R2 (%), 12 SD of error, 13 mean response, 14 COV (%).
+ *    chosen by hierarchical stepwise regression (enter p < 0.05, leave p > 0.10). The caller always
+ *    asks for no transformation and software-determined terms, so ModelOptions is not read.
+ *  - Outputs filled are those the caller reads: AnalysisVariances 10 R2 (%) and 12 SD of error,
+ *    the trial batches' Actual and Predicted values, and of each optimized mix MixID, factor
+ *    values, proportions, predicted criterion values and overall desirability.
  *  - Desirability of a criterion: linear interpolation of its curve points (value, 0-100),
  *    constant beyond the end points; overall desirability: geometric mean weighted by Importance.
  */
@@ -377,9 +378,9 @@ static double term_value(const Term *t, const double *x)
 
 /*
  * Least squares by Householder QR. X: n x p column-major. Returns 1 if X has full column rank,
- * with beta, sse and R (p x p, column-major upper triangle) filled.
+ * with beta and sse filled.
  */
-static int ls_fit(int n, int p, const double *X, const double *y, double *beta, double *sse, double *R)
+static int ls_fit(int n, int p, const double *X, const double *y, double *beta, double *sse)
 {
     double A[NTRIAL * NTERM], bvec[NTRIAL], cn[NTERM];
     int i, j, c;
@@ -424,21 +425,7 @@ static int ls_fit(int n, int p, const double *X, const double *y, double *beta, 
     }
     *sse = 0;
     for (i = p; i < n; i++) *sse += bvec[i] * bvec[i];
-    if (R)
-        for (c = 0; c < p; c++)
-            for (j = 0; j < p; j++) R[c * p + j] = (j <= c) ? A[c * n + j] : 0;
     return 1;
-}
-
-/* Solves R^T u = x for upper triangular R (column-major p x p). */
-static void solve_rt(int p, const double *R, const double *x, double *u)
-{
-    int i, j;
-    for (i = 0; i < p; i++) {
-        double s = x[i];
-        for (j = 0; j < i; j++) s -= R[i * p + j] * u[j];
-        u[i] = s / R[i * p + i];
-    }
 }
 
 /* ------------------------------------------------------------------ distributions */
@@ -645,31 +632,7 @@ typedef struct {
     Term t[NTERM];
     int active[NTERM];
     double coef[NTERM];    /* coded-unit coefficients of active terms (0 otherwise) */
-    int trans;             /* 1 none, 2 log, 3 power */
-    double offset, power;
 } Model;
-
-static double to_model(const Model *m, double y, int *ok)
-{
-    double v = y + m->offset;
-    *ok = 1;
-    if (m->trans == 2 || (m->trans == 3 && m->power == 0)) {
-        if (!(v > 0)) { *ok = 0; return 0; }
-        return log(v);
-    }
-    if (m->trans == 3) {
-        if (!(v > 0)) { *ok = 0; return 0; }
-        return pow(v, m->power);
-    }
-    return y;
-}
-
-static double from_model(const Model *m, double z)
-{
-    if (m->trans == 2 || (m->trans == 3 && m->power == 0)) return exp(z) - m->offset;
-    if (m->trans == 3) return (z > 0 ? pow(z, 1.0 / m->power) : 0) - m->offset;
-    return z;
-}
 
 static double predict_z(const Model *m, const double *x)
 {
@@ -682,7 +645,7 @@ static double predict_z(const Model *m, const double *x)
 
 /* Fits the active set; returns 1 on full rank. */
 static int fit_set(const Model *m, int n, double (*X)[NFAC], const double *z, const int *act,
-                   double *beta, double *sse, double *R, int *p_out)
+                   double *beta, double *sse, int *p_out)
 {
     double A[NTRIAL * NTERM];
     int j, i, p = 0;
@@ -692,7 +655,7 @@ static int fit_set(const Model *m, int n, double (*X)[NFAC], const double *z, co
         p++;
     }
     *p_out = p;
-    return ls_fit(n, p, A, z, beta, sse, R);
+    return ls_fit(n, p, A, z, beta, sse);
 }
 
 static int is_parent_in(const Model *m, const int *act, int j)
@@ -726,29 +689,20 @@ static double partial_p(double sse_small, double sse_big, int dfe_big, double ss
     return f_pvalue(num / (sse_big / dfe_big), 1, dfe_big);
 }
 
-/* Chooses terms: full quadratic (if estimable) or hierarchical stepwise. */
-static void select_terms(Model *m, int n, double (*X)[NFAC], const double *z, int fullq, double sst)
+/* Chooses terms by hierarchical stepwise regression. */
+static void select_terms(Model *m, int n, double (*X)[NFAC], const double *z, double sst)
 {
     double beta[NTERM], sse, sse2;
     int act[NTERM], j, p, iter;
 
     memset(act, 0, sizeof act);
     act[0] = 1;
-    if (fullq) {
-        /* add every term that keeps the model estimable with at least one error dof */
-        for (j = 1; j < m->nterms; j++) {
-            act[j] = 1;
-            if (!fit_set(m, n, X, z, act, beta, &sse, NULL, &p) || p > n - 1) act[j] = 0;
-        }
-        memcpy(m->active, act, sizeof act);
-        return;
-    }
     /* start: intercept and the linear terms that are estimable */
     for (j = 1; j <= m->k; j++) {
         act[j] = 1;
-        if (!fit_set(m, n, X, z, act, beta, &sse, NULL, &p) || p > n) act[j] = 0;
+        if (!fit_set(m, n, X, z, act, beta, &sse, &p) || p > n) act[j] = 0;
     }
-    fit_set(m, n, X, z, act, beta, &sse, NULL, &p);
+    fit_set(m, n, X, z, act, beta, &sse, &p);
     for (iter = 0; iter < 200; iter++) {
         int changed = 0, bestj = -1;
         double bestp = 1.0, bestsse = sse;
@@ -758,7 +712,7 @@ static void select_terms(Model *m, int n, double (*X)[NFAC], const double *z, in
                 int p2; double pv;
                 if (act[j] || !is_parent_in(m, act, j)) continue;
                 act[j] = 1;
-                if (fit_set(m, n, X, z, act, beta, &sse2, NULL, &p2) && p2 <= n - 1) {
+                if (fit_set(m, n, X, z, act, beta, &sse2, &p2) && p2 <= n - 1) {
                     pv = partial_p(sse, sse2, n - p2, sst);
                     if (pv < bestp || (pv == bestp && bestj >= 0 && sse2 < bestsse)) { bestp = pv; bestj = j; bestsse = sse2; }
                 }
@@ -772,7 +726,7 @@ static void select_terms(Model *m, int n, double (*X)[NFAC], const double *z, in
             int p2; double pv;
             if (!act[j] || has_child_in(m, act, j)) continue;
             act[j] = 0;
-            if (fit_set(m, n, X, z, act, beta, &sse2, NULL, &p2)) {
+            if (fit_set(m, n, X, z, act, beta, &sse2, &p2)) {
                 pv = partial_p(sse2, sse, n - p, sst);
                 if (pv > bestp) { bestp = pv; bestj = j; bestsse = sse2; }
             }
@@ -784,33 +738,24 @@ static void select_terms(Model *m, int n, double (*X)[NFAC], const double *z, in
     memcpy(m->active, act, sizeof act);
 }
 
-/* Fits one criterion and fills its ModelFitting and trial CaseStatistics. */
-static int fit_criterion(Model *m, const FactorSet *fs, const AnalysisFactor *af, int n,
-                         double (*X)[NFAC], const double *y, const ModelOptions *opt,
+/* Fits one criterion and fills its R2 and SD of error and the trial batches' actual and predicted values. */
+static int fit_criterion(Model *m, const FactorSet *fs, int n, double (*X)[NFAC], const double *y,
                          ModelFitting *mf, CaseStatistics *cs, char *msg, size_t msglen)
 {
-    double z[NTRIAL], beta[NTERM], R[NTERM * NTERM], sse, sst = 0, mean = 0, ymean = 0;
-    int i, j, p, ok, q;
-    (void)af;
+    double beta[NTERM], sse, sst = 0, mean = 0;
+    int i, j, p, q;
 
     m->k = fs->nfree;
     m->nterms = make_terms(m->k, m->t);
-    m->trans = (opt && (opt->TransformationType == 2 || opt->TransformationType == 3)) ? opt->TransformationType : 1;
-    m->offset = opt ? opt->Offset : 0;
-    m->power = opt ? opt->Power : 1;
     for (i = 0; i < n; i++) {
         if (!isfinite(y[i])) { snprintf(msg, msglen, "Trial batch %d has no valid value.", i + 1); return 0; }
-        z[i] = to_model(m, y[i], &ok);
-        if (!ok) { snprintf(msg, msglen, "Trial batch %d: value %g cannot be transformed.", i + 1, y[i]); return 0; }
-        mean += z[i];
-        ymean += y[i];
+        mean += y[i];
     }
     mean /= n;
-    ymean /= n;
-    for (i = 0; i < n; i++) sst += (z[i] - mean) * (z[i] - mean);
+    for (i = 0; i < n; i++) sst += (y[i] - mean) * (y[i] - mean);
 
-    select_terms(m, n, X, z, opt && opt->ModelSelection == 2, sst);
-    if (!fit_set(m, n, X, z, m->active, beta, &sse, R, &p)) {
+    select_terms(m, n, X, y, sst);
+    if (!fit_set(m, n, X, y, m->active, beta, &sse, &p)) {
         snprintf(msg, msglen, "The model could not be estimated from the trial batches.");
         return 0;
     }
@@ -820,119 +765,12 @@ static int fit_criterion(Model *m, const FactorSet *fs, const AnalysisFactor *af
     if (sse < 0) sse = 0;
     if (sse > sst) sse = sst;
 
-    /* model description */
-    mf->NumTerms = m->nterms;
-    memset(mf->Term1, 0, sizeof mf->Term1);
-    memset(mf->Term2, 0, sizeof mf->Term2);
-    memset(mf->ActivatedTerms, 0, sizeof mf->ActivatedTerms);
-    memset(mf->FittedCoeff, 0, sizeof mf->FittedCoeff);
-    memset(mf->FittedCoeffStats, 0, sizeof mf->FittedCoeffStats);
-    memset(mf->RegressorStats, 0, sizeof mf->RegressorStats);
-    memset(mf->AnalysisVariances, 0, sizeof mf->AnalysisVariances);
-    memset(mf->LackOfFitTest, 0, sizeof mf->LackOfFitTest);
-    for (j = 0; j < m->nterms; j++) {
-        mf->Term1[j] = m->t[j].a >= 0 ? fs->freeidx[m->t[j].a] + 1 : 0;
-        mf->Term2[j] = m->t[j].b >= 0 ? fs->freeidx[m->t[j].b] + 1 : 0;
-        mf->ActivatedTerms[j] = m->active[j];
-        mf->FittedCoeff[j] = (float)m->coef[j];
+    mf->AnalysisVariances[10] = (float)(sst > 0 ? 100.0 * (sst - sse) / sst : 100.0);
+    mf->AnalysisVariances[12] = (float)(n > p ? sqrt(sse / (n - p)) : 0);
+    for (i = 0; i < n; i++) {
+        cs->Actual[i] = (float)y[i];
+        cs->Predicted[i] = (float)predict_z(m, X[i]);
     }
-
-    /* analysis of variance */
-    {
-        int dfr = p - 1, dfe = n - p, dft = n - 1;
-        double ssr = sst - sse, msr = dfr > 0 ? ssr / dfr : 0, mse = dfe > 0 ? sse / dfe : 0;
-        double F = 0, pv = 1, r2 = sst > 0 ? 100.0 * ssr / sst : 100.0, adj = r2, sd = sqrt(mse);
-        if (dfr > 0 && dfe > 0) {
-            if (mse > 1e-13 * (sst > 0 ? sst : 1)) { F = msr / mse; pv = f_pvalue(F, dfr, dfe); }
-            else if (ssr > 0) { F = 1e30; pv = 0; }
-        }
-        if (dfe > 0 && dft > 0 && sst > 0) adj = 100.0 * (1.0 - (sse / dfe) / (sst / dft));
-        float *av = mf->AnalysisVariances;
-        av[0] = (float)dfr; av[1] = (float)dfe; av[2] = (float)dft;
-        av[3] = (float)ssr; av[4] = (float)sse; av[5] = (float)sst;
-        av[6] = (float)msr; av[7] = (float)mse; av[8] = (float)F; av[9] = (float)pv;
-        av[10] = (float)r2; av[11] = (float)adj; av[12] = (float)sd;
-        av[13] = (float)mean; av[14] = (float)(mean != 0 ? 100.0 * sd / fabs(mean) : 0);
-
-        /* coefficient statistics: [0] coefficient, [1] standard error, [2] t, [3] p, [4] VIF-free flag */
-        for (j = 0, q = 0; j < m->nterms; j++) {
-            double e[NTERM], u[NTERM], var = 0, se, tt;
-            int c;
-            if (!m->active[j]) continue;
-            for (c = 0; c < p; c++) e[c] = (c == q) ? 1 : 0;
-            /* diag of (R^T R)^-1: || R^-T e_q ||^2 */
-            solve_rt(p, R, e, u);
-            for (c = 0; c < p; c++) var += u[c] * u[c];
-            se = sqrt(var * mse);
-            tt = se > 0 ? m->coef[j] / se : 0;
-            mf->FittedCoeffStats[0 * NTERM + j] = (float)m->coef[j];
-            mf->FittedCoeffStats[1 * NTERM + j] = (float)se;
-            mf->FittedCoeffStats[2 * NTERM + j] = (float)tt;
-            mf->FittedCoeffStats[3 * NTERM + j] = (float)(dfe > 0 && se > 0 ? f_pvalue(tt * tt, 1, dfe) : 0);
-            mf->FittedCoeffStats[4 * NTERM + j] = 1.0f;
-            q++;
-        }
-
-        /* lack of fit from replicated trial batches */
-        {
-            int grp[NTRIAL], ng = 0, a, b2;
-            double pe = 0;
-            for (a = 0; a < n; a++) grp[a] = -1;
-            for (a = 0; a < n; a++) {
-                double gm = 0; int cnt = 0;
-                if (grp[a] >= 0) continue;
-                for (b2 = a; b2 < n; b2++) {
-                    int same = 1, c;
-                    for (c = 0; c < m->k; c++) if (fabs(X[a][c] - X[b2][c]) > 1e-6) same = 0;
-                    if (same) { grp[b2] = ng; gm += z[b2]; cnt++; }
-                }
-                gm /= cnt;
-                for (b2 = a; b2 < n; b2++) if (grp[b2] == ng) pe += (z[b2] - gm) * (z[b2] - gm);
-                ng++;
-            }
-            {
-                int dfpe = n - ng, dflof = dfe - dfpe;
-                double lof = sse - pe;
-                if (lof < 0) lof = 0;
-                mf->LackOfFitTest[0] = (float)dflof;
-                mf->LackOfFitTest[1] = (float)dfpe;
-                mf->LackOfFitTest[2] = (float)lof;
-                mf->LackOfFitTest[3] = (float)pe;
-                if (dflof > 0) mf->LackOfFitTest[4] = (float)(lof / dflof);
-                if (dfpe > 0) mf->LackOfFitTest[5] = (float)(pe / dfpe);
-                if (dflof > 0 && dfpe > 0 && pe > 0) {
-                    double fl = (lof / dflof) / (pe / dfpe);
-                    mf->LackOfFitTest[6] = (float)fl;
-                    mf->LackOfFitTest[7] = (float)f_pvalue(fl, dflof, dfpe);
-                } else {
-                    mf->LackOfFitTest[7] = 1.0f;
-                }
-            }
-        }
-
-        /* per trial batch: actual, predicted; details: residual, leverage, standardized residual, Cook's D */
-        memset(cs, 0, sizeof(*cs));
-        for (i = 0; i < n; i++) {
-            double zp = predict_z(m, X[i]), f[NTERM], u[NTERM], h = 0, res, sres = 0, cook = 0;
-            int c;
-            for (j = 0, c = 0; j < m->nterms; j++)
-                if (m->active[j]) f[c++] = term_value(&m->t[j], X[i]);
-            solve_rt(p, R, f, u);
-            for (c = 0; c < p; c++) h += u[c] * u[c];
-            res = z[i] - zp;
-            if (mse > 0 && h < 1) {
-                sres = res / sqrt(mse * (1 - h));
-                cook = sres * sres * h / (p * (1 - h));
-            }
-            cs->Actual[i] = (float)y[i];
-            cs->Predicted[i] = (float)from_model(m, zp);
-            cs->StatDetails[0 * NTRIAL + i] = (float)res;
-            cs->StatDetails[1 * NTRIAL + i] = (float)h;
-            cs->StatDetails[2 * NTRIAL + i] = (float)sres;
-            cs->StatDetails[3 * NTRIAL + i] = (float)cook;
-        }
-    }
-    (void)ymean;
     return 1;
 }
 
@@ -992,7 +830,7 @@ typedef struct {
 
 /* Overall desirability at coded x; D in 0..1; g is the search objective (D plus a small
  * arithmetic-mean term that gives direction where D is zero), -1 if the mix cannot be made. */
-static double evaluate(Problem *pb, const double *x, double *D, double *pred, double *dj)
+static double evaluate(Problem *pb, const double *x, double *D, double *pred)
 {
     double val[NFAC], lsum = 0, asum = 0, dd;
     AnalysisBatch b;
@@ -1002,10 +840,9 @@ static double evaluate(Problem *pb, const double *x, double *D, double *pred, do
     decode(pb->af, pb->fs, x, val);
     if (!proportion(pb->af, pb->fs, val, &b, msg, sizeof msg)) { *D = 0; return -1; }
     for (j = 0; j < pb->nc; j++) {
-        double y = from_model(&pb->models[j], predict_z(&pb->models[j], x)), d = curve_value(&pb->curves[j], y);
+        double y = predict_z(&pb->models[j], x), d = curve_value(&pb->curves[j], y);
         double w = pb->curves[j].w;
         if (pred) pred[j] = y;
-        if (dj) dj[j] = d;
         if (w <= 0) continue;
         asum += w * d;
         if (d <= 0) zero = 1;
@@ -1020,7 +857,7 @@ static double evaluate(Problem *pb, const double *x, double *D, double *pred, do
 static double polish(Problem *pb, double *x, double *Dout)
 {
     int k = pb->fs->nfree, c, s, budget = 4000;
-    double step = 0.25, D, g = evaluate(pb, x, &D, NULL, NULL), xt[NFAC];
+    double step = 0.25, D, g = evaluate(pb, x, &D, NULL), xt[NFAC];
     while (step > 1e-4 && budget > 0) {
         int improved = 0;
         for (c = 0; c < k && budget > 0; c++)
@@ -1029,7 +866,7 @@ static double polish(Problem *pb, double *x, double *Dout)
                 memcpy(xt, x, sizeof(double) * k);
                 xt[c] = fmin(1.0, fmax(-1.0, x[c] + s * step));
                 if (xt[c] == x[c]) continue;
-                gt = evaluate(pb, xt, &Dt, NULL, NULL);
+                gt = evaluate(pb, xt, &Dt, NULL);
                 budget--;
                 if (gt > g + 1e-12) { g = gt; D = Dt; memcpy(x, xt, sizeof(double) * k); improved = 1; break; }
             }
@@ -1108,9 +945,7 @@ EXPORT int32_t pccmixopt(int32_t aiNumTrialBatches, int32_t aiNumCriteria, int32
     /* model fits */
     for (j = 0; j < nc; j++) {
         for (i = 0; i < n; i++) y[i] = aoTrialBatches[i].CriterionValues[j];
-        if (!fit_criterion(&models[j], &fs, aoAnalysisFactors, n, X, y,
-                           aoModelOptions ? &aoModelOptions[j] : NULL,
-                           &aoModelFitting[j], &aoTrialBatchCaseStats[j], msg, sizeof msg)) {
+        if (!fit_criterion(&models[j], &fs, n, X, y, &aoModelFitting[j], &aoTrialBatchCaseStats[j], msg, sizeof msg)) {
             snprintf(full, sizeof full, "Criterion %d: %s", j + 1, msg);
             set_event(aoFortranEvent, src, 7, full);
             return 0;
@@ -1148,13 +983,13 @@ EXPORT int32_t pccmixopt(int32_t aiNumTrialBatches, int32_t aiNumCriteria, int32
                 if (levels) { cd->x[c] = -1.0 + 2.0 * (r % levels) / (levels - 1); r /= levels; }
                 else cd->x[c] = 2.0 * rng_uniform() - 1.0;
             }
-            cd->g = evaluate(&pb, cd->x, &cd->D, NULL, NULL);
+            cd->g = evaluate(&pb, cd->x, &cd->D, NULL);
             npool++;
         }
         for (i = 0; i < n; i++) {
             Cand *cd = &pool[npool];
             for (c = 0; c < k; c++) cd->x[c] = fmin(1.0, fmax(-1.0, X[i][c]));
-            cd->g = evaluate(&pb, cd->x, &cd->D, NULL, NULL);
+            cd->g = evaluate(&pb, cd->x, &cd->D, NULL);
             npool++;
         }
         qsort(pool, npool, sizeof(Cand), cmp_cand);
@@ -1197,20 +1032,15 @@ EXPORT int32_t pccmixopt(int32_t aiNumTrialBatches, int32_t aiNumCriteria, int32
     free(pool);
 
     memset(aoAnalysisBatches, 0, sizeof(AnalysisBatch) * NOPT);
-    if (aoOptimizedMixesCaseStats) memset(aoOptimizedMixesCaseStats, 0, sizeof(CaseStatistics) * NCRIT);
     for (i = 0; i < nchosen; i++) {
         AnalysisBatch *b = &aoAnalysisBatches[i];
-        double val[NFAC], D, pred[NCRIT], dj[NCRIT];
-        evaluate(&pb, chosen[i].x, &D, pred, dj);
+        double val[NFAC], D, pred[NCRIT];
+        evaluate(&pb, chosen[i].x, &D, pred);
         decode(aoAnalysisFactors, &fs, chosen[i].x, val);
         if (!proportion(aoAnalysisFactors, &fs, val, b, msg, sizeof msg)) continue; /* cannot happen: D > 0 */
         b->MixID = i + 1;
         for (c = 0; c < fs.nf; c++) b->FactorValues[c] = (float)val[c];
-        for (j = 0; j < nc; j++) {
-            b->CriterionValues[j] = (float)pred[j];
-            b->Desirability[j] = (float)(100.0 * dj[j]);
-            if (aoOptimizedMixesCaseStats) aoOptimizedMixesCaseStats[j].Predicted[i] = (float)pred[j];
-        }
+        for (j = 0; j < nc; j++) b->CriterionValues[j] = (float)pred[j];
         b->OverallDesirability = (float)(100.0 * D);
     }
     *aiNumMixes = nchosen;

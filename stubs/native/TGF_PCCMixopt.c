@@ -833,7 +833,7 @@ static double mix_wc(const VirtualMix *mx)
     return wc;
 }
 
-/* Conversions between compressive strength and the other strength types (psi). */
+/* Conversion of compressive strength to the other strength types (psi). */
 static double from_compressive(int type, double fc)
 {
     switch (type) {
@@ -842,18 +842,6 @@ static double from_compressive(int type, double fc)
     case ST_SPLIT: return 6.7 * sqrt(fc);
     default: return fc;
     }
-}
-
-static double to_compressive(int type, double f)
-{
-    double k;
-    switch (type) {
-    case ST_FLEX_THIRD: k = 7.5; break;
-    case ST_FLEX_CENTER: k = 1.15 * 7.5; break;
-    case ST_SPLIT: k = 6.7; break;
-    default: return f;
-    }
-    return (f / k) * (f / k);
 }
 
 /* Strength (psi) of the mix's type at its age; <= 0 on failure. */
@@ -926,15 +914,7 @@ TGF_EXPORT int TGF_CALL TGF_PCCMIXOPT_MOD_mp_VBSTRENGTHWITHDATA(VirtualMix *mix,
                   (double)mix->WaterToCement, (double)test->WaterToCement);
         return TGF_ERR_INPUT;
     }
-    if (test->StrengthType >= 1 && test->StrengthType <= 4 && test->StrengthType != type) {
-        /* types differ: calibrate in compressive terms */
-        double meas_c = to_compressive(test->StrengthType, test->Strength);
-        double fcref = model_strength(test, ST_COMPRESSIVE, test->Age > 0 ? test->Age : age);
-        double fc = model_strength(mix, ST_COMPRESSIVE, age) * meas_c / fcref;
-        f = from_compressive(type, fc);
-    } else {
-        f *= test->Strength / fref;
-    }
+    f *= test->Strength / fref;
     mix->Strength = (float)f;
     clear_event(ev);
     return TGF_OK;
