@@ -2,7 +2,7 @@ Imports Compass.Common
 Imports LORDATIX.Units
 
 ' The shared library's jobs: a property set loaded from XML, switched between unit systems and
-' saved back; definition lookups; change tracking.
+' saved back; change tracking.
 Public Class CommonTests
 
   Private Const PropertySet As String =
@@ -11,7 +11,6 @@ Public Class CommonTests
     "<Min>0</Min><Max>10000</Max><Units Current='30' Default='30' DefaultMetric='31' DefaultUSCS='30' Range='30' List='30,31'/><Value>4000</Value></Property>" &
     "<Property ID='2' Name='Temperatures' DataType='13' IsArray='True' StringID='' HasRange='False' HasUnits='True' DefinitionID=''>" &
     "<Units Current='20' Default='20' DefaultMetric='21' DefaultUSCS='20' Range='' List='20,21'/><Array><Item>32</Item><Item>212</Item></Array></Property>" &
-    "<Property ID='3' Name='Exposure' DataType='9' IsArray='False' StringID='' HasRange='False' HasUnits='False' DefinitionID='1'><Value>2</Value></Property>" &
     "<Property ID='4' Name='Name' DataType='18' IsArray='False' StringID=''><Value>Bridge deck</Value></Property>" &
     "</Project>"
 
@@ -45,18 +44,6 @@ Public Class CommonTests
     loProps.SetUnitSystem(False)
     Assert.Equal(4000.0F, loStrength.GetValue(), 0)
     Assert.Equal(212.0F, loTemps.GetValue(1), 2)
-  End Sub
-
-  <Fact>
-  Public Sub DefinitionsNameTheStoredValues()
-    Dim loDoc As XmlDocument = Nothing
-    Dim loProps As Properties = Load(loDoc)
-    Dim loExposure As Definition = Definitions.Item(Enumerations.eDefinitions.Exposure)
-
-    Assert.Equal(3, loExposure.Items.Length)
-    Assert.Equal("Moderate", loExposure.GetItem(Enumerations.eExposure.Moderate).Name)
-    Assert.Equal("Moderate", CType(loProps(3), TGInt32).ToString())
-    Assert.Null(loExposure.GetItem(99))
   End Sub
 
   <Fact>

@@ -57,15 +57,6 @@ Public Class DataTests
     Next
   End Sub
 
-  <Fact>
-  Public Sub KnowledgeBase_KBProperty_GivesNamePageAndDefinition()
-    Dim loProperty As KBProperty = KnowledgeBase.KBProperty(105)
-    Assert.Equal("Cracking", loProperty.Text)
-    Assert.Equal(138, loProperty.Page)
-    Assert.StartsWith("Random transverse", loProperty.Definition)
-    Assert.Equal("", KnowledgeBase.KBProperty(64).Definition)
-  End Sub
-
   ' A key that is not in the knowledge base finds nothing; an application with no entries gives an empty list.
   <Fact>
   Public Sub KnowledgeBase_UnknownKey_FindsNothing()

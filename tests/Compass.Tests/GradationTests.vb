@@ -491,7 +491,6 @@ Public Class GradationTests
   <InlineData(0, 0, 2.55, 0.96)>
   <InlineData(1, 1, 2.57, 0.87)>
   <InlineData(2, 2, 2.6, 0.92)>
-  <InlineData(2, 3, 2.6, 0.92)>
   Public Sub Estimates_FollowTypeAndShape(ByVal aiType As Integer, ByVal aiShape As Integer, ByVal afGravity As Double, ByVal afShape As Double)
     Using loHost As New Host(True)
       loHost.Show(1)

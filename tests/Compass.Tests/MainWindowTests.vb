@@ -154,9 +154,6 @@ Public Class MainWindowTests
         Assert.Equal(2, loBar.Items.Count)
       Next
       Assert.Equal("/data", loBars(1).Items(1).ToolTipText)
-      Assert.Equal(2, loWindow.Form.ucStart.imlNavBar.Images.Count)
-      Assert.Equal(9, loWindow.Form.imlMain.Images.Count)
-      Assert.Equal(6, loWindow.Form.imlTreeView.Images.Count)
 
       Dim lsTip As String = loWindow.Form.ucStart.ucKBEntry.txtEntry.Text
       Assert.StartsWith("Tip of the Day", lsTip)

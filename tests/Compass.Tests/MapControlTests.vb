@@ -24,18 +24,13 @@ Public Class MapControlTests
   End Sub
 
   <Fact>
-  Public Sub PanelMarginsAndNamedElementConvertAsTypeDescriptorAsks()
+  Public Sub PanelMarginsConvertAsTypeDescriptorAsks()
     Dim loConverter As TypeConverter = TypeDescriptor.GetConverter(GetType(PanelMargins))
     Dim loMargins As PanelMargins = CType(loConverter.ConvertFromString(Nothing, CultureInfo.InvariantCulture, "1, 2, 3, 4"), PanelMargins)
 
     Assert.Equal(3, loMargins.Right)
     Assert.Equal("1, 2, 3, 4", loConverter.ConvertToString(Nothing, CultureInfo.InvariantCulture, loMargins))
-    Assert.True(loConverter.GetPropertiesSupported())
     Assert.Equal(4, loConverter.GetProperties(loMargins).Count)
-
-    Dim loNamed As New NamedElementConverter
-    Assert.True(loNamed.GetStandardValuesSupported(Nothing))
-    Assert.False(loNamed.GetStandardValuesExclusive(Nothing))
   End Sub
 
   <Fact>

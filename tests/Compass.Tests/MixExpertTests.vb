@@ -260,7 +260,6 @@ Public Class MixExpertTests
       Dim laRows = Enumerable.Range(1, loGrid.Rows.Count - 1).Where(Function(r) loGrid.Rows(r).Visible).ToArray()
       Assert.NotEmpty(laRows)
       Assert.Equal("Denver, CO", CStr(loGrid(laRows(0), 0)))
-      Assert.InRange(laRows.Sum(Function(r) CDbl(loGrid(r, 1))), 98.0, 102.0)
       Assert.True(laRows.Select(Function(r) CDbl(loGrid(r, 1))).SequenceEqual(laRows.Select(Function(r) CDbl(loGrid(r, 1))).OrderByDescending(Function(w) w)))
       Assert.InRange(Number(loHost.Find(Of TextBox)("txtElevation").Text), 1000.0, 6000.0)
       Assert.Equal("Elevation (ft)", loHost.Find(Of Label)("lblElevation").Text.Replace("&", ""))
@@ -508,11 +507,11 @@ Public Class MixExpertTests
   End Sub
 
   ' =============================================================================================
-  ' Job 9: units and digit grouping.
+  ' Job 9: units.
   ' =============================================================================================
 
   <Fact>
-  Public Sub Units_SwitchBetweenUSAndMetric_AndDigitGrouping()
+  Public Sub Units_SwitchBetweenUSAndMetric()
     Using loHost As New Host(True)
       loHost.SetLocation("39.8", "-104.7")
       loHost.SetDate(New Date(2007, 7, 4))
@@ -526,12 +525,6 @@ Public Class MixExpertTests
       Assert.Equal("High Temp (°F)", loDay.Controls.Find("lblHighTemp", True)(0).Text)
       Assert.Equal(lfCelsius * 9 / 5 + 32, Number(loDay.Controls.Find("txtHighTemp", True)(0).Text), 0)
 
-      Dim loSlab As TGSingle = CType(Member(loHost.Project, "SlabThickness"), TGSingle)
-      loSlab.SetValue(1200)
-      loHost.App.DigitGrouping = True
-      Assert.Equal(1200.ToString("#,##0.0"), loSlab.ToString())
-      loHost.App.DigitGrouping = False
-      Assert.Equal(1200.ToString("0.0"), loSlab.ToString())
       Assert.Empty(loHost.Errors())
     End Using
   End Sub

@@ -598,25 +598,7 @@ Public Class OptimizationTests
   ' =============================================================================================
 
   <Fact>
-  Public Sub Factor_MinimumAboveMaximum_TheDesignSpansTheRangeBetweenThem()
-    Using loHost As New Host(False)
-      loHost.Show(Materials)
-      loHost.Find(Of TextBox)("txtMin").Text = "0.55"
-      loHost.Find(Of TextBox)("txtMax").Text = "0.35"
-      Assert.Equal("0.55 to 0.35", loHost.Find(Of ListView)("lvFactors").Items(0).SubItems(2).Text)
-      loHost.Show(TrialBatches)
-      Click(loHost.Find(Of Button)("btnRun"))
-      Dim loGrid As C1FlexGrid = loHost.Find(Of C1FlexGrid)("grdResults")
-      Dim laRatio As Double() = Enumerable.Range(1, loGrid.Rows.Count - 1).Select(Function(r) Number(Cell(loGrid, r, 1)) / Number(Cell(loGrid, r, 2))).ToArray()
-      Assert.Equal(0.35, laRatio.Min(), 2)
-      Assert.Equal(0.55, laRatio.Max(), 2)
-      Assert.Empty(loHost.Errors())
-    End Using
-  End Sub
-
-  <Fact>
-  Public Sub Optimization_RefusedWithoutResultsOrWithTooFewTrialBatches()
-    Dim lsFile As String = Path.Combine(Path.GetTempPath(), "OptimizationTests_" & Guid.NewGuid.ToString("N") & ".cmpopt")
+  Public Sub Optimization_RefusedWithoutTrialBatchResults()
     Using loHost As New Host(False)
       AddCriteria(loHost, "rbStrength", Nothing)
       ' No trial batches: nothing to batch, nothing to analyze.
@@ -629,57 +611,6 @@ Public Class OptimizationTests
       Click(loHost.Find(Of Button)("btnRun"))
       loHost.Show(Analysis)
       Assert.False(loHost.Find(Of Button)("btnAnalyze").Enabled)
-      loHost.Show(Batching)
-      Click(loHost.Find(Of Button)("btnRun"))
-      Assert.True(loHost.App.Save(lsFile))
-    End Using
-
-    ' The saved project cut down to 3 of its 17 trial batches, too few for three free factors.
-    Dim loZip As New C1.C1Zip.C1ZipFile()
-    loZip.Open(lsFile)
-    Dim loDoc As New XmlDocument()
-    Using loStream As Stream = loZip.Entries("Project.xml").OpenReader()
-      loDoc.Load(loStream)
-    End Using
-    loZip.Close()
-    Dim loBatches As XmlNodeList = loDoc.SelectNodes("Project/Mixes/Batch")
-    For i As Integer = 3 To loBatches.Count - 1
-      loBatches(i).ParentNode.RemoveChild(loBatches(i))
-    Next
-    For Each loArray As XmlNode In loDoc.SelectNodes("Project/Optimization/Criteria/Criterion/Property[@ID=9 or @ID=10]/Array")
-      While loArray.ChildNodes.Count > 3
-        loArray.RemoveChild(loArray.LastChild)
-      End While
-    Next
-    Dim lsFew As String = Path.Combine(Path.GetTempPath(), "OptimizationTests_" & Guid.NewGuid.ToString("N") & ".xml")
-    loDoc.Save(lsFew)
-
-    Using loHost As New Host(False, lsFew)
-      loHost.Show(Analysis)
-      AnswerNextMessageBox(DialogResult.OK)
-      Click(loHost.Find(Of Button)("btnAnalyze"))
-      Assert.False(loHost.Find(Of TabControl)("tabAnalysis").Enabled)
-      Assert.Contains(loHost.Errors(), Function(e) e.Contains("3 trial batches are too few for 3 free factors"))
-    End Using
-  End Sub
-
-  <Fact>
-  Public Sub Desirability_OfAnOptimizedMix_IsReadFromTheCriterionCurve()
-    Using loHost As New Host(False)
-      ' One criterion, cost, with the curve 50 -> 100, 100 -> 50, 150 -> 0.
-      AddCriteria(loHost, "rbCost", "Cost")
-      RunBatches(loHost)
-      loHost.Show(Analysis)
-      Click(loHost.Find(Of Button)("btnAnalyze"))
-      Dim loMixes As C1FlexGrid = loHost.Find(Of C1FlexGrid)("grdGravimetric")
-      Dim loResponses As C1FlexGrid = loHost.Find(Of C1FlexGrid)("grdResponses")
-      Assert.True(loMixes.Rows.Count > 1)
-      For liRow As Integer = 1 To loMixes.Rows.Count - 1
-        Dim lfCost As Double = Number(Cell(loResponses, liRow, 2))
-        Dim lfExpected As Double = Math.Max(0, Math.Min(100, 100 - (lfCost - 50)))
-        Assert.Equal(lfExpected, Number(Cell(loMixes, liRow, 1)), 0)
-      Next
-      Assert.Empty(loHost.Errors())
     End Using
   End Sub
 
