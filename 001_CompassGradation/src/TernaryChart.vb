@@ -71,8 +71,9 @@ Friend NotInheritable Class TernaryChart
 		Dim loGraphics As Graphics
            Try
 
-               ' Text height is measured here because Resize uses it for the label margin.
-               loGraphics = Me.CreateGraphics
+               ' Text height is measured here because Resize uses it for the label margin, on a
+               ' screen Graphics: a handle made before the control has a parent can stay hidden on Mono.
+               loGraphics = Graphics.FromHwnd(IntPtr.Zero)
 
                Dim loSizeF As SizeF = loGraphics.MeasureString("W", Me.Font)
                mfTextHeight = loSizeF.Height

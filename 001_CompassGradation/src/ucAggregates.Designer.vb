@@ -130,7 +130,6 @@ Partial Friend NotInheritable Class ucAggregates
         'cboType
         '
         Me.cboType.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.cboType.ItemHeight = 13
         Me.cboType.Location = New System.Drawing.Point(125, 70)
         Me.cboType.Name = "cboType"
         Me.cboType.Size = New System.Drawing.Size(121, 21)
@@ -349,7 +348,6 @@ Partial Friend NotInheritable Class ucAggregates
         'cboAggregateShape
         '
         Me.cboAggregateShape.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.cboAggregateShape.ItemHeight = 13
         Me.cboAggregateShape.Location = New System.Drawing.Point(140, 5)
         Me.cboAggregateShape.Name = "cboAggregateShape"
         Me.cboAggregateShape.Size = New System.Drawing.Size(146, 21)

@@ -247,6 +247,11 @@ Partial Class ucAggregates
         ' Sieve i sits at grid row i + 1 because row 0 is the header, so Row - 1 is the sieve
         ' index.
         moAggregate.Sieves.RemoveAt(Me.grdSieves.Row - 1)
+        If moAggregate.UsePercentPassing.GetValue = True Then
+            moAggregate.Sieves.CalculatePercentRetained()
+        Else
+            moAggregate.Sieves.CalculatePercentPassing()
+        End If
         goStatus.Changed = True
         Me.LoadSieveGrid()
         ' If the reload left the cursor on the Total row, it moves up to the last sieve.

@@ -116,7 +116,6 @@ Partial Class ucAggregate
 		'cboCoarseSize
 		'
 		Me.cboCoarseSize.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-		Me.cboCoarseSize.ItemHeight = 13
 		Me.cboCoarseSize.Location = New System.Drawing.Point(190, 55)
 		Me.cboCoarseSize.Name = "cboCoarseSize"
 		Me.cboCoarseSize.Size = New System.Drawing.Size(235, 21)

@@ -785,6 +785,8 @@ Namespace Dundas.Gauges.WinControl
       If moMajorTickMark.Placement = moLabelStyle.Placement Then
         lfOuterEdge = Math.Max(lfHalf, lfHalf + moMajorTickMark.Length * lfUnit)
       End If
+      ' Numbers beside the scale also clear the numbers of any scale drawn across this position.
+      If moLabelStyle.Placement <> Placement.Cross Then lfOuterEdge = Math.Max(lfOuterEdge, aoGauge.CrossLabelReach(g, mfPosition))
       Using loTextBrush As New SolidBrush(Owner.ForeColor), loFormat As New StringFormat
         loFormat.Alignment = StringAlignment.Center
         loFormat.LineAlignment = StringAlignment.Center
@@ -1265,6 +1267,26 @@ Namespace Dundas.Gauges.WinControl
       Else
         Return RectangleF.FromLTRB(afAcrossFrom, afAlongFrom, afAcrossTo, afAlongTo)
       End If
+    End Function
+
+    ''' <summary>How far the numbers of scales placed across a position reach to either side, in pixels.</summary>
+    Friend Function CrossLabelReach(ByVal g As Graphics, ByVal afPosition As Single) As Single
+      Dim lfReach As Single
+      Dim loSize As SizeF
+
+      For Each loScale As LinearScale In moScales
+        If loScale.Position = afPosition AndAlso loScale.LabelStyle.Placement = Placement.Cross Then
+          For Each ldValue As Double In New Double() {loScale.Minimum, loScale.Maximum}
+            loSize = g.MeasureString(Math.Round(ldValue, 6).ToString("0.##"), loScale.LabelStyle.Font)
+            If meOrientation = GaugeOrientation.Horizontal Then
+              lfReach = Math.Max(lfReach, loSize.Height / 2)
+            Else
+              lfReach = Math.Max(lfReach, loSize.Width / 2)
+            End If
+          Next
+        End If
+      Next
+      Return lfReach
     End Function
 
     Private Sub AxisEnds(ByVal aoRect As RectangleF, ByRef afLow As Single, ByRef afHigh As Single)

@@ -182,17 +182,21 @@ Public Class GradationTests
       loHost.Find(Of ComboBox)("cboType").SelectedIndex = 2
       Assert.Contains("Sand (Fine)", loList.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text))
 
-      ' Fine: specific gravity estimate 2.60, so packing density = 1601.8 / 2600.
-      Assert.Equal("0.616", loHost.Find(Of TextBox)("txtPDEstimated").Text)
-      ' Round: loose unit weight = compacted x 0.96 = 1537.8 kg/m3, voids ratio = 2600 / 1537.8 - 1.
+      ' The specific gravity on the page (2.65) counts, so packing density = 1601.8 / 2650.
+      Assert.Equal("0.604", loHost.Find(Of TextBox)("txtPDEstimated").Text)
+      ' Round: loose unit weight = compacted x 0.96 = 1537.8 kg/m3, voids ratio = 2650 / 1537.8 - 1.
       loHost.Find(Of ComboBox)("cboAggregateShape").SelectedIndex = 0
       Assert.EndsWith("1,538", loHost.Find(Of RadioButton)("rbLooseWeightEstimated").Text)
-      Assert.Equal("0.691", loHost.Find(Of TextBox)("txtVREstimated").Text)
-      ' A new compacted unit weight moves both estimates: 1700 x 0.96 = 1632, 2600 / 1632 - 1, 1700 / 2600.
+      Assert.Equal("0.723", loHost.Find(Of TextBox)("txtVREstimated").Text)
+      ' A new compacted unit weight moves both estimates: 1700 x 0.96 = 1632, 2650 / 1632 - 1, 1700 / 2650.
       loHost.Find(Of TextBox)("txtCompactedWeight").Text = "1700"
       Assert.EndsWith("1,632", loHost.Find(Of RadioButton)("rbLooseWeightEstimated").Text)
-      Assert.Equal("0.593", loHost.Find(Of TextBox)("txtVREstimated").Text)
-      Assert.Equal("0.654", loHost.Find(Of TextBox)("txtPDEstimated").Text)
+      Assert.Equal("0.624", loHost.Find(Of TextBox)("txtVREstimated").Text)
+      Assert.Equal("0.642", loHost.Find(Of TextBox)("txtPDEstimated").Text)
+      ' A typed specific gravity moves them too: 2700 / 1632 - 1, 1700 / 2700.
+      loHost.Find(Of TextBox)("txtSpecificGravity").Text = "2.7"
+      Assert.Equal("0.654", loHost.Find(Of TextBox)("txtVREstimated").Text)
+      Assert.Equal("0.630", loHost.Find(Of TextBox)("txtPDEstimated").Text)
 
       ' Copy, then remove the copy after confirming.
       Click(loHost.Find(Of Button)("btnCopy"))
@@ -302,7 +306,15 @@ Public Class GradationTests
   <Fact>
   Public Sub Analysis_ThreeAggregates_TernaryChartsAndCustomPoint()
     Using loHost As New Host(True, MakeProject("3", Pile("Stone", 1, Stone), Pile("Pea Gravel", 2, PeaGravel), Pile("Sand", 3, Sand)))
-      loHost.Show(2)
+      ' The analysis page is shown with two aggregates checked, then the third is checked: the
+      ' picker takes the gauge's place on screen.
+      For Each lbChecked As Boolean In {False, True}
+        loHost.Show(1)
+        loHost.Find(Of ListView)("lvAggregates").Items.Cast(Of ListViewItem)().First(Function(i) i.Text.StartsWith("Sand")).Checked = lbChecked
+        loHost.Show(2)
+      Next
+      Dim loPicker As Control = loHost.Find(Of Control)("chartTernaryCustom")
+      Assert.Equal(loPicker.Parent.PointToScreen(loPicker.Location), loPicker.PointToScreen(Point.Empty))
       Dim loGrid As C1FlexGrid = loHost.Find(Of C1FlexGrid)("grdProportions")
       Assert.Equal(New String() {"tbpTernaryVoids", "tbpTernaryPacking", "tbpWorkability", "tbpPercentRetained", "tbpPowerChart"}, Tabs(loHost))
       Assert.InRange(Proportions(loGrid, 1).Values.Sum(), 99.0, 101.0)
@@ -485,14 +497,15 @@ Public Class GradationTests
   ' The rules the jobs rest on.
   ' =============================================================================================
 
-  ' Specific gravity estimate by type (coarse 2.55, intermediate 2.57, fine 2.60) and loose unit
-  ' weight by shape (round 0.96, angular 0.87, combination and unknown 0.92 of compacted).
+  ' Loose unit weight by shape (round 0.96, angular 0.87, combination and unknown 0.92 of
+  ' compacted); whatever the type, the packing estimates use the specific gravity on the page (2.65).
   <Theory>
-  <InlineData(0, 0, 2.55, 0.96)>
-  <InlineData(1, 1, 2.57, 0.87)>
-  <InlineData(2, 2, 2.6, 0.92)>
-  <InlineData(2, 3, 2.6, 0.92)>
-  Public Sub Estimates_FollowTypeAndShape(ByVal aiType As Integer, ByVal aiShape As Integer, ByVal afGravity As Double, ByVal afShape As Double)
+  <InlineData(0, 0, 0.96)>
+  <InlineData(1, 1, 0.87)>
+  <InlineData(2, 2, 0.92)>
+  <InlineData(2, 3, 0.92)>
+  Public Sub Estimates_FollowTypeAndShape(ByVal aiType As Integer, ByVal aiShape As Integer, ByVal afShape As Double)
+    Const lfGravity As Double = 2.65
     Using loHost As New Host(True)
       loHost.Show(1)
       loHost.Find(Of ComboBox)("cboType").SelectedIndex = aiType
@@ -500,8 +513,8 @@ Public Class GradationTests
       loHost.Find(Of TextBox)("txtCompactedWeight").Text = "1700"
       Dim lfLoose As Double = 1700 * afShape
       Assert.EndsWith(lfLoose.ToString("n0"), loHost.Find(Of RadioButton)("rbLooseWeightEstimated").Text)
-      Assert.Equal((1000 * afGravity / lfLoose - 1).ToString("0.000"), loHost.Find(Of TextBox)("txtVREstimated").Text)
-      Assert.Equal((1700 / (1000 * afGravity)).ToString("0.000"), loHost.Find(Of TextBox)("txtPDEstimated").Text)
+      Assert.Equal((1000 * lfGravity / lfLoose - 1).ToString("0.000"), loHost.Find(Of TextBox)("txtVREstimated").Text)
+      Assert.Equal((1700 / (1000 * lfGravity)).ToString("0.000"), loHost.Find(Of TextBox)("txtPDEstimated").Text)
     End Using
   End Sub
 
@@ -519,6 +532,12 @@ Public Class GradationTests
         Assert.Equal(lfExpected(liRow - 1), Number(Cell(loGrid, liRow, 3)), 3)
       Next
       Assert.Equal(100.0, Number(Cell(loGrid, 13, 2)))
+      ' Removing the 25 mm sieve (13 retained): 19 mm passes 100 - 7, the total is 87.
+      loHost.Find(Of TabControl)("tabAggregate").SelectedIndex = 2
+      loGrid.Row = 2
+      Click(loHost.Find(Of Button)("btnRemoveSieve"))
+      Assert.Equal(93.0, Number(Cell(loGrid, 2, 3)), 3)
+      Assert.Equal(87.0, Number(Cell(loGrid, 12, 2)))
     End Using
   End Sub
 
