@@ -164,9 +164,8 @@ Module Report
 					.Cols(1).TextAlign = C1.Win.C1FlexGrid.TextAlignEnum.RightCenter
 					.Cols(2).TextAlign = C1.Win.C1FlexGrid.TextAlignEnum.RightCenter
 
-					' One header row plus one row per sieve. The last of these rows is then given
-					' the total.
-					.Rows.Count = 1 + loAgg.Sieves.Count
+					' Header, one row per sieve, and a total row.
+					.Rows.Count = 2 + loAgg.Sieves.Count
 					.Rows.Fixed = 1
 
 					.Item(0, 0) = "Sieve"

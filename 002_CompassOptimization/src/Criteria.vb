@@ -73,6 +73,7 @@ Friend NotInheritable Class Criteria
 		lsKey = System.Guid.NewGuid.ToString
 		Me.Dictionary.Add(lsKey, New Criterion(lsKey, goXMLBlank.SelectSingleNode( _
 		 "Blank/Criterion[Property[@ID=8]/Value=" & CType(aiCriterionType, Integer) & "]")))
+		Item(lsKey).SetUnitSystem(gbMetric)
 		Return lsKey
 	End Function
 #Region "Access"

@@ -86,6 +86,8 @@ Namespace LORDATIX.Units
         GravimetricDosageExcessBatchingAltUS = 170
         DollarsPerLiter = 191
         GravimetricDosageExcessBatchingAltMetrics = 191
+        DollarsPerCubicYard = 171
+        DollarsPerCubicMeter = 192
     End Enum
 
     ''' <summary>
@@ -270,6 +272,8 @@ Namespace LORDATIX.Units
                 ' Cost per volume, base dollar per cubic metre
                 Register(eUnit.DollarsPerGallon, "dollars per gallon", "$/gal", False, 0, 2, "cost per volume", 1 / GALLON)
                 Register(eUnit.DollarsPerLiter, "dollars per liter", "$/L", True, 0, 2, "cost per volume", 1000)
+                Register(eUnit.DollarsPerCubicYard, "dollars per cubic yard", "$/yd³", False, 0, 2, "cost per volume", 1 / CUBIC_YARD)
+                Register(eUnit.DollarsPerCubicMeter, "dollars per cubic meter", "$/m³", True, 0, 2, "cost per volume", 1)
             End SyncLock
         End Sub
 

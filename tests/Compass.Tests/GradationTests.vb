@@ -460,6 +460,8 @@ Public Class GradationTests
     For Each lsExpected As String In {"COMPASS Gradation Report", "Printed", "Stone (Coarse)", "Pea Gravel (Intermediate)", "Sand (Fine)", "Compacted Unit Weight", "Proportions as Percentage of Mass", "Packing", "Voids Ratio", "Coarseness Factor Chart"}
       Assert.Contains(lsExpected, lsText)
     Next
+    ' The sand's sieve table keeps its last sieve (3 retained, 1 passing) above the Total row.
+    Assert.Matches("\(#200\) +3\.0 +1\.0", lsText)
     ' One page per aggregate, the analysis pages and the two ternary charts as images.
     Dim loImages As Process = Process.Start(New ProcessStartInfo("pdfimages", "-list """ & lsReport & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
     Dim lsImages As String = loImages.StandardOutput.ReadToEnd()

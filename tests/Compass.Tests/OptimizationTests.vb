@@ -342,7 +342,7 @@ Public Class OptimizationTests
       Dim loGrid As C1FlexGrid = loHost.Find(Of C1FlexGrid)("grdResults")
       ' Three free factors: a face-centred design of 8 + 6 + 3 runs.
       Assert.Equal(18, loGrid.Rows.Count)
-      Assert.Equal(New String() {"Batch ID", "Water (lb/yd³)", "Cement (lb/yd³)", "Coarse Aggregate (lb/yd³)", "Fine Aggregate (lb/yd³)", "Total (lb/yd³)", "Total Cost "}, Captions(loGrid))
+      Assert.Equal(New String() {"Batch ID", "Water (lb/yd³)", "Cement (lb/yd³)", "Coarse Aggregate (lb/yd³)", "Fine Aggregate (lb/yd³)", "Total (lb/yd³)", "Total Cost ($/yd³)"}, Captions(loGrid))
       Dim laWater As Double() = Values(loGrid, 1), laCement As Double() = Values(loGrid, 2)
       Assert.All(Enumerable.Range(0, 17), Sub(i) Assert.InRange(laWater(i) / laCement(i), 0.395, 0.505))
       ' The factors of the current batch and its pie chart.
@@ -433,7 +433,7 @@ Public Class OptimizationTests
 
       ' The optimized mixes with their proportions, desirability and cost.
       Dim loGrid As C1FlexGrid = loHost.Find(Of C1FlexGrid)("grdGravimetric")
-      Assert.Equal(New String() {"Mix ID", "Desirability", "Water (lb/yd³)", "Cement (lb/yd³)", "Coarse Aggregate (lb/yd³)", "Fine Aggregate (lb/yd³)", "Total (lb/yd³)", "Total Cost "}, Captions(loGrid))
+      Assert.Equal(New String() {"Mix ID", "Desirability", "Water (lb/yd³)", "Cement (lb/yd³)", "Coarse Aggregate (lb/yd³)", "Fine Aggregate (lb/yd³)", "Total (lb/yd³)", "Total Cost ($/yd³)"}, Captions(loGrid))
       Assert.InRange(loGrid.Rows.Count, 2, 11)
       For liRow As Integer = 1 To loGrid.Rows.Count - 1
         Assert.InRange(Number(Cell(loGrid, liRow, 1)), 1, 100)
@@ -590,12 +590,15 @@ Public Class OptimizationTests
       Dim lfCement As Double = Number(Cell(loGrid, 1, 2))
       Dim lsTotal As String = Cell(loGrid, 1, 5)
       Assert.Contains(",", lsTotal)
+      Assert.Equal("Total Cost ($/m³)", Cell(loGrid, 0, 6))
+      Dim lfCost As Double = Number(Cell(loGrid, 1, 6))
 
       loHost.App.SetUnitSystem(False)
       loHost.App.ReloadSelection()
       loGrid = loHost.Find(Of C1FlexGrid)("grdResults")
       Assert.Equal("Cement (lb/yd³)", Cell(loGrid, 0, 2))
       Assert.Equal(lfCement / 0.5933, Number(Cell(loGrid, 1, 2)), 0)
+      Assert.Equal(lfCost * 0.764555, Number(Cell(loGrid, 1, 6)), 2)
       loHost.Show(Materials)
       Assert.Equal("$/lb", loHost.Find(Of ComboBox)("unitCost").Text)
       Assert.Equal(0.06, Number(loHost.Find(Of TextBox)("txtCost").Text), 3)
@@ -606,6 +609,9 @@ Public Class OptimizationTests
       loGrid = loHost.Find(Of C1FlexGrid)("grdResults")
       Assert.Equal(lsTotal.Replace(",", ""), Cell(loGrid, 1, 5))
       loHost.App.DigitGrouping = True
+      ' A criterion added in a metric project is metric too.
+      AddCriteria(loHost, "rbStrength", Nothing)
+      Assert.Equal("Strength for Test Batch (MPa)", loHost.Find(Of Label)("lblTestStrength").Text)
       Assert.Empty(loHost.Errors())
     End Using
   End Sub
