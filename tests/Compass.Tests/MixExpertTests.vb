@@ -11,6 +11,10 @@ Imports Compass.Common
 
 Public Class MixExpertTests
 
+  Public Sub New()
+    UseProgramData()
+  End Sub
+
   ' ---------------------------------------------------------------------------------------------
   ' The host: a window with the navigation tree and the content panel, as frmMain lays them out.
   ' ---------------------------------------------------------------------------------------------
