@@ -528,7 +528,7 @@ Friend NotInheritable Class Optimization
                                 oCriterion.BatchResults.SetValue(oVirtualMix.Strength, i, eUnit.Force_PoundsForce_per_in2)
                             End If
                         ElseIf oCriterion.StrengthTestBatchID.GetValue = moProject.Batches.Item(i).BatchID.GetValue Then
-                            oCriterion.BatchResults.SetValue(oCriterion.StrengthTestValue.GetValue, i, eUnit.Force_PoundsForce_per_in2)
+                            oCriterion.BatchResults.SetValue(oCriterion.StrengthTestValue.GetValue(eUnit.Force_PoundsForce_per_in2), i, eUnit.Force_PoundsForce_per_in2)
                         Else
                             Dim oVirtualMixReference As VirtualBatching.VirtualMix
                             oVirtualMixReference = BatchToVirtualMix(moProject.Batches.ItemByID(oCriterion.StrengthTestBatchID.GetValue).MixComponents)

@@ -32,6 +32,9 @@ Friend NotInheritable Class ucDesirability
         Dim loPage As TabPage
         Dim loEditor As ucCriterionDesirability
 
+        ' No page stays selected while the pages go: Mono may paint the tab control while it
+        ' removes one, and a selected index past the pages left fails that painting.
+        tabCriteria.SelectedIndex = -1
         tabCriteria.SuspendLayout()
         While tabCriteria.TabPages.Count > 0
             loPage = tabCriteria.TabPages(0)

@@ -1023,6 +1023,11 @@ Namespace C1.Win.C1FlexGrid
             Return MyBase.IsInputKey(keyData)
         End Function
 
+        ' A typed character is the grid's input, not a mnemonic of the form's buttons.
+        Protected Overrides Function IsInputChar(ByVal charCode As Char) As Boolean
+            Return True
+        End Function
+
         Protected Overrides Sub OnKeyDown(ByVal e As KeyEventArgs)
             MyBase.OnKeyDown(e)
             If e.Handled Then Return

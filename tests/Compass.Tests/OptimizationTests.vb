@@ -609,9 +609,37 @@ Public Class OptimizationTests
       loGrid = loHost.Find(Of C1FlexGrid)("grdResults")
       Assert.Equal(lsTotal.Replace(",", ""), Cell(loGrid, 1, 5))
       loHost.App.DigitGrouping = True
-      ' A criterion added in a metric project is metric too.
+      ' A criterion added in a metric project is metric too; a test batch's strength is typed in MPa.
       AddCriteria(loHost, "rbStrength", Nothing)
       Assert.Equal("Strength for Test Batch (MPa)", loHost.Find(Of Label)("lblTestStrength").Text)
+      Dim loSource As ComboBox = loHost.Find(Of ComboBox)("cboSource")
+      loSource.SelectedIndex = loSource.Items.Cast(Of Object)().ToList().FindIndex(Function(i) i.ToString() = "Lab and Virtual")
+      loHost.Find(Of ComboBox)("cboTestBatch").SelectedIndex = 1
+      loHost.Find(Of TextBox)("txtTestStrength").Text = "30"
+
+      ' The desirability page reloads in the other unit system after an edit made in its grid.
+      loHost.Show(Desirability)
+      Dim loDesirability As C1FlexGrid = loHost.Find(Of C1FlexGrid)("grdDesirability")
+      loDesirability.Focus()
+      TypeInCell(loDesirability, 1, 1, "28")
+      loHost.App.SetUnitSystem(False)
+      loHost.App.ReloadSelection()
+      System.Windows.Forms.Application.DoEvents()
+      Assert.Equal("Value (psi)", Cell(loHost.Find(Of C1FlexGrid)("grdDesirability"), 0, 0))
+      loHost.App.SetUnitSystem(True)
+
+      ' Batching in metric: the test batch keeps its strength, the cost is the batch's; both convert.
+      AddCriteria(loHost, "rbCost", "Cost")
+      loHost.Show(Batching)
+      Click(loHost.Find(Of Button)("btnRun"))
+      loGrid = loHost.Find(Of C1FlexGrid)("grdResults")
+      Assert.Equal(30.0, Number(Cell(loGrid, 1, Column(loGrid, "28-day"))))
+      Assert.Equal(lfCost, Number(Cell(loGrid, 1, Column(loGrid, "Cost ($/m³)"))), 2)
+      loHost.App.SetUnitSystem(False)
+      loHost.App.ReloadSelection()
+      loGrid = loHost.Find(Of C1FlexGrid)("grdResults")
+      Assert.InRange(Number(Cell(loGrid, 1, Column(loGrid, "28-day"))), 4340, 4360)
+      Assert.Equal(lfCost * 0.764555, Number(Cell(loGrid, 1, Column(loGrid, "Cost ($/yd³)"))), 1)
       Assert.Empty(loHost.Errors())
     End Using
   End Sub
