@@ -116,7 +116,6 @@ Partial Class ucCriterionDesirability
         Me.udNumPoints.Name = "udNumPoints"
         Me.udNumPoints.Size = New System.Drawing.Size(72, 22)
         Me.udNumPoints.TabIndex = 3
-        Me.udNumPoints.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         Me.udNumPoints.Value = New Decimal(New Integer() {3, 0, 0, 0})
         '
         'lblNumPoints

@@ -132,7 +132,6 @@ Partial Friend NotInheritable Class frmOptions
         Me.udRecentFiles.Name = "udRecentFiles"
         Me.udRecentFiles.Size = New System.Drawing.Size(83, 20)
         Me.udRecentFiles.TabIndex = 5
-        Me.udRecentFiles.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         Me.udRecentFiles.Value = New Decimal(New Integer() {1, 0, 0, 0})
         '
         'ddUnitSystem

@@ -1202,9 +1202,6 @@ Namespace C1.Win.C1FlexGrid
 
         Private Sub moEditor_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles moEditor.KeyDown
             Select Case e.KeyCode
-                Case Keys.Enter
-                    FinishEditing(True)
-                    e.Handled = True
                 Case Keys.Escape
                     FinishEditing(False)
                     e.Handled = True
@@ -1220,7 +1217,7 @@ Namespace C1.Win.C1FlexGrid
                     FinishEditing(True)
                     MoveCursor(NextVisibleRow(miRow, -1), miCol, False)
                     e.Handled = True
-                Case Keys.Down
+                Case Keys.Down, Keys.Enter
                     FinishEditing(True)
                     MoveCursor(NextVisibleRow(miRow, 1), miCol, False)
                     e.Handled = True
