@@ -40,6 +40,11 @@ namespace Dundas.Maps.WinControl
                     this.updatingChecks = true;
                     // Assumes checkedNode was set during initialisation; it starts as the first
                     // node.
+                    if (!e.Node.Checked && (e.Node == this.checkedNode))
+                    {
+                        e.Node.Checked = true;
+                        return;
+                    }
                     this.checkedNode.Checked = false;
                     this.checkedNode = e.Node;
                     this.gridHost.SelectColumnByName(e.Node.Text);
