@@ -9,6 +9,7 @@ using System.Data;
 using System.Reflection;
 using System.Drawing.Drawing2D;
 using System.IO;
+using System.Globalization;
 using System.ComponentModel.Design; 
 using System.ComponentModel.Design.Serialization;
 using System.Drawing.Design;
@@ -529,6 +530,7 @@ namespace Dundas.Maps.WinControl
                         {
                             // keep the current state so it can be restored on failure
                             map.Serializer.Save(backup);
+                            SerializationFormat backupFormat = map.Serializer.Format;
                             try
                             {
                                 map.Serializer.ResetWhenLoading = true;
@@ -543,8 +545,8 @@ namespace Dundas.Maps.WinControl
                                     map.Serializer.IgnoreUnknownXmlAttributes = true;
                                     map.Serializer.Load(dialog.FileName);
                                     // These restores run only when the load succeeds; after an
-                                    // exception, Format and IgnoreUnknownXmlAttributes keep the
-                                    // values set above.
+                                    // exception, the catch below restores Format, and
+                                    // IgnoreUnknownXmlAttributes keeps the value set above.
                                     map.Serializer.IgnoreUnknownXmlAttributes = ignoreUnknown;
                                     map.Serializer.Format = format;
                                 }
@@ -562,6 +564,8 @@ namespace Dundas.Maps.WinControl
                             }
                             catch
                             {
+                                map.Serializer.Format = backupFormat;
+                                backup.Position = 0;
                                 map.Serializer.Load(backup);
                                 throw;
                             }
@@ -1139,7 +1143,7 @@ namespace Dundas.Maps.WinControl
             {
                 // Embedded single quotes and number signs are doubled so the value cannot end the
                 // quoted or dated literal early in the filter expression.
-                string groupValString = groupVal.ToString();
+                string groupValString = Convert.ToString(groupVal, CultureInfo.InvariantCulture);
 
                 // replace all ' (single quotes with two successing ones)
                 groupValString = groupValString.Replace("'", "''");
