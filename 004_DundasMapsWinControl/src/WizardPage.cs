@@ -458,6 +458,11 @@ namespace Dundas.Maps.WinControl
             try
             {
                 m_treeChanging = true;
+                if (!e.Node.Checked && e.Node == m_lastSelectedNode)
+                {
+                    e.Node.Checked = true;
+                    return;
+                }
                 if (m_lastSelectedNode != null)
                     m_lastSelectedNode.Checked = false;
                 m_lastSelectedNode = e.Node;
