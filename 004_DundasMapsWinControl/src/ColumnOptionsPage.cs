@@ -38,7 +38,7 @@ namespace Dundas.Maps.WinControl
         {
             // Re-evaluates the page state, since the name mode decides whether Next or Finish is
             // offered.
-            this.e();
+            this.UpdateWizardButtons();
         }
 
         private SelectableGridHost GridHost
@@ -200,7 +200,7 @@ namespace Dundas.Maps.WinControl
             base.Dispose(disposing);
         }
 
-        public override void IntializeFromState(object state)
+        public override void InitializeFromState(object state)
         {
             WizardState cm = state as WizardState;
             this.nameValueTextBox.Text = cm._uniqueIdName;
@@ -215,7 +215,7 @@ namespace Dundas.Maps.WinControl
             // The grid is hosted inside the list view and fills it, so the list view only acts as
             // a frame.
             this.previewListView.Controls.Add(this.GridHost);
-            base.IntializeFromState(state);
+            base.InitializeFromState(state);
             if ((cm != null) && (cm._currentValues != null))
             {
                 this.GridHost.BindTable(cm._currentValues);

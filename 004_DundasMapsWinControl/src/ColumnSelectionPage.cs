@@ -54,7 +54,7 @@ namespace Dundas.Maps.WinControl
                     this.updatingChecks = false;
                     // Runs in finally so the page state is re-evaluated even if selecting the grid
                     // column throws.
-                    this.e();
+                    this.UpdateWizardButtons();
                 }
             }
         }
@@ -124,12 +124,12 @@ namespace Dundas.Maps.WinControl
             base.Dispose(disposing);
         }
 
-        public override void IntializeFromState(object state)
+        public override void InitializeFromState(object state)
         {
             bool flag = false;
             WizardState cm = state as WizardState;
             this.previewListView.Controls.Add(this.GridHost);
-            base.IntializeFromState(state);
+            base.InitializeFromState(state);
             // Node 0 is the design-time "none" entry, checked initially, so it is the starting
             // checked node.
             this.checkedNode = this.fieldTreeView.Nodes[0];

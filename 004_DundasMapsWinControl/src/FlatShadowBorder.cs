@@ -92,7 +92,7 @@ namespace Dundas.Maps.WinControl
 		/// <param name="borderStyle"><seealso cref="MapDashStyle"/></param>
 		public virtual void DrawBorder(MapGraphics graph, Frame borderSkin, RectangleF rect, Color backColor, MapHatchStyle backHatchStyle, string backImage, MapImageWrapMode backImageMode, Color backImageTranspColor, MapImageAlign backImageAlign, GradientType backGradientType, Color backSecondaryColor, Color borderColor, int borderWidth, MapDashStyle borderStyle)
 		{
-			RectangleF shadowRect = graph.a(rect);
+			RectangleF shadowRect = graph.GetAbsoluteRectangle(rect);
 			RectangleF realRect = shadowRect;
 			// The scale runs from 0.2 to 0.6 with page brightness; the second shadow uses 0.2
 			// more.
@@ -119,7 +119,7 @@ namespace Dundas.Maps.WinControl
 			realRect = shadowRect;
 			realRect.Width -= roundAmount * 0.3F;
 			realRect.Height -= roundAmount * 0.3F;
-			graph.a(realRect, this.CornerRadii, roundAmount + 1F, shadowColor2, borderSkin.PageColor, 1.4F);
+			graph.DrawSoftShadow(realRect, this.CornerRadii, roundAmount + 1F, shadowColor2, borderSkin.PageColor, 1.4F);
 
 			//shadow
 			realRect = shadowRect;
@@ -127,7 +127,7 @@ namespace Dundas.Maps.WinControl
 			realRect.Y = shadowRect.Y + roundAmount / 3F;
 			realRect.Width -= roundAmount / 3.5F;
 			realRect.Height -= roundAmount / 3.5F;
-			graph.a(realRect, this.CornerRadii, roundAmount, shadowColor1, borderSkin.PageColor, 1.3F);
+			graph.DrawSoftShadow(realRect, this.CornerRadii, roundAmount, shadowColor1, borderSkin.PageColor, 1.3F);
 		
 			//rectangle border
 			realRect = shadowRect;
@@ -137,8 +137,8 @@ namespace Dundas.Maps.WinControl
 			realRect.Y = shadowRect.Y + 3;
 			realRect.Width -= roundAmount * 0.75F;
 			realRect.Height -= roundAmount * 0.75F;
-			GraphicsPath path = graph.a(realRect, this.CornerRadii);
-			graph.a(path, backColor, backHatchStyle, backImage, backImageMode,
+			GraphicsPath path = graph.CreateRoundedRectanglePath(realRect, this.CornerRadii);
+			graph.FillPath(path, backColor, backHatchStyle, backImage, backImageMode,
 				backImageTranspColor, backImageAlign, backGradientType,
 				backSecondaryColor, borderColor, borderWidth, borderStyle,
 				PenAlignment.Inset);
@@ -148,15 +148,15 @@ namespace Dundas.Maps.WinControl
 			}
 
 			//draw sheen
-			Region sheen = new Region(graph.a(new RectangleF(realRect.X - roundAmount, realRect.Y - roundAmount, realRect.Width + roundAmount - roundAmount * 0.25F, realRect.Height + roundAmount - roundAmount * 0.25F), this.CornerRadii));
+			Region sheen = new Region(graph.CreateRoundedRectanglePath(new RectangleF(realRect.X - roundAmount, realRect.Y - roundAmount, realRect.Width + roundAmount - roundAmount * 0.25F, realRect.Height + roundAmount - roundAmount * 0.25F), this.CornerRadii));
 			try
 			{
-				sheen.Complement(graph.a(realRect, this.CornerRadii));
+				sheen.Complement(graph.CreateRoundedRectanglePath(realRect, this.CornerRadii));
 
 				Region previousClip = graph.Clip;
 				graph.Clip = sheen;
 		
-				graph.a(realRect, this.CornerRadii, roundAmount, Color.Transparent, Color.FromArgb(128, Color.Gray), 0.5F );
+				graph.DrawSoftShadow(realRect, this.CornerRadii, roundAmount, Color.Transparent, Color.FromArgb(128, Color.Gray), 0.5F );
 				
 				graph.Clip = previousClip;
 			}

@@ -147,7 +147,7 @@ namespace Dundas.Maps.WinControl
 		{
 			// shadowRect is the absolute rectangle the shadow passes and the panel are laid out
 			// from; rect is still used for the page fill and for the rounding limit.
-			RectangleF shadowRect = graph.a(rect);
+			RectangleF shadowRect = graph.GetAbsoluteRectangle(rect);
 			RectangleF realRect = shadowRect;
 			// Scales from 0.3 on a black page to 0.7 on a white one. For example, a page of
 			// (255,255,255) gives 0.7, so a back color of (200,100,0) becomes (140,70,0).
@@ -182,7 +182,7 @@ namespace Dundas.Maps.WinControl
 				realRect.Y -= roundAmount * 0.3F;
 				realRect.Width -= roundAmount * 0.3F;
 				realRect.Height -= roundAmount * 0.3F;
-				graph.a(realRect, this.CornerRadii, roundAmount, Color.FromArgb(128, Color.Black), borderSkin.PageColor, this.ShadowStrength);
+				graph.DrawSoftShadow(realRect, this.CornerRadii, roundAmount, Color.FromArgb(128, Color.Black), borderSkin.PageColor, this.ShadowStrength);
 			}
 
 			//shadow
@@ -193,15 +193,15 @@ namespace Dundas.Maps.WinControl
 			realRect.Y += roundAmount * 0.3F;
 			realRect.Width -= roundAmount * 0.3F;
 			realRect.Height -= roundAmount * 0.3F;
-			graph.a(realRect, this.CornerRadii, roundAmount, shadowColor2, borderSkin.PageColor, this.ShadowStrength);
+			graph.DrawSoftShadow(realRect, this.CornerRadii, roundAmount, shadowColor2, borderSkin.PageColor, this.ShadowStrength);
 
 			//rectangle border
 			realRect = shadowRect;
 			// The panel is shrunk by the same 30 percent so the offset shadow stays inside rect.
 			realRect.Width -= roundAmount * 0.3F;
 			realRect.Height -= roundAmount * 0.3F;
-			GraphicsPath path = graph.a(realRect, this.CornerRadii);
-			graph.a(path, backColor, backHatchStyle, backImage, backImageMode,
+			GraphicsPath path = graph.CreateRoundedRectanglePath(realRect, this.CornerRadii);
+			graph.FillPath(path, backColor, backHatchStyle, backImage, backImageMode,
 				backImageTranspColor, backImageAlign, backGradientType,
 				backSecondaryColor, borderColor, borderWidth, borderStyle,
 				PenAlignment.Inset);
@@ -240,10 +240,10 @@ namespace Dundas.Maps.WinControl
 				realRect.Height -= roundAmount * 0.3F;
 				// The clip is a ring: an enlarged path minus the panel path, so the highlight only
 				// falls around the panel's top-left edge.
-				Region clip = new Region(graph.a(new RectangleF(realRect.X - roundAmount, realRect.Y - roundAmount, realRect.Width + 0.5F * roundAmount, realRect.Height + 0.5F * roundAmount), CornerRadii));
+				Region clip = new Region(graph.CreateRoundedRectanglePath(new RectangleF(realRect.X - roundAmount, realRect.Y - roundAmount, realRect.Width + 0.5F * roundAmount, realRect.Height + 0.5F * roundAmount), CornerRadii));
 				try
 				{
-					clip.Complement(graph.a(realRect, CornerRadii));
+					clip.Complement(graph.CreateRoundedRectanglePath(realRect, CornerRadii));
 					// The previous clip is restored before the region is disposed, so the graphics
 					// is never left holding a disposed region.
 					Region previousClip = graph.Clip;
@@ -256,7 +256,7 @@ namespace Dundas.Maps.WinControl
 		
 					// HighlightWhite swaps which color goes to this inner sheen and which to the
 					// outer one below.
-					graph.a(realRect, CornerRadii, roundAmount, Color.Transparent, Color.FromArgb(175, HighlightWhite ? Color.White : shadowColor1), 1F );
+					graph.DrawSoftShadow(realRect, CornerRadii, roundAmount, Color.Transparent, Color.FromArgb(175, HighlightWhite ? Color.White : shadowColor1), 1F );
 					
 					graph.Clip = previousClip;
 				}
@@ -276,20 +276,20 @@ namespace Dundas.Maps.WinControl
 			// This sheen region starts at half the rounding inward, and its complement is
 			// intersected with the panel, so the sheen stays inside the panel and away from its
 			// inner area.
-			Region sheen = new Region(graph.a(new RectangleF(realRect.X + roundAmount *0.5F, realRect.Y + roundAmount*0.5F, realRect.Width - 0.2F* roundAmount, realRect.Height - 0.2F* roundAmount), CornerRadii));
+			Region sheen = new Region(graph.CreateRoundedRectanglePath(new RectangleF(realRect.X + roundAmount *0.5F, realRect.Y + roundAmount*0.5F, realRect.Width - 0.2F* roundAmount, realRect.Height - 0.2F* roundAmount), CornerRadii));
 			try
 			{
 				RectangleF boundingPath = realRect;
 				boundingPath.Width += roundAmount;
 				boundingPath.Height += roundAmount;
-				sheen.Complement(graph.a(boundingPath, CornerRadii));
+				sheen.Complement(graph.CreateRoundedRectanglePath(boundingPath, CornerRadii));
 
-				sheen.Intersect( graph.a(realRect, CornerRadii));
+				sheen.Intersect( graph.CreateRoundedRectanglePath(realRect, CornerRadii));
 
 				Region previousClip = graph.Clip;
 				graph.Clip = sheen;
 		
-				graph.a(boundingPath, CornerRadii, roundAmount, Color.Transparent, Color.FromArgb(175, HighlightWhite ? shadowColor1 : Color.White ), 1F );
+				graph.DrawSoftShadow(boundingPath, CornerRadii, roundAmount, Color.Transparent, Color.FromArgb(175, HighlightWhite ? shadowColor1 : Color.White ), 1F );
 				
 				graph.Clip = previousClip;
 			}

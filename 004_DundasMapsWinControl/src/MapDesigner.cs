@@ -208,19 +208,19 @@ namespace Dundas.Maps.WinControl
                 // prepare the wizard state
                 //************************************************************************************
                 WizardState state = new WizardState();
-                state.aon = dt;
-                state.aom = ShapeType.Polygon;
+                state._currentValues = dt;
+                state._shapeType = ShapeType.Polygon;
                 foreach (Layer layer in mapControl.Layers)
                 {
-                    state.aor.Add(layer.Name);
+                    state._uniqueConstantChoices.Add(layer.Name);
                 }
 
                 // display wizard
                 using (ImportWizard wizard = new ImportWizard())
                 {
-                    wizard.a().a(new ColumnSelectionPage2());
-                    wizard.a().a(new ColumnImportPage());
-                    wizard.a(state);
+                    wizard.Pages.Add(new ColumnSelectionPage2());
+                    wizard.Pages.Add(new ColumnImportPage());
+                    wizard.Start(state);
                     if (parentWindow != null)
                     {
                         wizard.StartPosition = FormStartPosition.CenterParent;
@@ -231,9 +231,9 @@ namespace Dundas.Maps.WinControl
                     if (wizard.ShowDialog(parentWindow) == DialogResult.OK)
                     {
                         // retrieve user selection
-                        dataValueField = state.aoo;
-                        groupNameField = state.c;
-                        layerName = state.aos;
+                        dataValueField = state._inputField;
+                        groupNameField = state._uniqueIdName;
+                        layerName = state._uniqueConstantValue;
 
                         // create new layer if neccesarry
                         if (layerName != null && layerName != "" && mapControl.Layers.GetByName(layerName) == null)
@@ -242,15 +242,15 @@ namespace Dundas.Maps.WinControl
                         }
 
                         // retrieve column modes for a column
-                        groupFieldValues = new string[state.aop.Count];
-                        state.aop.CopyTo(groupFieldValues, 0);
-                        importModes = new ColumnImportMode[state.aop.Count];
+                        groupFieldValues = new string[state._nonValueFieldNames.Count];
+                        state._nonValueFieldNames.CopyTo(groupFieldValues, 0);
+                        importModes = new ColumnImportMode[state._nonValueFieldNames.Count];
                         for (int il = 0; il < groupFieldValues.Length; ++il)
                         {
-                            importModes[il] = (ColumnImportMode)state.aoq[groupFieldValues[il]];
+                            importModes[il] = (ColumnImportMode)state._headerImportModes[groupFieldValues[il]];
                         }
 
-                        if (state.b)
+                        if (state._healthBleed)
                         {
                             ComputeGroupData(dt, dataValueField, groupFieldValues, importModes);
                         }
@@ -289,7 +289,7 @@ namespace Dundas.Maps.WinControl
 
                 // Groups must exist after this call, because the loop below looks each one up by
                 // the data value and skips values that have no group.
-                mapControl.ary.a(dataValueField, layerName, groupNameField);
+                mapControl.Core.CreateGroups(dataValueField, layerName, groupNameField);
 
                 // fill group entities
                 //***************************************************************************************
@@ -421,22 +421,22 @@ namespace Dundas.Maps.WinControl
                             string groupNameField = "";
 
                             WizardState state = new WizardState();
-                            state.aon = data;
+                            state._currentValues = data;
                             foreach (Layer layer in map.Layers)
                             {
-                                state.aor.Add(layer.Name);
+                                state._uniqueConstantChoices.Add(layer.Name);
                             }
 
                             // let the user choose how the data will be imported
                             if( data.Rows.Count > 0 )
                             {
-                                state.aom = ((ShapeFileReader)shapeFileReaders[0]).ShapeType;
+                                state._shapeType = ((ShapeFileReader)shapeFileReaders[0]).ShapeType;
                                 using (ImportWizard wizard = new ImportWizard())
                                 {
-                                    wizard.a().a(new ColumnOptionsPage());
-                                    wizard.a().a(new ColumnSelectionPage());
-                                    wizard.a().a(new SummaryPage());
-                                    wizard.a(state);
+                                    wizard.Pages.Add(new ColumnOptionsPage());
+                                    wizard.Pages.Add(new ColumnSelectionPage());
+                                    wizard.Pages.Add(new SummaryPage());
+                                    wizard.Start(state);
                                     if (parentWindow != null)
                                     {
                                         wizard.StartPosition = FormStartPosition.CenterParent;
@@ -444,16 +444,16 @@ namespace Dundas.Maps.WinControl
 
                                     if (wizard.ShowDialog(parentWindow) == DialogResult.OK)
                                     {
-                                        dataValueField = state.aoo;
-                                        groupFieldValues = new string[state.aop.Count];
-                                        state.aop.CopyTo(groupFieldValues, 0);
-                                        importModes = new ColumnImportMode[state.aop.Count];
+                                        dataValueField = state._inputField;
+                                        groupFieldValues = new string[state._nonValueFieldNames.Count];
+                                        state._nonValueFieldNames.CopyTo(groupFieldValues, 0);
+                                        importModes = new ColumnImportMode[state._nonValueFieldNames.Count];
                                         for (int il = 0; il < groupFieldValues.Length; ++il)
                                         {
-                                            importModes[il] = (ColumnImportMode)state.aoq[groupFieldValues[il]];
+                                            importModes[il] = (ColumnImportMode)state._headerImportModes[groupFieldValues[il]];
                                         }
-                                        groupNameField = state.c;
-                                        layerName = state.aos;
+                                        groupNameField = state._uniqueIdName;
+                                        layerName = state._uniqueConstantValue;
 
                                         // create new layer if neccesarry
                                         if (layerName != null && layerName != "" && map.Layers.GetByName(layerName) == null)
@@ -461,7 +461,7 @@ namespace Dundas.Maps.WinControl
                                             map.Layers.Add(layerName);
                                         }
 
-                                        if (state.b)
+                                        if (state._healthBleed)
                                         {
                                             ComputeGroupData(data, dataValueField, groupFieldValues, importModes);
                                         }
@@ -489,7 +489,7 @@ namespace Dundas.Maps.WinControl
                             {
                                 // Each reader is imported separately with the same wizard choices,
                                 // in the order the files were chosen.
-                                map.ary.a(reader1, dataValueField, groupFieldValues, importModes, layerName, groupNameField);
+                                map.Core.ImportShapeFile(reader1, dataValueField, groupFieldValues, importModes, layerName, groupNameField);
                             }
 
                             map.Update();
@@ -651,7 +651,7 @@ namespace Dundas.Maps.WinControl
 
                         // The serializer settings are put back only after this call. Any exception
                         // leaves them changed and is silently swallowed.
-                        map.ary.ave();
+                        map.Core.ResetFonts();
 
                         // restore serializer settings
                         map.Serializer.SerializableContent = serializableContent;
@@ -763,15 +763,15 @@ namespace Dundas.Maps.WinControl
                     {
                         // Values this helper accepts pass straight through. Otherwise a DataSet is
                         // wrapped in DataSetSource and any other object in ObjectDataSource.
-                        if (!DataBindingHelper.b(value))
+                        if (!DataBindingHelper.IsBoundDataSource(value))
                         {
                             if (value is DataSet)
                             {
-                                src = new DataSetSource(map.ary, (DataSet)value);
+                                src = new DataSetSource(map.Core, (DataSet)value);
                             }
                             else
                             {
-                                src = new ObjectDataSource(map.ary, value);
+                                src = new ObjectDataSource(map.Core, value);
                             }
                         }
                         else
@@ -869,7 +869,7 @@ namespace Dundas.Maps.WinControl
 					else
 					{
                         //check if drillDown is set
-                        string drilldown = DataBindingHelper.aud(map.DataSource);
+                        string drilldown = DataBindingHelper.GetDrillDownMember(map.DataSource);
 
                         if (drilldown != null && drilldown != "")
                         {
@@ -883,7 +883,7 @@ namespace Dundas.Maps.WinControl
 					}
 					if( dt != null )
 					{			
-						DataBindingHelper.a(dt, count);
+						DataBindingHelper.EnsureRowCount(dt, count);
 						// Rows added by the padding are accepted so they do not show as pending
 						// changes.
 						dt.AcceptChanges();
@@ -894,7 +894,7 @@ namespace Dundas.Maps.WinControl
                     ObjectDataSource helper1 = map_DataSource as ObjectDataSource; 
 					if( helper1 != null )
 					{
-                        DataBindingHelper.a(helper1, count);
+                        DataBindingHelper.EnsureRowCount(helper1, count);
                         helper1.AcceptChanges();
 					}
 				}
@@ -929,14 +929,14 @@ namespace Dundas.Maps.WinControl
 			///////////////////////
 			// check if is set
 			///////////////////////
-			StringCollection sc = DataBindingHelper.auc(src); 
+			StringCollection sc = DataBindingHelper.GetDataMembers(src); 
 			foreach( DataBindingRuleBase rule in map.DataBindings )
 			{
                 // make sure collection contains only valid member names
                 rule.UpdateDataMember(sc);
 			}
 
-            string selectedMember = DataBindingHelper.aud(src);
+            string selectedMember = DataBindingHelper.GetDrillDownMember(src);
 
 			// StringCollection that holds the field names of a member
 			StringCollection sc2=new StringCollection();
@@ -948,9 +948,9 @@ namespace Dundas.Maps.WinControl
 				int nonselectedflag = selectedMember==member?0:0x1;
                 // clear the existing column names
                 sc2.Clear();
-				foreach( DataBindingHelper.cf col in DataBindingHelper.a(src, member, String.Empty) )
+				foreach( DataBindingHelper.MemberColumn col in DataBindingHelper.GetMemberColumns(src, member, String.Empty) )
 				{
-					sc2.Add( col.a ); 
+					sc2.Add( col.Name ); 
 				}
 				foreach(DataBindingRuleBase rule in map.DataBindings)
 				{
@@ -1066,7 +1066,7 @@ namespace Dundas.Maps.WinControl
             if (e.Component is DataBindingRuleBase && e.Member.Name == "DataMember")
             {
                 DataBindingRuleBase rule = (DataBindingRuleBase)e.Component;
-                this.UpdateBindingRules(rule.a());
+                this.UpdateBindingRules(rule.GetDataSource());
             }
         }
 

@@ -118,7 +118,7 @@ namespace Dundas.Maps.WinControl
                 // The None style paints nothing, so its entry keeps the grid's own background.
                 if ((GradientType)e.Value != GradientType.None)
                 {
-                    Brush brush = this.mapGraphics.a(e.Bounds, color, color2, (GradientType)e.Value);
+                    Brush brush = this.mapGraphics.CreateGradientBrush(e.Bounds, color, color2, (GradientType)e.Value);
                     e.Graphics.FillRectangle(brush, e.Bounds);
                     // The brush is created for each swatch and released here, so nothing is held
                     // between paints.
@@ -351,20 +351,20 @@ namespace Dundas.Maps.WinControl
         /// Initializes wizard page from state object.
         /// </summary>
         /// <param name="state">State to load settigns from.</param>
-        public override void IntializeFromState(object state)
+        public override void InitializeFromState(object state)
         {
             WizardState s = state as WizardState;
 
             // Restores the match text from the state, then sets a flag on the state before the
             // page is shown.
-            m_matchText.Text = s.c;
-            s.b = true;
+            m_matchText.Text = s._uniqueIdName;
+            s._healthBleed = true;
 
             bool checkedFound = false;
             // Index 0 is chosen while the combo still holds only its single designer item, before
             // the state's patterns are appended. This keeps the selection on that first entry.
             m_matchMode.SelectedIndex = 0;
-            foreach (String pattern in s.aor)
+            foreach (String pattern in s._uniqueConstantChoices)
             {
                 m_matchMode.Items.Add(pattern);
             }
@@ -374,15 +374,15 @@ namespace Dundas.Maps.WinControl
             // the frame and the position.
             this.m_previewList.Controls.Add(this.dataGridViewPreview);
             
-            base.IntializeFromState(state);
+            base.InitializeFromState(state);
 
-            if (s != null && s.aon != null)
+            if (s != null && s._currentValues != null)
             {
-                this.dataGridViewPreview.BindTable(s.aon);
+                this.dataGridViewPreview.BindTable(s._currentValues);
                 this.m_dataGridViewPreview.Grid.BorderStyle = System.Windows.Forms.BorderStyle.None;
             }
 
-            foreach (DataColumn column in s.aon.Columns)
+            foreach (DataColumn column in s._currentValues.Columns)
             {
                 System.Windows.Forms.TreeNode node = this.m_dataTree.Nodes.Add(column.ColumnName);
 
@@ -418,13 +418,13 @@ namespace Dundas.Maps.WinControl
             WizardState s = state as WizardState;
             // The previous import selection is discarded only when the state flag is false;
             // otherwise the lists built by a later page are kept.
-            if(!s.aol)
+            if(!s._preserveColumnSettings)
             {
-                s.aop.Clear();
-                s.aoq.Clear();
+                s._nonValueFieldNames.Clear();
+                s._headerImportModes.Clear();
             }
-            s.aoo = this.m_lastSelectedNode.Text;
-            s.c = this.m_matchText.Text;
+            s._inputField = this.m_lastSelectedNode.Text;
+            s._uniqueIdName = this.m_matchText.Text;
 
             String text = this.m_matchMode.Text;
             // An empty pattern cannot serve as a regular expression, so the mode falls back to the
@@ -435,14 +435,14 @@ namespace Dundas.Maps.WinControl
             }
             // A pattern is stored only in regular-expression mode; otherwise the empty string is
             // stored.
-            s.aos = this.m_regExp.Checked ? this.m_matchMode.Text : StringDecoder.a("");
+            s._uniqueConstantValue = this.m_regExp.Checked ? this.m_matchMode.Text : StringDecoder.a("");
 
             // The key column is always added to the import list, using FirstValue, unless it is
             // already there. A mode chosen earlier for it is therefore kept.
-            if (!s.aop.Contains(s.aoo))
+            if (!s._nonValueFieldNames.Contains(s._inputField))
             {
-                s.aop.Add(s.aoo);
-                s.aoq[s.aoo] = ColumnImportMode.FirstValue;
+                s._nonValueFieldNames.Add(s._inputField);
+                s._headerImportModes[s._inputField] = ColumnImportMode.FirstValue;
             }
         }
 
@@ -471,7 +471,7 @@ namespace Dundas.Maps.WinControl
             finally
             {
                 m_treeChanging = false;
-                this.e();
+                this.UpdateWizardButtons();
             }
         }
 
@@ -658,28 +658,28 @@ namespace Dundas.Maps.WinControl
         /// Initializes wizard page from state object.
         /// </summary>
         /// <param name="state">State to load settigns from.</param>
-        public override void IntializeFromState(object state)
+        public override void InitializeFromState(object state)
         {
             WizardState s = state as WizardState;
 
-            this.m_regionIdColumn = s.aoo;
-            this.m_multiplePolygon = s.b;
+            this.m_regionIdColumn = s._inputField;
+            this.m_multiplePolygon = s._healthBleed;
 
             this.m_previewList.Controls.Add(this.dataGridViewPreview);
 
-            base.IntializeFromState(state);
+            base.InitializeFromState(state);
 
-            if (s != null && s.aon != null)
+            if (s != null && s._currentValues != null)
             {
-                this.dataGridViewPreview.BindTable(s.aon);
+                this.dataGridViewPreview.BindTable(s._currentValues);
                 this.m_dataGridViewPreview.Grid.BorderStyle = System.Windows.Forms.BorderStyle.None;
             }
 
             // Child nodes are added in the table's column order, so each node's Index equals its
             // column index in the grid. UpdatePreviewColumns relies on this.
-            foreach (DataColumn column in s.aon.Columns)
+            foreach (DataColumn column in s._currentValues.Columns)
             {
-                bool isNumerical = WizardState.a(column.DataType);
+                bool isNumerical = WizardState.IsNumericType(column.DataType);
 
                 TreeNode node = new TreeNode();
                 ColumnInfo info = new ColumnInfo(column.ColumnName);
@@ -716,10 +716,10 @@ namespace Dundas.Maps.WinControl
             // The work runs only when the key column changed since the page was built. It
             // re-checks the new key column, which may have been unchecked, and refreshes the
             // labels, because the key column never shows a mode.
-            if (this.m_regionIdColumn != s.aoo)
+            if (this.m_regionIdColumn != s._inputField)
             {
-                this.m_regionIdColumn = s.aoo;
-                this.m_multiplePolygon = s.b;
+                this.m_regionIdColumn = s._inputField;
+                this.m_multiplePolygon = s._healthBleed;
                 foreach (TreeNode node in this.m_dataTree.Nodes[0].Nodes)
                 {
                     ColumnInfo info = node.Tag as ColumnInfo;
@@ -749,16 +749,16 @@ namespace Dundas.Maps.WinControl
 
             // The import lists are rebuilt from the checked nodes alone. This replaces the entry
             // that the previous page added for the key column.
-            s.aop.Clear();
-            s.aoq.Clear();
+            s._nonValueFieldNames.Clear();
+            s._headerImportModes.Clear();
 
             foreach (TreeNode node in this.m_dataTree.Nodes[0].Nodes)
             {
                 if (node.Checked)
                 {
                     ColumnInfo info = node.Tag as ColumnInfo;
-                    s.aop.Add(info.columnName);
-                    s.aoq[info.columnName] = info.importMode;
+                    s._nonValueFieldNames.Add(info.columnName);
+                    s._headerImportModes[info.columnName] = info.importMode;
                 }
             }
         }

@@ -44,7 +44,7 @@ namespace Dundas.Maps.WinControl
         }
 
         /// <summary>The data source of the map this rule belongs to.</summary>
-        internal object a()
+        internal object GetDataSource()
         {
             return owner == null ? null : owner.DataSource;
         }
@@ -105,28 +105,28 @@ namespace Dundas.Maps.WinControl
     internal static class DataBindingHelper
     {
         /// <summary>A column of a data member.</summary>
-        internal class cf
+        internal class MemberColumn
         {
-            internal string a;
-            internal Type b;
-            internal cf(string name, Type type) { a = name; b = type; }
+            internal string Name;
+            internal Type Type;
+            internal MemberColumn(string name, Type type) { Name = name; Type = type; }
         }
 
         /// <summary>True when the object is already a wrapped source.</summary>
-        internal static bool b(object src)
+        internal static bool IsBoundDataSource(object src)
         {
             return src is BoundDataSource;
         }
 
         /// <summary>The selected (drill-down) member of a source.</summary>
-        internal static string aud(object src)
+        internal static string GetDrillDownMember(object src)
         {
             BoundDataSource bs = src as BoundDataSource;
             return bs == null ? string.Empty : bs.DrillDownMember;
         }
 
         /// <summary>The member names of a source.</summary>
-        internal static StringCollection auc(object src)
+        internal static StringCollection GetDataMembers(object src)
         {
             StringCollection sc = new StringCollection();
             DataSetSource ds = src as DataSetSource;
@@ -153,33 +153,33 @@ namespace Dundas.Maps.WinControl
         }
 
         /// <summary>The columns of a member.</summary>
-        internal static IEnumerable a(object src, string member, string filter)
+        internal static IEnumerable GetMemberColumns(object src, string member, string filter)
         {
             ArrayList list = new ArrayList();
             DataTable t = TableOf(src, member);
             if (t != null)
             {
-                foreach (DataColumn c in t.Columns) list.Add(new cf(c.ColumnName, c.DataType));
+                foreach (DataColumn c in t.Columns) list.Add(new MemberColumn(c.ColumnName, c.DataType));
                 return list;
             }
             ObjectDataSource os = src as ObjectDataSource;
             if (os != null && os.Source != null)
             {
-                foreach (PropertyDescriptor pd in System.Windows.Forms.ListBindingHelper.GetListItemProperties(os.Source)) list.Add(new cf(pd.Name, pd.PropertyType));
+                foreach (PropertyDescriptor pd in System.Windows.Forms.ListBindingHelper.GetListItemProperties(os.Source)) list.Add(new MemberColumn(pd.Name, pd.PropertyType));
             }
             return list;
         }
 
         /// <summary>Adds empty rows until the table has at least 'rows' rows.</summary>
-        internal static void a(DataTable table, int rows)
+        internal static void EnsureRowCount(DataTable table, int rows)
         {
             if (table == null) return;
             while (table.Rows.Count < rows) table.Rows.Add(table.NewRow());
         }
 
-        internal static void a(ObjectDataSource source, int rows)
+        internal static void EnsureRowCount(ObjectDataSource source, int rows)
         {
-            if (source != null) a(source.Table, rows);
+            if (source != null) EnsureRowCount(source.Table, rows);
         }
     }
 

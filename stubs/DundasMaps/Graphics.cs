@@ -56,11 +56,6 @@ namespace Dundas.Maps.WinControl
         }
 
         /// <summary>Relative rectangle to absolute (pixels).</summary>
-        public RectangleF a(RectangleF relative)
-        {
-            return GetAbsoluteRectangle(relative);
-        }
-
         public RectangleF GetAbsoluteRectangle(RectangleF relative)
         {
             SizeF s = AreaSize;
@@ -81,11 +76,6 @@ namespace Dundas.Maps.WinControl
         }
 
         /// <summary>Rounded rectangle path; radii holds 8 values (horizontal/vertical radius per corner, clockwise from top-left); null gives a plain rectangle.</summary>
-        public GraphicsPath a(RectangleF rect, float[] radii)
-        {
-            return CreateRoundedRectanglePath(rect, radii);
-        }
-
         public GraphicsPath CreateRoundedRectanglePath(RectangleF rect, float[] radii)
         {
             GraphicsPath path = new GraphicsPath();
@@ -113,7 +103,7 @@ namespace Dundas.Maps.WinControl
         }
 
         /// <summary>Soft shadow: concentric rounded rectangles shading from edgeColor (outside) to centerColor (inside) over 'size' pixels.</summary>
-        public void a(RectangleF rect, float[] radii, float size, Color centerColor, Color edgeColor, float strength)
+        public void DrawSoftShadow(RectangleF rect, float[] radii, float size, Color centerColor, Color edgeColor, float strength)
         {
             int steps = Math.Max(1, Math.Min(60, (int)Math.Ceiling(size)));
             for (int i = 0; i <= steps; i++)
@@ -148,18 +138,13 @@ namespace Dundas.Maps.WinControl
         }
 
         /// <summary>Fills a path with the back settings and strokes it with the border settings.</summary>
-        public void a(GraphicsPath path, Color backColor, MapHatchStyle backHatchStyle, string backImage, MapImageWrapMode backImageMode, Color backImageTranspColor, MapImageAlign backImageAlign, GradientType backGradientType, Color backSecondaryColor, Color borderColor, int borderWidth, MapDashStyle borderStyle, PenAlignment penAlignment)
-        {
-            FillPath(path, backColor, backHatchStyle, backImage, backImageMode, backImageTranspColor, backImageAlign, backGradientType, backSecondaryColor, borderColor, borderWidth, borderStyle, penAlignment);
-        }
-
         public void FillPath(GraphicsPath path, Color backColor, MapHatchStyle backHatchStyle, string backImage, MapImageWrapMode backImageMode, Color backImageTranspColor, MapImageAlign backImageAlign, GradientType backGradientType, Color backSecondaryColor, Color borderColor, int borderWidth, MapDashStyle borderStyle, PenAlignment penAlignment)
         {
             if (path == null || path.PointCount == 0) return;
             RectangleF bounds = path.GetBounds();
             if (!backColor.IsEmpty && backColor.A > 0 && bounds.Width > 0 && bounds.Height > 0)
             {
-                using (Brush brush = a(bounds, backColor, backSecondaryColor.IsEmpty ? backColor : backSecondaryColor, backGradientType))
+                using (Brush brush = CreateGradientBrush(bounds, backColor, backSecondaryColor.IsEmpty ? backColor : backSecondaryColor, backGradientType))
                 {
                     graphics.FillPath(brush, path);
                 }
@@ -188,7 +173,7 @@ namespace Dundas.Maps.WinControl
         }
 
         /// <summary>Brush for a gradient between two colours over the bounds.</summary>
-        public Brush a(RectangleF bounds, Color color, Color secondColor, GradientType type)
+        public Brush CreateGradientBrush(RectangleF bounds, Color color, Color secondColor, GradientType type)
         {
             if (bounds.Width < 1) bounds.Width = 1;
             if (bounds.Height < 1) bounds.Height = 1;
@@ -399,7 +384,7 @@ namespace Dundas.Maps.WinControl
                 {
                     if (p is CommonElements) return (CommonElements)p;
                     if (p is MapCore) return ((MapCore)p).Common;
-                    if (p is MapControl) return ((MapControl)p).ary.Common;
+                    if (p is MapControl) return ((MapControl)p).Core.Common;
                     if (p is MapObject) p = ((MapObject)p).Parent;
                     else if (p is MapPanel) p = ((MapPanel)p).Owner;
                     else return null;

@@ -15,13 +15,13 @@ namespace Dundas.Maps.WinControl
     /// <summary>A page of the import wizard.</summary>
     internal class WizardPage : UserControl
     {
-        public virtual void IntializeFromState(object state) { }
+        public virtual void InitializeFromState(object state) { }
         public virtual void SaveState(bool movesToNextPage, object state) { }
         public virtual void LoadState(bool comesFromPrevPage, object state) { }
         public virtual WizardButtons EnabledButtons { get { return WizardButtons.All; } }
 
         /// <summary>Asks the wizard to re-evaluate its buttons.</summary>
-        internal void e()
+        internal void UpdateWizardButtons()
         {
             ImportWizard w = FindForm() as ImportWizard;
             if (w != null) w.UpdateButtons();
@@ -47,17 +47,17 @@ namespace Dundas.Maps.WinControl
             WizardState s = state as WizardState;
             if (s == null) return;
             List<string> lines = new List<string>();
-            lines.Add("Key field: " + s.aoo);
-            lines.Add("Name field: " + s.c);
-            lines.Add("Layer: " + s.aos);
-            foreach (string f in s.aop) lines.Add("Import: " + f + " (" + s.aoq[f] + ")");
+            lines.Add("Key field: " + s._inputField);
+            lines.Add("Name field: " + s._uniqueIdName);
+            lines.Add("Layer: " + s._uniqueConstantValue);
+            foreach (string f in s._nonValueFieldNames) lines.Add("Import: " + f + " (" + s._headerImportModes[f] + ")");
             summary.Lines = lines.ToArray();
         }
 
         public override WizardButtons EnabledButtons { get { return WizardButtons.Back | WizardButtons.Finish | WizardButtons.Cancel; } }
     }
 
-    /// <summary>State shared by the wizard pages; the two naming schemes share storage.</summary>
+    /// <summary>State shared by the wizard pages.</summary>
     internal class WizardState
     {
         private DataTable currentValues;
@@ -82,19 +82,8 @@ namespace Dundas.Maps.WinControl
         public bool _preserveColumnSettings { get { return preserveColumnSettings; } set { preserveColumnSettings = value; } }
         public bool _healthBleed { get { return healthBleed; } set { healthBleed = value; } }
 
-        public DataTable aon { get { return currentValues; } set { currentValues = value; } }
-        public ShapeType aom { get { return shapeType; } set { shapeType = value; } }
-        public StringCollection aor { get { return uniqueConstantChoices; } set { uniqueConstantChoices = value; } }
-        public string aoo { get { return inputField; } set { inputField = value; } }
-        public string c { get { return uniqueIdName; } set { uniqueIdName = value; } }
-        public string aos { get { return uniqueConstantValue; } set { uniqueConstantValue = value; } }
-        public StringCollection aop { get { return nonValueFieldNames; } set { nonValueFieldNames = value; } }
-        public Hashtable aoq { get { return headerImportModes; } set { headerImportModes = value; } }
-        public bool aol { get { return preserveColumnSettings; } set { preserveColumnSettings = value; } }
-        public bool b { get { return healthBleed; } set { healthBleed = value; } }
-
         /// <summary>True for numeric column types.</summary>
-        public static bool a(Type t)
+        public static bool IsNumericType(Type t)
         {
             return t == typeof(byte) || t == typeof(sbyte) || t == typeof(short) || t == typeof(ushort) ||
                    t == typeof(int) || t == typeof(uint) || t == typeof(long) || t == typeof(ulong) ||
@@ -121,7 +110,7 @@ namespace Dundas.Maps.WinControl
     internal class WizardPageList
     {
         private readonly List<WizardPage> pages = new List<WizardPage>();
-        public void a(WizardPage page) { pages.Add(page); }
+        public void Add(WizardPage page) { pages.Add(page); }
         internal int Count { get { return pages.Count; } }
         internal WizardPage this[int i] { get { return pages[i]; } }
     }
@@ -164,12 +153,12 @@ namespace Dundas.Maps.WinControl
             CancelButton = cancel;
         }
 
-        public WizardPageList a() { return pages; }
+        public WizardPageList Pages { get { return pages; } }
 
-        public void a(WizardState state)
+        public void Start(WizardState state)
         {
             this.state = state;
-            for (int i = 0; i < pages.Count; i++) pages[i].IntializeFromState(state);
+            for (int i = 0; i < pages.Count; i++) pages[i].InitializeFromState(state);
             if (pages.Count > 0) Show(0, true);
         }
 
