@@ -166,9 +166,9 @@ namespace Dundas.Maps.WinControl
 			float roundAmount = this.BaseSize;
 			// Rounding is at least 2 and at most half of either side, then rounded up. A 20x100
 			// rect gives min(15, 10) = 10.
-			roundAmount = (float)Math.Max(roundAmount, 2);
-			roundAmount = (float)Math.Min(roundAmount, rect.Width / 2);
-			roundAmount = (float)Math.Min(roundAmount, rect.Height / 2);
+			roundAmount = Math.Max(roundAmount, 2);
+			roundAmount = Math.Min(roundAmount, rect.Width / 2);
+			roundAmount = Math.Min(roundAmount, rect.Height / 2);
 			roundAmount = (float)Math.Ceiling(roundAmount);
 
 			//draw background

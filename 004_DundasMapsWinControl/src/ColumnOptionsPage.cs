@@ -47,7 +47,7 @@ namespace Dundas.Maps.WinControl
             {
                 // Built on first use so both the initialise step and the grid styling share one
                 // host instance.
-                if ((object) this.gridHost == null)
+                if (this.gridHost == null)
                 {
                     this.gridHost = new SelectableGridHost();
                     this.gridHost.SelectionEnabled = false;

@@ -63,7 +63,7 @@ namespace Dundas.Maps.WinControl
         {
             get
             {
-                if ((object) this.gridHost == null)
+                if (this.gridHost == null)
                 {
                     this.gridHost = new SelectableGridHost();
                     this.gridHost.SelectionEnabled = false;

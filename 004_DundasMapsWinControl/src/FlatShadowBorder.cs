@@ -107,9 +107,9 @@ namespace Dundas.Maps.WinControl
 			cutter += 0.2F;
 			Color shadowColor2 = Color.FromArgb((int)(borderSkin.PageColor.R * cutter), (int)(borderSkin.PageColor.G * cutter), (int)(borderSkin.PageColor.B * cutter));
 			float roundAmount = 15F;
-			roundAmount = (float)Math.Max(roundAmount, 2);
-			roundAmount = (float)Math.Min(roundAmount, rect.Width / 2);
-			roundAmount = (float)Math.Min(roundAmount, rect.Height / 2);
+			roundAmount = Math.Max(roundAmount, 2);
+			roundAmount = Math.Min(roundAmount, rect.Width / 2);
+			roundAmount = Math.Min(roundAmount, rect.Height / 2);
 			roundAmount = (float)Math.Ceiling(roundAmount);
 
 			//draw background

@@ -112,9 +112,6 @@ namespace Dundas.Maps.WinControl
 			// below is used, with MapPropertyConverter.
 			base.PreFilterProperties (properties);
 
-			PropertyDescriptor dataSourceProp; 
-			dataSourceProp = (PropertyDescriptor)properties[ "DataSource" ]; 
-
 			// Create new properties using shadow properties 
 			properties[ "DataSource" ] = TypeDescriptor.CreateProperty( 
 					   typeof(MapDesigner), 
@@ -270,7 +267,7 @@ namespace Dundas.Maps.WinControl
                     // Assumes every chosen column is also a shape field, because shapeField is
                     // read without a null check.
                     Field shapeField = mapControl.ShapeFields[colName];
-                    Field groupField = (Field)((mapControl.GroupFields.GetByName( colName )));
+                    Field groupField = mapControl.GroupFields.GetByName( colName );
                     if( groupField == null  )
                     {
                         Field field = new Field();
@@ -1044,13 +1041,13 @@ namespace Dundas.Maps.WinControl
                     Form DLLReaderForm = (Form)DLLReaderPtr.CreateInstance("Dundas.Maps.Designer.DLLReader");
                     // The helper form's ShowDialog(object, bool, IDesignerHost) is found by
                     // reflection. The form itself is shown only when that call returns true.
-                    MethodInfo DialogReader = ((object)DLLReaderForm).GetType().GetMethod("ShowDialog",
+                    MethodInfo DialogReader = DLLReaderForm.GetType().GetMethod("ShowDialog",
                             new Type[] { typeof(object), typeof(bool), typeof(IDesignerHost) });
                     IDesignerHost idh = this.GetService(typeof(IDesignerHost)) as IDesignerHost;
                     bool ok = (bool)DialogReader.Invoke(DLLReaderForm, new object[] { control, showWizard, idh });
                     if (ok)
                     {
-                        DLLReaderForm.ShowDialog((System.Windows.Forms.IWin32Window)Control);
+                        DLLReaderForm.ShowDialog(Control);
                     }
                     RaiseComponentChanged(null, null, null); // this is not active in VS 2005
                 }

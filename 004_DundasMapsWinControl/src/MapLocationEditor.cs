@@ -129,7 +129,7 @@ namespace Dundas.Maps.WinControl
 			g.FillRectangle( System.Drawing.Brushes.White, this.ClientRectangle );
 
 			//The Map Dot
-			RectangleF dotRect = (RectangleF)this.ClientRectangle;
+			RectangleF dotRect = this.ClientRectangle;
 			dotRect.Width = 8;
 			dotRect.Height = 8;
 			// Maps 0..xBound onto 0..(Width - 8) so an 8-pixel dot at the bound still fits. With

@@ -136,15 +136,15 @@ namespace Dundas.Maps.WinControl
             g.FillRectangle( System.Drawing.Brushes.White, this.ClientRectangle );
 
             // The center dot.
-            RectangleF dotRect = (RectangleF)this.ClientRectangle;
+            RectangleF dotRect = this.ClientRectangle;
             dotRect.Width = 8;
             dotRect.Height = 8;
             // Maps xOrigin..xBound onto 0..(Width - 8). With xOrigin -10, xBound 10, Width 108 and
             // X 0, the left edge is 50, centred. Equal origin and bound divide by zero.
-            dotRect.X = (float)(( this.ClientRectangle.Width - 8 ) * ( (this.currentValue.X - this.xOrigin) / (this.xBound - this.xOrigin) ));
+            dotRect.X = ( this.ClientRectangle.Width - 8 ) * ( (this.currentValue.X - this.xOrigin) / (this.xBound - this.xOrigin) );
             // Y is negated before mapping because SetValueFromPixels stores the flipped screen Y;
             // positive Y draws toward the top.
-            dotRect.Y = (float)(( this.ClientRectangle.Height - 8 ) * ( (-this.currentValue.Y - this.yOrigin) / (this.yBound - this.yOrigin) ));
+            dotRect.Y = ( this.ClientRectangle.Height - 8 ) * ( (-this.currentValue.Y - this.yOrigin) / (this.yBound - this.yOrigin) );
 			
             // Paints the gradient dot.
             GraphicsPath path = new GraphicsPath();

@@ -287,7 +287,7 @@ namespace Dundas.Maps.WinControl
                 {
                     if (this.SelectedColumns.Count == 0)
                     {
-                        return (System.String)"";
+                        return "";
                     }
                     else
                     {

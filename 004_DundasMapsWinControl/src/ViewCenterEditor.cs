@@ -131,7 +131,7 @@ namespace Dundas.Maps.WinControl
             g.FillRectangle( System.Drawing.Brushes.White, this.ClientRectangle );
 
             // The center dot.
-            RectangleF dotRect = (RectangleF)this.ClientRectangle;
+            RectangleF dotRect = this.ClientRectangle;
             dotRect.Width = 8;
             dotRect.Height = 8;
             // Places the 8-pixel dot across 0..(Width - 8) in proportion to X / xBound. With Width
