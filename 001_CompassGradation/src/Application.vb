@@ -24,6 +24,7 @@ Partial Public NotInheritable Class Application
 #Region " ICompassApplication Members "
 
    Private msFile As String = ""
+   Private moProject As Project
    Private moPanel As System.Windows.Forms.Panel
    Private moContent As IContentControl
    Private moGeneral As IContentControl

@@ -13,6 +13,7 @@ Partial Friend Class IContentControl
 	''' so nested not-ready periods need matching calls.
 	''' </summary>
 	Protected moReady As New LORDATIX.BooleanStack(True)
+	Protected moProject As Project
 
 	Public Sub New()
 

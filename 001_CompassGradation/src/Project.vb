@@ -12,6 +12,8 @@ Partial Friend NotInheritable Class Project
 
 #Region " Private methods and properties "
        Private WithEvents moAggregates As Aggregates
+       Private moProperties As Compass.Common.Properties
+       Private moAnalysis As Analysis
        ''' <summary>
        ''' Indexer used by the typed accessors below, which cast to the property's concrete
        ''' type.
@@ -24,6 +26,19 @@ Partial Friend NotInheritable Class Project
 #End Region
 
 #Region " Friend methods and properties "
+
+       ''' <summary>
+       ''' Each value is the @ID of a Project/Properties/Property node of Compass.Gradation.Project.xml.
+       ''' </summary>
+       Friend Enum eProperty As Integer
+          ProjectName = 1
+          ProjectID
+          UserName
+          Comments
+          Metric
+          Analyzed
+          CurrentAggregate
+       End Enum
 
        Friend ReadOnly Property ProjectName() As TGString
            Get
