@@ -259,14 +259,12 @@ Friend NotInheritable Class TernaryChart
                End If
                moTriangleRegion = New Region(moTrianglePath)
 
-               Dim loTriangle As TernaryPoint
-               Dim loListener As TernaryPoint
-               For Each loListener In moPoints
-                   loTriangle = DirectCast(loListener, TernaryPoint)
+               Dim loPoint As TernaryPoint
+               For Each loPoint In moPoints
                    ' Y = height * A and X = side * C + Y / sqrt(3). With side 100, A 0.5 and C
                    ' 0.25, Y is 43.3 and X is 25 + 25 = 50.
-                   loTriangle.Y = moTop.Y * loTriangle.A
-                   loTriangle.X = mfTriangleSide * loTriangle.C + Math.Sqrt(loTriangle.Y ^ 2 / 3)
+                   loPoint.Y = moTop.Y * loPoint.A
+                   loPoint.X = mfTriangleSide * loPoint.C + Math.Sqrt(loPoint.Y ^ 2 / 3)
                Next
                ' The user point is re-projected from its stored proportions, so the chosen mix
                ' survives a resize.
@@ -321,17 +319,15 @@ Friend NotInheritable Class TernaryChart
                aoGraphics.TextRenderingHint = System.Drawing.Text.TextRenderingHint.AntiAlias
                loBrush = New SolidBrush(Color.Black)
 
-               Dim loTriangle As TernaryPoint
-               Dim loListener As TernaryPoint
-               For Each loListener In moPoints
-                   loTriangle = DirectCast(loListener, TernaryPoint)
+               Dim loPoint As TernaryPoint
+               For Each loPoint In moPoints
                    ' Points with text are drawn as labels; the others are drawn as an orange dot
                    ' with a black ring.
-                   If loTriangle.Text.Length > 0 Then
-                       aoGraphics.DrawString(loTriangle.Text, loFont, loBrush, loTriangle.X - 10, -loTriangle.Y - 5)
+                   If loPoint.Text.Length > 0 Then
+                       aoGraphics.DrawString(loPoint.Text, loFont, loBrush, loPoint.X - 10, -loPoint.Y - 5)
                    Else
-                       aoGraphics.FillEllipse(Brushes.Orange, loTriangle.X - 4, -loTriangle.Y - 4, 8, 8)
-                       aoGraphics.DrawEllipse(loPen, loTriangle.X - 5, -loTriangle.Y - 5, 10, 10)
+                       aoGraphics.FillEllipse(Brushes.Orange, loPoint.X - 4, -loPoint.Y - 4, 8, 8)
+                       aoGraphics.DrawEllipse(loPen, loPoint.X - 5, -loPoint.Y - 5, 10, 10)
                    End If
                Next
 
