@@ -137,11 +137,11 @@ Public NotInheritable Class Application
             Case eSection.TrialBatches : moContent = moTrialBatchesAnalysis
             Case eSection.VirtualBatching : moContent = moBatching
             Case eSection.DevFolder : moContent = moDeveloperFolder
-            Case eSection.DevTrialBatches : moContent = moDeveloper1
-            Case eSection.DevVBStrengthNoData : moContent = moDeveloper2
-            Case eSection.DevVBStrengthWithData : moContent = moDeveloper3
-            Case eSection.DevVBShrinkage : moContent = moDeveloper4
-            Case eSection.DevOptimization : moContent = moDeveloper5
+            Case eSection.DevTrialBatches : moContent = moDevTrialBatches
+            Case eSection.DevVBStrengthNoData : moContent = moDevVBStrengthNoData
+            Case eSection.DevVBStrengthWithData : moContent = moDevVBStrengthWithData
+            Case eSection.DevVBShrinkage : moContent = moDevVBShrinkage
+            Case eSection.DevOptimization : moContent = moDevOptimization
         End Select
 
         ' Data is loaded before Show so the control never appears with stale values.
@@ -202,11 +202,11 @@ Public NotInheritable Class Application
             moBatching = New ucBatching(moProject)
             moCriteria = New ucCriteria(moProject)
             moDesirability = New ucDesirability(moProject)
-            moDeveloper1 = New ucDeveloperOutput("trialbatch_cal.txt")
-            moDeveloper2 = New ucDeveloperOutput("VBStrengthNoData.txt")
-            moDeveloper3 = New ucDeveloperOutput("VBStrengthWithData.txt")
-            moDeveloper4 = New ucDeveloperOutput("PCCUltShrinkPrd.txt")
-            moDeveloper5 = New ucDeveloperOutput("pccmixopt_cal.txt")
+            moDevTrialBatches = New ucDeveloperOutput("trialbatch_cal.txt")
+            moDevVBStrengthNoData = New ucDeveloperOutput("VBStrengthNoData.txt")
+            moDevVBStrengthWithData = New ucDeveloperOutput("VBStrengthWithData.txt")
+            moDevVBShrinkage = New ucDeveloperOutput("PCCUltShrinkPrd.txt")
+            moDevOptimization = New ucDeveloperOutput("pccmixopt_cal.txt")
             moFactors = New ucFactors(moProject)
             moOptimization = New ucOptimization(moProject)
             moTrialBatchesAnalysis = New ucTrialBatchesAnalysis(moProject)
@@ -294,11 +294,11 @@ Public NotInheritable Class Application
         moBatching = Nothing
         moCriteria = Nothing
         moDesirability = Nothing
-        moDeveloper1 = Nothing
-        moDeveloper2 = Nothing
-        moDeveloper3 = Nothing
-        moDeveloper4 = Nothing
-        moDeveloper5 = Nothing
+        moDevTrialBatches = Nothing
+        moDevVBStrengthNoData = Nothing
+        moDevVBStrengthWithData = Nothing
+        moDevVBShrinkage = Nothing
+        moDevOptimization = Nothing
         moFactors = Nothing
         moOptimization = Nothing
         moTrialBatchesAnalysis = Nothing
@@ -334,11 +334,11 @@ Public NotInheritable Class Application
     Private moFactors As IContentControl
     Private moOptimization As IContentControl
     Private moTrialBatchesAnalysis As IContentControl
-    Private moDeveloper1 As IContentControl
-    Private moDeveloper2 As IContentControl
-    Private moDeveloper3 As IContentControl
-    Private moDeveloper4 As IContentControl
-    Private moDeveloper5 As IContentControl
+    Private moDevTrialBatches As IContentControl
+    Private moDevVBStrengthNoData As IContentControl
+    Private moDevVBStrengthWithData As IContentControl
+    Private moDevVBShrinkage As IContentControl
+    Private moDevOptimization As IContentControl
     Private moTrialBatchesFolder As IContentControl
     Private moOptimizationFolder As IContentControl
     Private moDeveloperFolder As IContentControl

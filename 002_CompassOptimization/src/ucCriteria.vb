@@ -297,10 +297,10 @@ Partial Friend NotInheritable Class ucCriteria
 
     ' A Static local in an instance method lasts for the control's lifetime, so selection is
     ' restored only on the first paint.
-    Static blnDondeEstamos As Boolean
-    If Not (blnDondeEstamos) Then
+    Static blnSelectionRestored As Boolean
+    If Not (blnSelectionRestored) Then
       LVSetSelectedItem()
-      blnDondeEstamos = True
+      blnSelectionRestored = True
     End If
 
   End Sub

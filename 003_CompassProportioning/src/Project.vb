@@ -10,9 +10,9 @@ Public NotInheritable Class Project
 
 #Region "Private Members"
 	''' <summary>
-	''' Used as pounds per cubic foot of water: mass / 62.43 / SG gives cubic feet.
+	''' Unit weight of water, pounds per cubic foot: mass / 62.43 / SG gives cubic feet.
 	''' </summary>
-	Private Const cfWaterSG As Single = 62.43
+	Private Const cfWaterUnitWeight As Single = 62.43
 	Private moProperties As Common.Properties
 	Private moCoarseAggregate As CoarseAggregate
 	Private moFineAggregate As FineAggregate
@@ -184,7 +184,7 @@ Public NotInheritable Class Project
 
 #Region "Methods"
 	Friend Function Analyze(ByVal abMetric As Boolean) As Boolean
-		Dim lfCoarseCementVolume As Single
+		Dim lfCementVolume As Single
 
 		Dim lfVolumeFactor As Single
 		If abMetric = True Then
@@ -275,7 +275,7 @@ Public NotInheritable Class Project
 			' calculate water content
 			lfWaterMass = LookupTables.WaterContentTable(Me.EntrainedAir.GetValue(), Me.CoarseAggregate.MaximumSize.GetValue(), Me.Slump.GetValue(eUnit.Inches))
 			' For example, 300 lb of water is 4.81 ft³.
-			lfWaterVolume = lfWaterMass / cfWaterSG
+			lfWaterVolume = lfWaterMass / cfWaterUnitWeight
 
 			' calculate cementitious mass
 			lfCement = lfWaterMass / Me.InitialAnalysis.Requirements.WaterCementitiousRatio.GetValue()
@@ -293,20 +293,20 @@ Public NotInheritable Class Project
 			Me.InitialAnalysis.Requirements.WaterCementRatio.SetValue(lfWaterMass / lfCement)
 
 			' calculate cement volume
-			lfCoarseCementVolume = lfCement / Me.CementSpecificGravity.GetValue() / cfWaterSG
+			lfCementVolume = lfCement / Me.CementSpecificGravity.GetValue() / cfWaterUnitWeight
 			' A disabled SCM has zero mass, so its volume is zero as long as its specific gravity
 			' is nonzero.
-			lfSCM1CementVolume = lfSCM1Mass / Me.SCM1.SpecificGravity.GetValue() / cfWaterSG
-			lfSCM2CementVolume = lfSCM2Mass / Me.SCM2.SpecificGravity.GetValue() / cfWaterSG
+			lfSCM1CementVolume = lfSCM1Mass / Me.SCM1.SpecificGravity.GetValue() / cfWaterUnitWeight
+			lfSCM2CementVolume = lfSCM2Mass / Me.SCM2.SpecificGravity.GetValue() / cfWaterUnitWeight
 
 			' calculate paste volume
-			lfPaste = lfWaterVolume + lfCoarseCementVolume + lfSCM1CementVolume + lfSCM2CementVolume
+			lfPaste = lfWaterVolume + lfCementVolume + lfSCM1CementVolume + lfSCM2CementVolume
 			Me.InitialAnalysis.Requirements.Paste.SetValue(lfVolumeFactor * lfPaste, eUnit.CubicFeet)
 
 			' apply aggregate blends
 			If Me.CustomBlending.GetValue Then
 				' calculate total aggregate blend
-				lfTotalBlend = (27 - lfPaste - lfAirVolume) * cfWaterSG * 100
+				lfTotalBlend = (27 - lfPaste - lfAirVolume) * cfWaterUnitWeight * 100
 
 				' calculate total blend denominator
 				lfBlendDenominator = Me.CoarseAggregate.BlendProportion.GetValue() / Me.CoarseAggregate.SpecificGravity.GetValue()
@@ -327,16 +327,16 @@ Public NotInheritable Class Project
 
 				' calculate individual aggregate mass
 				lfCoarseAggregate = Me.CoarseAggregate.BlendProportion.GetValue() * 0.01F * lfTotalBlend
-				lfCoarseAggregateVolume = lfCoarseAggregate / cfWaterSG / Me.CoarseAggregate.SpecificGravity.GetValue()
+				lfCoarseAggregateVolume = lfCoarseAggregate / cfWaterUnitWeight / Me.CoarseAggregate.SpecificGravity.GetValue()
 				lfFineAggregate = Me.FineAggregate.BlendProportion.GetValue() * 0.01F * lfTotalBlend
-				lfFineAggregateVolume = lfFineAggregate / cfWaterSG / Me.FineAggregate.SpecificGravity.GetValue()
+				lfFineAggregateVolume = lfFineAggregate / cfWaterUnitWeight / Me.FineAggregate.SpecificGravity.GetValue()
 				If Me.AggregateCount.GetValue() > 2 Then
 					lfAggregate3 = Me.Aggregate3.BlendProportion.GetValue() * 0.01F * lfTotalBlend
-					lfAggregate3Volume = lfAggregate3 / cfWaterSG / Me.Aggregate3.SpecificGravity.GetValue()
+					lfAggregate3Volume = lfAggregate3 / cfWaterUnitWeight / Me.Aggregate3.SpecificGravity.GetValue()
 				End If
 				If Me.AggregateCount.GetValue() > 3 Then
 					lfAggregate4 = Me.Aggregate4.BlendProportion.GetValue() * 0.01F * lfTotalBlend
-					lfAggregate4Volume = lfAggregate4 / cfWaterSG / Me.Aggregate4.SpecificGravity.GetValue()
+					lfAggregate4Volume = lfAggregate4 / cfWaterUnitWeight / Me.Aggregate4.SpecificGravity.GetValue()
 				End If
 			Else
 				' estimate aggregate blend
@@ -353,13 +353,13 @@ Public NotInheritable Class Project
 				lfCoarseAggregate *= 0.01F * lfBulkVolume * 27
 
 				' calculate coarse aggregate volume
-				lfCoarseAggregateVolume = lfCoarseAggregate / cfWaterSG / Me.CoarseAggregate.SpecificGravity.GetValue()
+				lfCoarseAggregateVolume = lfCoarseAggregate / cfWaterUnitWeight / Me.CoarseAggregate.SpecificGravity.GetValue()
 
 				' calculate fine aggregate volume
-				lfFineAggregateVolume = 27 - lfWaterVolume - lfCoarseCementVolume - lfSCM1CementVolume - lfSCM2CementVolume - lfCoarseAggregateVolume - lfAirVolume
+				lfFineAggregateVolume = 27 - lfWaterVolume - lfCementVolume - lfSCM1CementVolume - lfSCM2CementVolume - lfCoarseAggregateVolume - lfAirVolume
 
 				' calculate fine aggregate mass
-				lfFineAggregate = lfFineAggregateVolume * cfWaterSG * Me.FineAggregate.SpecificGravity.GetValue()
+				lfFineAggregate = lfFineAggregateVolume * cfWaterUnitWeight * Me.FineAggregate.SpecificGravity.GetValue()
 			End If
 
 			' calculate fine aggregate - coarse aggregate ratio
@@ -395,10 +395,10 @@ Public NotInheritable Class Project
 
 				' In the estimated-blend branch, fine aggregate fills the remainder, so this sum
 				' is 27 ft³ and the volume percentages are per cubic yard.
-				lfTotalVolume = lfCoarseCementVolume _
+				lfTotalVolume = lfCementVolume _
 				+ lfCoarseAggregateVolume + lfFineAggregateVolume + lfAggregate3Volume + lfAggregate4Volume + lfSCM1CementVolume + lfSCM2CementVolume + lfWaterVolume + lfAirVolume
 				.ProportionByVolume(ePropMixProportion.Air).SetValue(lfVolumeFactor * lfAirVolume, eUnit.CubicFeet)
-				.ProportionByVolume(ePropMixProportion.Cement).SetValue(lfVolumeFactor * lfCoarseCementVolume, eUnit.CubicFeet)
+				.ProportionByVolume(ePropMixProportion.Cement).SetValue(lfVolumeFactor * lfCementVolume, eUnit.CubicFeet)
 				.ProportionByVolume(ePropMixProportion.CoarseAggregate).SetValue(lfVolumeFactor * lfCoarseAggregateVolume, eUnit.CubicFeet)
 				.ProportionByVolume(ePropMixProportion.FineAggregate).SetValue(lfVolumeFactor * lfFineAggregateVolume, eUnit.CubicFeet)
 				.ProportionByVolume(ePropMixProportion.Aggregate3).SetValue(lfVolumeFactor * lfAggregate3Volume, eUnit.CubicFeet)
@@ -409,7 +409,7 @@ Public NotInheritable Class Project
 				.ProportionByVolume(ePropMixProportion.Total).SetValue(lfVolumeFactor * lfTotalVolume, eUnit.CubicFeet)
 
 				.ProportionByVolumePercent(ePropMixProportion.Air).SetValue(100 * (lfAirVolume / lfTotalVolume))
-				.ProportionByVolumePercent(ePropMixProportion.Cement).SetValue(100 * (lfCoarseCementVolume / lfTotalVolume))
+				.ProportionByVolumePercent(ePropMixProportion.Cement).SetValue(100 * (lfCementVolume / lfTotalVolume))
 				.ProportionByVolumePercent(ePropMixProportion.CoarseAggregate).SetValue(100 * (lfCoarseAggregateVolume / lfTotalVolume))
 				.ProportionByVolumePercent(ePropMixProportion.FineAggregate).SetValue(100 * (lfFineAggregateVolume / lfTotalVolume))
 				.ProportionByVolumePercent(ePropMixProportion.Aggregate3).SetValue(100 * (lfAggregate3Volume / lfTotalVolume))
@@ -441,7 +441,7 @@ Public NotInheritable Class Project
 		Return True
 	End Function
 	Friend Function AnalyzeRefined() As Boolean
-		Dim lfCoarseCementVolume As Single
+		Dim lfCementVolume As Single
 
 		Globals.goStatus.Enabled = False
 		Try
@@ -500,7 +500,7 @@ Public NotInheritable Class Project
 			Else
 				lfWaterMass *= 1 + 0.01F * RefinedAnalysis.WaterAdjustments.Suggested.GetValue
 			End If
-			lfWaterVolume = lfWaterMass / cfWaterSG
+			lfWaterVolume = lfWaterMass / cfWaterUnitWeight
 
 			' calculate cementitious mass
 			Select Case leAdjustmentType
@@ -530,18 +530,18 @@ Public NotInheritable Class Project
 			moRefinedAnalysis.Requirements.WaterCementRatio.SetValue(lfWaterMass / lfCement)
 
 			' calculate cement volume
-			lfCoarseCementVolume = lfCement / Me.CementSpecificGravity.GetValue() / cfWaterSG
-			lfSCM1CementVolume = lfSCM1Mass / Me.SCM1.SpecificGravity.GetValue() / cfWaterSG
-			lfSCM2CementVolume = lfSCM2Mass / Me.SCM2.SpecificGravity.GetValue() / cfWaterSG
+			lfCementVolume = lfCement / Me.CementSpecificGravity.GetValue() / cfWaterUnitWeight
+			lfSCM1CementVolume = lfSCM1Mass / Me.SCM1.SpecificGravity.GetValue() / cfWaterUnitWeight
+			lfSCM2CementVolume = lfSCM2Mass / Me.SCM2.SpecificGravity.GetValue() / cfWaterUnitWeight
 
 			' calculate paste volume
-			lfPaste = lfWaterVolume + lfCoarseCementVolume + lfSCM1CementVolume + lfSCM2CementVolume
+			lfPaste = lfWaterVolume + lfCementVolume + lfSCM1CementVolume + lfSCM2CementVolume
 			moRefinedAnalysis.Requirements.Paste.SetValue(lfBatchSize * lfPaste, eUnit.CubicFeet)
 
 			' apply aggregate blends
 			If Me.CustomBlending.GetValue Then
 				' calculate total aggregate blend
-				lfTotalBlend = (27 - lfPaste - lfAirVolume) * cfWaterSG * 100
+				lfTotalBlend = (27 - lfPaste - lfAirVolume) * cfWaterUnitWeight * 100
 
 				' calculate total blend denominator
 				lfBlendDenominator = Me.CoarseAggregate.BlendProportion.GetValue() / Me.CoarseAggregate.SpecificGravity.GetValue()
@@ -572,24 +572,24 @@ Public NotInheritable Class Project
 				lfCoarseAggregate *= 0.01F * lfBulkVolume * 27
 
 				' calculate coarse aggregate volume
-				lfCoarseAggregateVolume = lfCoarseAggregate / cfWaterSG / Me.CoarseAggregate.SpecificGravity.GetValue()
+				lfCoarseAggregateVolume = lfCoarseAggregate / cfWaterUnitWeight / Me.CoarseAggregate.SpecificGravity.GetValue()
 
 				' calculate fine aggregate volume
-				lfFineAggregateVolume = 27 - lfWaterVolume - lfCoarseCementVolume - lfSCM1CementVolume - lfSCM2CementVolume - lfCoarseAggregateVolume - lfAirVolume
+				lfFineAggregateVolume = 27 - lfWaterVolume - lfCementVolume - lfSCM1CementVolume - lfSCM2CementVolume - lfCoarseAggregateVolume - lfAirVolume
 
 				' calculate fine aggregate mass
-				lfFineAggregate = lfFineAggregateVolume * cfWaterSG * Me.FineAggregate.SpecificGravity.GetValue()
+				lfFineAggregate = lfFineAggregateVolume * cfWaterUnitWeight * Me.FineAggregate.SpecificGravity.GetValue()
 			End If
 			' Volumes are recomputed from the masses for every aggregate because the custom-blend
 			' branch above sets only masses. In the estimated branch this reproduces the same
 			' values.
-			lfCoarseAggregateVolume = lfCoarseAggregate / cfWaterSG / Me.CoarseAggregate.SpecificGravity.GetValue()
-			lfFineAggregateVolume = lfFineAggregate / cfWaterSG / Me.FineAggregate.SpecificGravity.GetValue()
+			lfCoarseAggregateVolume = lfCoarseAggregate / cfWaterUnitWeight / Me.CoarseAggregate.SpecificGravity.GetValue()
+			lfFineAggregateVolume = lfFineAggregate / cfWaterUnitWeight / Me.FineAggregate.SpecificGravity.GetValue()
 			If Me.AggregateCount.GetValue() > 2 Then
-				lfAggregate3Volume = lfAggregate3 / cfWaterSG / Me.Aggregate3.SpecificGravity.GetValue()
+				lfAggregate3Volume = lfAggregate3 / cfWaterUnitWeight / Me.Aggregate3.SpecificGravity.GetValue()
 			End If
 			If Me.AggregateCount.GetValue() > 3 Then
-				lfAggregate4Volume = lfAggregate4 / cfWaterSG / Me.Aggregate4.SpecificGravity.GetValue()
+				lfAggregate4Volume = lfAggregate4 / cfWaterUnitWeight / Me.Aggregate4.SpecificGravity.GetValue()
 			End If
 
 			' calculate wet weight of aggregate
@@ -602,27 +602,27 @@ Public NotInheritable Class Project
 				' aggregate volume. When moisture is below absorption, r < 1 and water is added
 				' instead.
 				lfTotalBlend = (100 + Me.CoarseAggregate.MoistureContent.GetValue()) / (100 + Me.CoarseAggregate.Absorption.GetValue())
-				lfCoarseAggregateVolume -= lfCoarseAggregate * (1 - lfTotalBlend) / cfWaterSG
+				lfCoarseAggregateVolume -= lfCoarseAggregate * (1 - lfTotalBlend) / cfWaterUnitWeight
 				lfCBAF = lfCoarseAggregate * (lfTotalBlend - 1)
 				lfCoarseAggregate += lfCBAF
 				lfWaterMass -= lfCBAF
 
 				lfTotalBlend = (100 + Me.FineAggregate.MoistureContent.GetValue()) / (100 + Me.FineAggregate.Absorption.GetValue())
-				lfFineAggregateVolume -= lfFineAggregate * (1 - lfTotalBlend) / cfWaterSG
+				lfFineAggregateVolume -= lfFineAggregate * (1 - lfTotalBlend) / cfWaterUnitWeight
 				lfCBAF = lfFineAggregate * (lfTotalBlend - 1)
 				lfFineAggregate += lfCBAF
 				lfWaterMass -= lfCBAF
 
 				If Me.AggregateCount.GetValue() > 2 Then
 					lfTotalBlend = (100 + Me.Aggregate3.MoistureContent.GetValue()) / (100 + Me.Aggregate3.Absorption.GetValue())
-					lfAggregate3Volume -= lfAggregate3 * (1 - lfTotalBlend) / cfWaterSG
+					lfAggregate3Volume -= lfAggregate3 * (1 - lfTotalBlend) / cfWaterUnitWeight
 					lfCBAF = lfAggregate3 * (lfTotalBlend - 1)
 					lfAggregate3 += lfCBAF
 					lfWaterMass -= lfCBAF
 				End If
 				If Me.AggregateCount.GetValue() > 3 Then
 					lfTotalBlend = (100 + Me.Aggregate4.MoistureContent.GetValue()) / (100 + Me.Aggregate4.Absorption.GetValue())
-					lfAggregate4Volume -= lfAggregate4 * (1 - lfTotalBlend) / cfWaterSG
+					lfAggregate4Volume -= lfAggregate4 * (1 - lfTotalBlend) / cfWaterUnitWeight
 					lfCBAF = lfAggregate4 * (lfTotalBlend - 1)
 					lfAggregate4 += lfCBAF
 					lfWaterMass -= lfCBAF
@@ -630,7 +630,7 @@ Public NotInheritable Class Project
 
 				' Water volume is recomputed only after the moisture correction changed the water
 				' mass; otherwise the value above stands.
-				lfWaterVolume = lfWaterMass / cfWaterSG
+				lfWaterVolume = lfWaterMass / cfWaterUnitWeight
 			End If
 
 			' calculate fine aggregate - coarse aggregate ratio
@@ -663,10 +663,10 @@ Public NotInheritable Class Project
 				.ProportionByMassPercent(ePropMixProportion.SCM2).SetValue(100 * (lfSCM2Mass / lfTotalVolume))
 				.ProportionByMassPercent(ePropMixProportion.Water).SetValue(100 * (lfWaterMass / lfTotalVolume))
 
-				lfTotalVolume = lfCoarseCementVolume _
+				lfTotalVolume = lfCementVolume _
 				+ lfCoarseAggregateVolume + lfFineAggregateVolume + lfAggregate3Volume + lfAggregate4Volume + lfSCM1CementVolume + lfSCM2CementVolume + lfWaterVolume + lfAirVolume
 				.ProportionByVolume(ePropMixProportion.Air).SetValue(lfAirVolume * lfBatchSize, eUnit.CubicFeet)
-				.ProportionByVolume(ePropMixProportion.Cement).SetValue(lfCoarseCementVolume * lfBatchSize, eUnit.CubicFeet)
+				.ProportionByVolume(ePropMixProportion.Cement).SetValue(lfCementVolume * lfBatchSize, eUnit.CubicFeet)
 				.ProportionByVolume(ePropMixProportion.CoarseAggregate).SetValue(lfCoarseAggregateVolume * lfBatchSize, eUnit.CubicFeet)
 				.ProportionByVolume(ePropMixProportion.FineAggregate).SetValue(lfFineAggregateVolume * lfBatchSize, eUnit.CubicFeet)
 				.ProportionByVolume(ePropMixProportion.Aggregate3).SetValue(lfAggregate3Volume * lfBatchSize, eUnit.CubicFeet)
@@ -677,7 +677,7 @@ Public NotInheritable Class Project
 				.ProportionByVolume(ePropMixProportion.Total).SetValue(lfTotalVolume * lfBatchSize, eUnit.CubicFeet)
 
 				.ProportionByVolumePercent(ePropMixProportion.Air).SetValue(100 * (lfAirVolume / lfTotalVolume))
-				.ProportionByVolumePercent(ePropMixProportion.Cement).SetValue(100 * (lfCoarseCementVolume / lfTotalVolume))
+				.ProportionByVolumePercent(ePropMixProportion.Cement).SetValue(100 * (lfCementVolume / lfTotalVolume))
 				.ProportionByVolumePercent(ePropMixProportion.CoarseAggregate).SetValue(100 * (lfCoarseAggregateVolume / lfTotalVolume))
 				.ProportionByVolumePercent(ePropMixProportion.FineAggregate).SetValue(100 * (lfFineAggregateVolume / lfTotalVolume))
 				.ProportionByVolumePercent(ePropMixProportion.Aggregate3).SetValue(100 * (lfAggregate3Volume / lfTotalVolume))
@@ -794,9 +794,9 @@ Public NotInheritable Class Project
 				' cementitious volume, so the total volume is cement / (62.43 × SG × that share).
 				' Example: 470 lb cement, SG 3.15, f1 = 0.2, f2 = 0.1 gives 3.41 ft³. SCM1 at SG
 				' 2.5 is then 3.41 × 0.2 × 62.43 × 2.5 = 106.6 lb.
-				lfCementitiousVolume = lfAdjCementMass / (cfWaterSG * Me.CementSpecificGravity.GetValue() * (1 - lfSCMFraction - lfSCM2Fraction))
-				lfSCM1Mass = lfCementitiousVolume * lfSCMFraction * cfWaterSG * Me.SCM1.SpecificGravity.GetValue()
-				lfSCM2Mass = lfCementitiousVolume * lfSCM2Fraction * cfWaterSG * Me.SCM2.SpecificGravity.GetValue()
+				lfCementitiousVolume = lfAdjCementMass / (cfWaterUnitWeight * Me.CementSpecificGravity.GetValue() * (1 - lfSCMFraction - lfSCM2Fraction))
+				lfSCM1Mass = lfCementitiousVolume * lfSCMFraction * cfWaterUnitWeight * Me.SCM1.SpecificGravity.GetValue()
+				lfSCM2Mass = lfCementitiousVolume * lfSCM2Fraction * cfWaterUnitWeight * Me.SCM2.SpecificGravity.GetValue()
 				afCementitiousMass = lfSCM1Mass + lfAdjCementMass + lfSCM2Mass
 			End If
 		ElseIf Me.SCM1.Enabled.GetValue Then
@@ -816,9 +816,9 @@ Public NotInheritable Class Project
 					' Here lfCementFraction holds the total cementitious volume in ft³, and the
 					' next line turns lfSCMFraction into the SCM volume. Example: 470 lb cement,
 					' SG 3.15, f = 0.25 gives 3.19 ft³ total and 124.4 lb of SCM at SG 2.5.
-					lfCementFraction = lfAdjCementMass / (cfWaterSG * Me.CementSpecificGravity.GetValue() * (1 - lfSCMFraction))
+					lfCementFraction = lfAdjCementMass / (cfWaterUnitWeight * Me.CementSpecificGravity.GetValue() * (1 - lfSCMFraction))
 					lfSCMFraction *= lfCementFraction
-					lfSCM1Mass = lfSCMFraction * cfWaterSG * Me.SCM1.SpecificGravity.GetValue()
+					lfSCM1Mass = lfSCMFraction * cfWaterUnitWeight * Me.SCM1.SpecificGravity.GetValue()
 					afCementitiousMass = lfSCM1Mass + lfAdjCementMass
 
 			End Select
@@ -836,9 +836,9 @@ Public NotInheritable Class Project
 
 				Case eSCMContentUnit.PercentVolume
 					lfSCMFraction = Me.SCM2.Content.GetValue() / 100
-					lfCementFraction = lfAdjCementMass / (cfWaterSG * Me.CementSpecificGravity.GetValue() * (1 - lfSCMFraction))
+					lfCementFraction = lfAdjCementMass / (cfWaterUnitWeight * Me.CementSpecificGravity.GetValue() * (1 - lfSCMFraction))
 					lfSCMFraction *= lfCementFraction
-					lfSCM2Mass = lfSCMFraction * cfWaterSG * Me.SCM2.SpecificGravity.GetValue()
+					lfSCM2Mass = lfSCMFraction * cfWaterUnitWeight * Me.SCM2.SpecificGravity.GetValue()
 					afCementitiousMass = lfSCM2Mass + lfAdjCementMass
 
 			End Select

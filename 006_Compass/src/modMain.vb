@@ -61,14 +61,14 @@ Friend Module modMain
         'This routine checks if an instance is already running. And if it is, send the command line arguments to it.
         Dim lbFound As Boolean = False
 
-        Dim loShared As Process = Process.GetCurrentProcess
-        Dim loCurrent As Process
-        For Each loCurrent In Process.GetProcessesByName(loShared.ProcessName)
-            If loCurrent.Id <> loShared.Id AndAlso _
-               loCurrent.MainModule.FileName = loShared.MainModule.FileName Then
+        Dim loThisProcess As Process = Process.GetCurrentProcess
+        Dim loOther As Process
+        For Each loOther In Process.GetProcessesByName(loThisProcess.ProcessName)
+            If loOther.Id <> loThisProcess.Id AndAlso _
+               loOther.MainModule.FileName = loThisProcess.MainModule.FileName Then
                 ' Arguments are joined with "|", and the first one is the executable path. A
                 ' window handle of zero is skipped by SendStringData.
-                SendStringData(loCurrent.MainWindowHandle, String.Join("|", Environment.GetCommandLineArgs))
+                SendStringData(loOther.MainWindowHandle, String.Join("|", Environment.GetCommandLineArgs))
                 lbFound = True
             End If
         Next

@@ -263,9 +263,9 @@ Friend Class ucMaterialsOutputs
 
         Dim loEntry As KBEntry
         Dim loMSKBEntry As MSKBEntry
-        Dim loWaterRequirementEntry As MSKBEntry
-        Dim loMixDesignEntry As MSKBEntry
-        Dim loFinishingRequirementEntry As MSKBEntry
+        Dim loConcreteEntry As MSKBEntry
+        Dim loMasonryEntry As MSKBEntry
+        Dim loMortarEntry As MSKBEntry
         Dim loProp As KBEntryProperty
 
         ' Cleared for each property, so its title goes in once, just before the first entry that
@@ -287,30 +287,30 @@ Friend Class ucMaterialsOutputs
         ' Entries are split into groups: first those with none of the three materials, then
         ' Concrete, then Masonry, then Mortar. An entry tagged with more than one material is
         ' added once for each group it matches.
-        For Each loWaterRequirementEntry In aoEntries.Items
-            loEntry = KnowledgeBase.Entries(loWaterRequirementEntry.ID.ToString)
+        For Each loConcreteEntry In aoEntries.Items
+            loEntry = KnowledgeBase.Entries(loConcreteEntry.ID.ToString)
             loProp = loEntry.KBProperty
-            If loProp.ID = aiProperty And Not loWaterRequirementEntry.Warning _
+            If loProp.ID = aiProperty And Not loConcreteEntry.Warning _
                     AndAlso loEntry.HasMaterial(eMaterial.Concrete) Then
-                AddRecommendation(loWaterRequirementEntry, aiProperty)
+                AddRecommendation(loConcreteEntry, aiProperty)
             End If
         Next
 
-        For Each loMixDesignEntry In aoEntries.Items
-            loEntry = KnowledgeBase.Entries(loMixDesignEntry.ID.ToString)
+        For Each loMasonryEntry In aoEntries.Items
+            loEntry = KnowledgeBase.Entries(loMasonryEntry.ID.ToString)
             loProp = loEntry.KBProperty
-            If loProp.ID = aiProperty And Not loMixDesignEntry.Warning _
+            If loProp.ID = aiProperty And Not loMasonryEntry.Warning _
                     AndAlso loEntry.HasMaterial(eMaterial.Masonry) Then
-                AddRecommendation(loMixDesignEntry, aiProperty)
+                AddRecommendation(loMasonryEntry, aiProperty)
             End If
         Next
 
-        For Each loFinishingRequirementEntry In aoEntries.Items
-            loEntry = KnowledgeBase.Entries(loFinishingRequirementEntry.ID.ToString)
+        For Each loMortarEntry In aoEntries.Items
+            loEntry = KnowledgeBase.Entries(loMortarEntry.ID.ToString)
             loProp = loEntry.KBProperty
-            If loProp.ID = aiProperty And Not loFinishingRequirementEntry.Warning _
+            If loProp.ID = aiProperty And Not loMortarEntry.Warning _
                     AndAlso loEntry.HasMaterial(eMaterial.Mortar) Then
-                AddRecommendation(loFinishingRequirementEntry, aiProperty)
+                AddRecommendation(loMortarEntry, aiProperty)
             End If
         Next
     End Sub
@@ -319,9 +319,9 @@ Friend Class ucMaterialsOutputs
 
         Dim loEntry As KBEntry
         Dim loMSKBEntry As MSKBEntry
-        Dim loWaterRequirementEntry As MSKBEntry
-        Dim loMixDesignEntry As MSKBEntry
-        Dim loFinishingRequirementEntry As MSKBEntry
+        Dim loConcreteEntry As MSKBEntry
+        Dim loMasonryEntry As MSKBEntry
+        Dim loMortarEntry As MSKBEntry
         Dim loProp As KBEntryProperty
 
         mbRecPropertyTitleAdded = False
@@ -337,30 +337,30 @@ Friend Class ucMaterialsOutputs
             End If
         Next
 
-        For Each loWaterRequirementEntry In aoEntries.Items
-            loEntry = KnowledgeBase.Entries(loWaterRequirementEntry.ID.ToString)
+        For Each loConcreteEntry In aoEntries.Items
+            loEntry = KnowledgeBase.Entries(loConcreteEntry.ID.ToString)
             loProp = loEntry.KBProperty
-            If loProp.ID = aiProperty And loWaterRequirementEntry.Warning _
+            If loProp.ID = aiProperty And loConcreteEntry.Warning _
                     AndAlso loEntry.HasMaterial(eMaterial.Concrete) Then
-                AddWarning(loWaterRequirementEntry, aiProperty)
+                AddWarning(loConcreteEntry, aiProperty)
             End If
         Next
 
-        For Each loMixDesignEntry In aoEntries.Items
-            loEntry = KnowledgeBase.Entries(loMixDesignEntry.ID.ToString)
+        For Each loMasonryEntry In aoEntries.Items
+            loEntry = KnowledgeBase.Entries(loMasonryEntry.ID.ToString)
             loProp = loEntry.KBProperty
-            If loProp.ID = aiProperty And loMixDesignEntry.Warning _
+            If loProp.ID = aiProperty And loMasonryEntry.Warning _
                     AndAlso loEntry.HasMaterial(eMaterial.Masonry) Then
-                AddWarning(loMixDesignEntry, aiProperty)
+                AddWarning(loMasonryEntry, aiProperty)
             End If
         Next
 
-        For Each loFinishingRequirementEntry In aoEntries.Items
-            loEntry = KnowledgeBase.Entries(loFinishingRequirementEntry.ID.ToString)
+        For Each loMortarEntry In aoEntries.Items
+            loEntry = KnowledgeBase.Entries(loMortarEntry.ID.ToString)
             loProp = loEntry.KBProperty
-            If loProp.ID = aiProperty And loFinishingRequirementEntry.Warning _
+            If loProp.ID = aiProperty And loMortarEntry.Warning _
                     AndAlso loEntry.HasMaterial(eMaterial.Mortar) Then
-                AddWarning(loFinishingRequirementEntry, aiProperty)
+                AddWarning(loMortarEntry, aiProperty)
             End If
         Next
     End Sub
