@@ -311,7 +311,7 @@ Friend Module Globals
       Return CSng(asText)
    End Function
 
-   Public Sub LogEvent(ByVal aoException As System.Exception, Optional ByVal aiEventType As EventLog.eEventType = CType(2, EventLog.eEventType))
+   Public Sub LogEvent(ByVal aoException As System.Exception, Optional ByVal aiEventType As EventLog.eEventType = EventLog.eEventType.Error)
       ' Events are dropped silently until an event log has been assigned.
       If goEventLog IsNot Nothing Then goEventLog.AddEvent(aoException, aiEventType)
    End Sub

@@ -488,7 +488,7 @@ Friend NotInheritable Class Criterion
 	''' ... Strength" for an age of 28. Every other type shows the Type property's own text.
 	''' </summary>
 	Public Overrides Function ToString() As String
-		If Me.Type.GetValue = 7 Then
+		If Me.Type.GetValue = eCriterionType.UserDefined Then
 			Return Me.UserDefinedName.ToString
 		ElseIf Me.CriterionType() = eCriterionType.Strength Then
 			Return Me.StrengthAge.ToString() & "-day " & Me.StrengthType.ToString & " Strength"

@@ -175,7 +175,7 @@ Friend NotInheritable Class Optimization
 
         ' Runs to ciNumMixes - 1. Every output batch gets fixed-length arrays before the call:
         ' 11 constituents, ciNumMixes factor values and 5 criterion slots.
-        For i = 0 To 9
+        For i = 0 To ciNumMixes - 1
             ReDim oAnalysisBatches(i).ConstituentType(10)
             ReDim oAnalysisBatches(i).FactorValues(ciNumMixes - 1)
             ReDim oAnalysisBatches(i).Gravimetric(10)
@@ -337,7 +337,7 @@ Friend NotInheritable Class Optimization
         Catch oExcessException As Exception
             LogEvent(oExcessException, LORDATIX.EventLog.eEventType.Error)
         End Try
-        If iRet = 1 Then
+        If iRet = modFortran.cInt_SUCCESS Then
             'Export model fit
 
             j = 0

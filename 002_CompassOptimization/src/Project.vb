@@ -140,7 +140,7 @@ Friend NotInheritable Class Project
             LogEvent(ex, LORDATIX.EventLog.eEventType.Error)
         End Try
 
-        If liMixes = 1 Then
+        If liMixes = modFortran.cInt_SUCCESS Then
 
             For liInd = 0 To liBatches - 1
                 loBatch = New Batch(goXMLBlank.SelectSingleNode("Blank/Batch"), liGrav)
@@ -236,7 +236,7 @@ Friend NotInheritable Class Project
             goEventLog.AddEvent(retSer.Source, "", "", retSer.Type, retSer.Description, "")
         End If
 
-        Return liMixes = 1
+        Return liMixes = modFortran.cInt_SUCCESS
 
     End Function
 

@@ -374,8 +374,8 @@ Partial Friend NotInheritable Class ucCriteria
     lblStrengthAge.Enabled = lbEnabled
     txtStrengthAge.Enabled = lbEnabled
 
-    ' Test batch controls apply only to strength criteria whose source value is 3.
-    If lbEnabled Then lbEnabled = (moCriterion.Source.GetValue() = 3)
+    ' Test batch controls apply only to strength criteria whose source is lab and virtual.
+    If lbEnabled Then lbEnabled = (moCriterion.Source.GetValue() = eCriterionSource.LabAndVirtual)
     cboTestBatch.Enabled = lbEnabled
     lblTestBatch.Enabled = lbEnabled
 

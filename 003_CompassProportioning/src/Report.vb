@@ -685,8 +685,8 @@ Module Report
         ' counted after the header, moisture, batch size and adjustment type rows. Type 1 shows
         ' only the ratio and type 3 only the cement row. Any other type hides both, leaving just
         ' the first three rows.
-        .Rows(4).Visible = aoProject.RefinedAnalysis.AdjustmentType.GetValue = 1
-        .Rows(5).Visible = aoProject.RefinedAnalysis.AdjustmentType.GetValue = 3
+        .Rows(4).Visible = aoProject.RefinedAnalysis.AdjustmentType.GetValue = Enumerations.eMixAdjustment.WaterToCementitiousRatio
+        .Rows(5).Visible = aoProject.RefinedAnalysis.AdjustmentType.GetValue = Enumerations.eMixAdjustment.Cementitious
 
         .AutoSizeCols()
         .ResumeRedraw()

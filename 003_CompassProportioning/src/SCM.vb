@@ -95,14 +95,14 @@ Friend NotInheritable Class SCM
 		
 		Dim lsTempF As Single
 		
-		' Only content held under unit 2 is converted, and only toward imperial, from
+		' Only content held as metric mass is converted, and only toward imperial, from
 		' kilograms per cubic metre to pounds per cubic yard; switching to metric leaves
 		' Content unchanged here.
-		If (Me.ContentUnit.GetValue() = 2) And (Not abMetric) Then
+		If (Me.ContentUnit.GetValue() = Common.Enumerations.eSCMContentUnit.MassMetric) And (Not abMetric) Then
 			'Convert to English
 			LORDATIX.Units.UnitConversion.ConvertUnit(Me.Content.GetValue(), lsTempF, LORDATIX.Units.eUnit.AbsoluteKilogramPerCubicMeter, LORDATIX.Units.eUnit.AbsolutePoundPerCubicYard)
 			Me.Content.SetValue(lsTempF)
-			Me.ContentUnit.SetValue(1)
+			Me.ContentUnit.SetValue(Common.Enumerations.eSCMContentUnit.MassUSCS)
 		End If
 	End Sub
 	

@@ -313,7 +313,6 @@ Partial Friend Class frmMain
 #Region " Methods overridden from Form "
 
   Protected Overloads Overrides Sub WndProc(ByRef m As System.Windows.Forms.Message)
-    Const WM_COPYDATA As Integer = &H4A
     Dim cds As COPYDATASTRUCT
     Dim sParams As String
 

@@ -14,7 +14,7 @@ Friend Module Globals
     ''' Logging is silently dropped while goEventLog is Nothing, so calls made before it is
     ''' assigned leave no record.
     ''' </summary>
-    Friend Sub LogEvent(ByVal aoException As Exception, Optional ByVal aiEventType As LORDATIX.EventLog.eEventType = LORDATIX.EventLog.eEventType.eError)
+    Friend Sub LogEvent(ByVal aoException As Exception, Optional ByVal aiEventType As LORDATIX.EventLog.eEventType = LORDATIX.EventLog.eEventType.Error)
         If goEventLog IsNot Nothing Then
             goEventLog.AddEvent(aoException, aiEventType)
         End If

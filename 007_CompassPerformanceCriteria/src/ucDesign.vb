@@ -74,9 +74,9 @@ Friend NotInheritable Class ucDesign
                 If .Checked Then
                     ' Checked is stored as 78 and unchecked as 0. LoadData shows the box checked
                     ' only for exactly 78, so any other nonzero value appears unchecked.
-                    moProject.ReinforcementType.SetValue(78)
+                    moProject.ReinforcementType.SetValue(eReinforcementType.EmbeddedSteel)
                 Else
-                    moProject.ReinforcementType.SetValue(0)
+                    moProject.ReinforcementType.SetValue(eReinforcementType.None)
                 End If
 
                 goStatus.Changed = True
@@ -135,7 +135,7 @@ Friend NotInheritable Class ucDesign
 
     Private Sub EnableControls()
         Dim blnReinforce As Boolean
-        blnReinforce = Not (moProject.ReinforcementType.GetValue = 0)
+        blnReinforce = Not (moProject.ReinforcementType.GetValue = eReinforcementType.None)
 
     End Sub
 
@@ -152,7 +152,7 @@ Friend NotInheritable Class ucDesign
             ' one assigned here is the one shown.
             rbNewConstruction.Checked = .NewConstruction.GetValue
             InitDropDown(cboImportance, .ProjectImportance)
-            chkReinforcement.Checked = (.ReinforcementType.GetValue = 78)
+            chkReinforcement.Checked = (.ReinforcementType.GetValue = eReinforcementType.EmbeddedSteel)
             chkFastTrack.Checked = .FastTrackPaving.GetValue
             InitDropDown(cboEarlyOpening, .EarlyOpeningAge)
             InitDropDown(cboPlacement, .PlacementMethod)

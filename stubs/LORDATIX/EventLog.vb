@@ -14,7 +14,6 @@ Namespace LORDATIX
         Public Enum eEventType As Integer
             Critical = 1
             [Error] = 2
-            eError = 2
             Unexpected = 3
         End Enum
 
