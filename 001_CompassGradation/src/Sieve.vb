@@ -205,7 +205,7 @@ Public NotInheritable Class Sieve
     Public Overloads Overrides Function Equals(ByVal obj As Object) As Boolean
         If TypeOf obj Is Sieve Then
             Dim oSieve As Sieve = CType(obj, Sieve)
-            Return CBool(oSieve.Size.GetValue = Size.GetValue)
+            Return oSieve.Size.GetValue = Size.GetValue
         End If
     End Function
 

@@ -84,7 +84,7 @@ Friend NotInheritable Class Criteria
 	Friend ReadOnly Property Item(ByVal asKey As String) As Criterion
 
 		Get
-			Item = CType(Me.Dictionary.Item(asKey.ToString()), Criterion)
+			Item = CType(Me.Dictionary.Item(asKey), Criterion)
 		End Get
 	End Property
 

@@ -274,7 +274,7 @@ Friend NotInheritable Class InputFactors
 
     Default Friend ReadOnly Property Item(ByVal asKey As String) As InputFactor
         Get
-            Return CType(BaseGet(asKey.ToString), InputFactor)
+            Return CType(BaseGet(asKey), InputFactor)
         End Get
     End Property
 

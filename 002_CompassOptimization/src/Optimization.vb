@@ -279,7 +279,7 @@ Friend NotInheritable Class Optimization
         For Each oExcessCriterion In moCriteria.SelectedItems
             oDesirabilityCurves(i).NumPoints = oExcessCriterion.DesirabilityNumPoints.GetValue
             oDesirabilityCurves(i).Importance = oExcessCriterion.Weight.GetValue
-            For j = 0 To CInt(oExcessCriterion.DesirabilityNumPoints.GetValue) - 1
+            For j = 0 To oExcessCriterion.DesirabilityNumPoints.GetValue - 1
                 oDesirabilityCurves(i).Values(j) = oExcessCriterion.DesirabilityX.GetValue(j)
                 oDesirabilityCurves(i).Desirability(j) = oExcessCriterion.DesirabilityY.GetValue(j)
             Next j
@@ -392,9 +392,9 @@ Friend NotInheritable Class Optimization
                     oMixComponent.Volumetric.SetValue(100 * oAnalysisBatches(iFactorIndex).Volumetric(j))
                     oMixComponent.Type.SetValue(oAnalysisBatches(iFactorIndex).ConstituentType(j))
                     If oMixComponent.Type.GetValue = eMixComponentType.Admixture Then
-                        oMixComponent.Dosage.SetValue(CSng(oAnalysisBatches(iFactorIndex).Gravimetric(j)), eUnit.GravimetricDosageExcessBatchingAlt1)
+                        oMixComponent.Dosage.SetValue(oAnalysisBatches(iFactorIndex).Gravimetric(j), eUnit.GravimetricDosageExcessBatchingAlt1)
                     Else
-                        oMixComponent.Gravimetric.SetValue(CSng(oAnalysisBatches(iFactorIndex).Gravimetric(j)), eUnit.Gravimetric)
+                        oMixComponent.Gravimetric.SetValue(oAnalysisBatches(iFactorIndex).Gravimetric(j), eUnit.Gravimetric)
                     End If
 
                     oMixComponent.Name.SetValue(oMixComponents(j).Name.GetValue)

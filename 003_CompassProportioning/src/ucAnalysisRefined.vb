@@ -238,8 +238,8 @@ Friend NotInheritable Class ucAnalysisRefined
       .Item(10, 0) = "Total"
 
       'set visibility
-      .Rows(5).Visible = CBool(moProject.AggregateCount.GetValue > 2)
-      .Rows(6).Visible = CBool(moProject.AggregateCount.GetValue > 3)
+      .Rows(5).Visible = moProject.AggregateCount.GetValue > 2
+      .Rows(6).Visible = moProject.AggregateCount.GetValue > 3
       .Rows(8).Visible = moProject.SCM1.Enabled.GetValue
       .Rows(9).Visible = moProject.SCM2.Enabled.GetValue
 

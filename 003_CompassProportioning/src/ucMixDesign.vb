@@ -171,7 +171,7 @@ Partial Friend NotInheritable Class ucMixDesign
       udSlump.Items.AddRange(Common.Definitions.Item(Common.Enumerations.eDefinitions.SlumpUSCS).Items)
     End If
 
-    udSlump.SelectedItem = CType(moProject.SlumpDefinitionItem, Object)
+    udSlump.SelectedItem = moProject.SlumpDefinitionItem
     ' Ready is True on return, including when called from LoadData.
     Ready = True
 

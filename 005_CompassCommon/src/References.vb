@@ -70,7 +70,7 @@ Public NotInheritable Class References
     ' Each SelectedText assignment inserts at the caret and moves past it, so the parts appear
     ' in this order. Empty country, publisher, year and URL values are left out.
     aoRichTextBox.SelectedText = Chr(34) & loNode.SelectSingleNode("Title").InnerText & "."""
-    If loNode.SelectSingleNode("CountryID").InnerText.Length > 0 Then aoRichTextBox.SelectedText = ", " & CType(loNode.OwnerDocument, XmlDocument).SelectSingleNode("ttrefdb/tbl_Countries/Record[ID=" & loNode.SelectSingleNode("CountryID").InnerText & "]/Country").InnerText
+    If loNode.SelectSingleNode("CountryID").InnerText.Length > 0 Then aoRichTextBox.SelectedText = ", " & loNode.OwnerDocument.SelectSingleNode("ttrefdb/tbl_Countries/Record[ID=" & loNode.SelectSingleNode("CountryID").InnerText & "]/Country").InnerText
     If loNode.SelectSingleNode("Publisher").InnerText.Length > 0 Then aoRichTextBox.SelectedText = ", " & loNode.SelectSingleNode("Publisher").InnerText
     If loNode.SelectSingleNode("Year").InnerText.Length > 0 Then aoRichTextBox.SelectedText = ", " & loNode.SelectSingleNode("Year").InnerText
     If loNode.SelectSingleNode("URL").InnerText.Length > 0 Then aoRichTextBox.SelectedText = " (" & loNode.SelectSingleNode("URL").InnerText & ")"
@@ -89,7 +89,7 @@ Public NotInheritable Class References
     loNode = moXML.SelectSingleNode("ttrefdb/tbl_References/Record[ID=" & aiID.ToString & "]")
     ' Keep this in step with ToRichText, which writes the same parts in the same order.
     loResult.Append(Chr(34) & loNode.SelectSingleNode("Title").InnerText & ".""")
-    If loNode.SelectSingleNode("CountryID").InnerText.Length > 0 Then loResult.Append(", " & CType(loNode.OwnerDocument, XmlDocument).SelectSingleNode("ttrefdb/tbl_Countries/Record[ID=" & loNode.SelectSingleNode("CountryID").InnerText & "]/Country").InnerText)
+    If loNode.SelectSingleNode("CountryID").InnerText.Length > 0 Then loResult.Append(", " & loNode.OwnerDocument.SelectSingleNode("ttrefdb/tbl_Countries/Record[ID=" & loNode.SelectSingleNode("CountryID").InnerText & "]/Country").InnerText)
     If loNode.SelectSingleNode("Publisher").InnerText.Length > 0 Then loResult.Append(", " & loNode.SelectSingleNode("Publisher").InnerText)
     If loNode.SelectSingleNode("Year").InnerText.Length > 0 Then loResult.Append(", " & loNode.SelectSingleNode("Year").InnerText)
     If loNode.SelectSingleNode("URL").InnerText.Length > 0 Then loResult.Append(" (" & loNode.SelectSingleNode("URL").InnerText & ")")

@@ -87,7 +87,7 @@ Public NotInheritable Class TGStringArray
             'Then read and save the data to the XML file
             For i As Integer = 0 To miArraySize - 1
                 loNode = aoParentNode.OwnerDocument.CreateElement("Item")
-                loNode.InnerText = CStr(msValues(i))
+                loNode.InnerText = msValues(i)
                 .SelectSingleNode("Array").AppendChild(loNode)
             Next i
 

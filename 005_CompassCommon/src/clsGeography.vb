@@ -555,9 +555,9 @@ Public Structure Position
     Public Overloads Function ToString(ByVal abDecimal As Boolean) As String
         If abDecimal Then
             If Me.Degrees.GetValue < 0 Then
-                Return CStr((Me.Degrees.GetValue - Me.Minutes.GetValue / 60 - Me.Seconds.GetValue / 3600).ToString("0.000000"))
+                Return (Me.Degrees.GetValue - Me.Minutes.GetValue / 60 - Me.Seconds.GetValue / 3600).ToString("0.000000")
             Else
-                Return CStr((Me.Degrees.GetValue + Me.Minutes.GetValue / 60 + Me.Seconds.GetValue / 3600).ToString("0.000000"))
+                Return (Me.Degrees.GetValue + Me.Minutes.GetValue / 60 + Me.Seconds.GetValue / 3600).ToString("0.000000")
             End If
         Else
             Return ""

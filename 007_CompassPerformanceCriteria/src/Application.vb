@@ -115,8 +115,8 @@ Public NotInheritable Class Application
         ' Only one section panel is in the content area at a time. The old panel is removed,
         ' but it is kept for reuse until Unload.
         If moContent IsNot Nothing Then
-            CType(moContent, Control).Hide()
-            moPanel.Controls.Remove(CType(moContent, Control))
+            moContent.Hide()
+            moPanel.Controls.Remove(moContent)
             moContent = Nothing
         End If
         Select Case CInt(aoTag)
@@ -146,12 +146,12 @@ Public NotInheritable Class Application
         If moContent IsNot Nothing Then
             ' The panel stays hidden while it is docked and filled. DoEvents lets pending
             ' layout and paint messages run before it is shown.
-            CType(moContent, Control).Visible = False
-            CType(moContent, Control).Dock = System.Windows.Forms.DockStyle.Fill
-            moPanel.Controls.Add(CType(moContent, Control))
+            moContent.Visible = False
+            moContent.Dock = System.Windows.Forms.DockStyle.Fill
+            moPanel.Controls.Add(moContent)
             moContent.LoadData()
             System.Windows.Forms.Application.DoEvents()
-            CType(moContent, Control).Show()
+            moContent.Show()
         End If
     End Sub
 
@@ -314,8 +314,8 @@ Public NotInheritable Class Application
         ' goStatus is shared and outlives this object. The handler must be removed so that
         ' later status events cannot reach a cleared moProject.
         If moContent IsNot Nothing Then
-            CType(moContent, Control).Hide()
-            moPanel.Controls.Remove(CType(moContent, Control))
+            moContent.Hide()
+            moPanel.Controls.Remove(moContent)
             moContent = Nothing
         End If
 
