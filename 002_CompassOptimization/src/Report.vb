@@ -121,9 +121,9 @@ Friend Module Report
             .Cols(1).TextAlign = C1.Win.C1FlexGrid.TextAlignEnum.RightCenter
             .Cols(2).TextAlign = C1.Win.C1FlexGrid.TextAlignEnum.LeftCenter
 
-            ' SupplementaryCementMaterials factors get only the header, type and range rows.
+            ' Air content factors get only the header, type and range rows.
             ' Other types also get specific gravity and cost rows.
-            If oInputFactor.Type.GetValue = eInputFactorType.SupplementaryCementMaterials Then
+            If oInputFactor.Type.GetValue = eFactorType.AirContent Then
               .Rows.Count = 3
             Else
               .Rows.Count = 5
@@ -145,13 +145,13 @@ Friend Module Report
             End If
             ' Types not listed here set no unit.
             Select Case oInputFactor.Type.GetValue
-              Case eInputFactorType.Aggregate, eInputFactorType.UCA
+              Case eFactorType.Aggregate, eFactorType.Fiber
                 .Item(2, 2) = oInputFactor.AggregateUnit.DefinitionItem.ToString
-              Case eInputFactorType.Admixture
+              Case eFactorType.Admixture
                 .Item(2, 2) = oInputFactor.FixedValue.Unit.ToString
-              Case eInputFactorType.WaterCementRatio
+              Case eFactorType.SCM
                 .Item(2, 2) = "% Cement Mass Replacement"
-              Case eInputFactorType.SupplementaryCementMaterials
+              Case eFactorType.AirContent
                 .Item(2, 2) = "%"
             End Select
 
@@ -547,13 +547,13 @@ Friend Module Report
         For iii = 1 To .Rows.Count - 1
           sUnit = ""
           Select Case aoProject.InputFactors.SelectedItems(jjj - 1).Type.GetValue
-            Case eInputFactorType.Admixture
+            Case eFactorType.Admixture
               sUnit = aoProject.InputFactors.SelectedItems(jjj - 1).DosageUnit.ToString
-            Case eInputFactorType.Aggregate, eInputFactorType.UCA
+            Case eFactorType.Aggregate, eFactorType.Fiber
               sUnit = aoProject.InputFactors.SelectedItems(jjj - 1).AggregateUnit.ToString
-            Case eInputFactorType.WaterCementRatio
+            Case eFactorType.SCM
               sUnit = "Percent Cement Mass Replacement"
-            Case eInputFactorType.CementContent, eInputFactorType.WaterContent
+            Case eFactorType.WaterCementRatio, eFactorType.WaterCementitousRatio
               sUnit = ""
           End Select
           If sUnit.Length > 0 Then

@@ -302,13 +302,13 @@ Friend NotInheritable Class ucOptimization
                     ' units suffix depends on the factor type.
                     sUnits = ""
                     Select Case moProject.InputFactors.SelectedItems(nCol - 2).Type.GetValue
-                        Case e_InputFactorType.Admixture
+                        Case eFactorType.Admixture
                             sUnits = moProject.InputFactors.SelectedItems(nCol - 2).DosageUnit.ToString()
-                        Case e_InputFactorType.FineAggregate, e_InputFactorType.CoarseAggregate
+                        Case eFactorType.Aggregate, eFactorType.Fiber
                             sUnits = moProject.InputFactors.SelectedItems(nCol - 2).AggregateUnit.ToString
-                        Case e_InputFactorType.CementMassReplacement
+                        Case eFactorType.SCM
                             sUnits = "Percent Cement Mass Replacement"
-                        Case e_InputFactorType.PastePercent, e_InputFactorType.Paste22PercentIncrement
+                        Case eFactorType.WaterCementRatio, eFactorType.WaterCementitousRatio
                             sUnits = ""
                     End Select
                     If sUnits.Length > 0 Then

@@ -174,16 +174,16 @@ Partial Friend NotInheritable Class ucTrialBatchesAnalysis
 
                     lcUnit = ""
                     Select Case loBatch.OutputFactors.Item(lrow - 1).Type.GetValue
-                        Case eDataTypeCompass.TypeCompassProperty
+                        Case eFactorType.Admixture
                             .Item(lrow, 1) = CStr(.Item(lrow, 1))
                             lcUnit = CType(loBatch.OutputFactors.Item(lrow - 1).Value, IPropertyUnits).Unit.ToString
-                        Case eDataTypeCompass.TypeCompassTargetProperty, eDataTypeCompass.TypeCompassResponse
+                        Case eFactorType.Aggregate, eFactorType.Fiber
                             .Item(lrow, 1) = CStr(.Item(lrow, 1))
                             lcUnit = moProject.InputFactors.SelectedItems(lrow - 1).AggregateUnit.ToString
-                        Case eDataTypeCompass.TypeCompassContinuousMix
+                        Case eFactorType.SCM
                             .Item(lrow, 1) = CStr(.Item(lrow, 1))
                             lcUnit = "Percent Cement Mass Replacement"
-                        Case eDataTypeCompass.TypeCompassDiscreteMix, eDataTypeCompass.TypeCompassScalar
+                        Case eFactorType.WaterCementRatio, eFactorType.WaterCementitousRatio
                             lcUnit = ""
                     End Select
 
