@@ -153,17 +153,17 @@ Friend NotInheritable Class ucAnalysisRefined
 
     '-- which adjustment turned on
     Select Case moProject.RefinedAnalysis.AdjustmentType.GetValue
-      Case ePropMixAdjustmentType.None
+      Case Enumerations.eMixAdjustment.None
         lbWC = False
         lbCement = False
         lbWCRatio = False
         lbReset = False
-      Case ePropMixAdjustmentType.Cement
+      Case Enumerations.eMixAdjustment.WaterToCementitiousRatio
         lbWC = True
         lbCement = False
         lbWCRatio = False
         lbReset = True
-      Case ePropMixAdjustmentType.CementAndWater
+      Case Enumerations.eMixAdjustment.Cementitious
         lbWC = False
         lbCement = True
         lbWCRatio = False
