@@ -95,9 +95,9 @@ Partial Public NotInheritable Class Application
    End Sub
 
    Public Sub InitTreeView(ByVal aoTreeView As System.Windows.Forms.TreeView) Implements ICompassApplication.InitTreeView
-      AddItem(aoTreeView.Nodes, "General Information", UISection.General, 4)
-      AddItem(aoTreeView.Nodes, "Aggregates", UISection.Aggregates, 4)
-      AddItem(aoTreeView.Nodes, "Analysis", UISection.Analysis, 0)
+      AddItem(aoTreeView.Nodes, "General Information", UISection.General, Enumerations.eNavigationIcon.ArrowNext)
+      AddItem(aoTreeView.Nodes, "Aggregates", UISection.Aggregates, Enumerations.eNavigationIcon.ArrowNext)
+      AddItem(aoTreeView.Nodes, "Analysis", UISection.Analysis, Enumerations.eNavigationIcon.Pie)
    End Sub
 
    Public Sub NodeClick(ByVal aoTag As Object) Implements ICompassApplication.NodeClick

@@ -95,18 +95,18 @@ Public NotInheritable Class Application
     Public Sub InitTreeView(ByVal aoTreeView As TreeView) Implements ICompassApplication.InitTreeView
         Dim oNode As TreeNode
 
-        LORDATIX.TreeView.AddItem(aoTreeView.Nodes, "General Information", eSection.General, 4)
+        LORDATIX.TreeView.AddItem(aoTreeView.Nodes, "General Information", eSection.General, Enumerations.eNavigationIcon.ArrowNext)
 
-        oNode = LORDATIX.TreeView.AddItem(aoTreeView.Nodes, "Trial Batches", eSection.BatchFolder, 2)
-        LORDATIX.TreeView.AddItem(oNode, "Materials", eSection.Factors, 4)
-        LORDATIX.TreeView.AddItem(oNode, "Analysis", eSection.TrialBatches, 0)
+        oNode = LORDATIX.TreeView.AddItem(aoTreeView.Nodes, "Trial Batches", eSection.BatchFolder, Enumerations.eNavigationIcon.FolderClosed)
+        LORDATIX.TreeView.AddItem(oNode, "Materials", eSection.Factors, Enumerations.eNavigationIcon.ArrowNext)
+        LORDATIX.TreeView.AddItem(oNode, "Analysis", eSection.TrialBatches, Enumerations.eNavigationIcon.Pie)
         oNode.Expand()
 
-        oNode = LORDATIX.TreeView.AddItem(aoTreeView.Nodes, "Mix Optimization", eSection.OptimizationFolder, 2)
-        LORDATIX.TreeView.AddItem(oNode, "Mix Design Criteria", eSection.Criteria, 4)
-        LORDATIX.TreeView.AddItem(oNode, "Batching", eSection.VirtualBatching, 0)
-        LORDATIX.TreeView.AddItem(oNode, "Desirability", eSection.Desirability, 4)
-        LORDATIX.TreeView.AddItem(oNode, "Analysis", eSection.Optimization, 0)
+        oNode = LORDATIX.TreeView.AddItem(aoTreeView.Nodes, "Mix Optimization", eSection.OptimizationFolder, Enumerations.eNavigationIcon.FolderClosed)
+        LORDATIX.TreeView.AddItem(oNode, "Mix Design Criteria", eSection.Criteria, Enumerations.eNavigationIcon.ArrowNext)
+        LORDATIX.TreeView.AddItem(oNode, "Batching", eSection.VirtualBatching, Enumerations.eNavigationIcon.Pie)
+        LORDATIX.TreeView.AddItem(oNode, "Desirability", eSection.Desirability, Enumerations.eNavigationIcon.ArrowNext)
+        LORDATIX.TreeView.AddItem(oNode, "Analysis", eSection.Optimization, Enumerations.eNavigationIcon.Pie)
         oNode.Expand()
 
     End Sub

@@ -175,17 +175,17 @@ End Sub
 	Dim loParent As TreeNode
 
 	With aoTreeView
-		LORDATIX.TreeView.AddItem(.Nodes, "General Info", eSection.General, 4)
-      LORDATIX.TreeView.AddItem(.Nodes, "Mix Design Criteria", eSection.MixDesign, 4)
-		loParent = LORDATIX.TreeView.AddItem(.Nodes, "Materials", eSection.MaterialsFolder, 2)
-		LORDATIX.TreeView.AddItem(loParent, "Aggregates", eSection.Aggregates, 4)
-      LORDATIX.TreeView.AddItem(loParent, "Cementitous", eSection.Cementitious, 4)
+		LORDATIX.TreeView.AddItem(.Nodes, "General Info", eSection.General, Common.Enumerations.eNavigationIcon.ArrowNext)
+      LORDATIX.TreeView.AddItem(.Nodes, "Mix Design Criteria", eSection.MixDesign, Common.Enumerations.eNavigationIcon.ArrowNext)
+		loParent = LORDATIX.TreeView.AddItem(.Nodes, "Materials", eSection.MaterialsFolder, Common.Enumerations.eNavigationIcon.FolderClosed)
+		LORDATIX.TreeView.AddItem(loParent, "Aggregates", eSection.Aggregates, Common.Enumerations.eNavigationIcon.ArrowNext)
+      LORDATIX.TreeView.AddItem(loParent, "Cementitous", eSection.Cementitious, Common.Enumerations.eNavigationIcon.ArrowNext)
 		loParent.Expand()
 
-		loParent = LORDATIX.TreeView.AddItem(.Nodes, "Analysis", eSection.AnalysisFolder, 2)
-		LORDATIX.TreeView.AddItem(loParent, "Initial Mix Proportions", eSection.InitialAnalysis, 0)
-		LORDATIX.TreeView.AddItem(loParent, "Water Adjustments", eSection.WaterAdjustments, 4)
-		LORDATIX.TreeView.AddItem(loParent, "Refined Mix Proportions", eSection.RefinedAnalysis, 0)
+		loParent = LORDATIX.TreeView.AddItem(.Nodes, "Analysis", eSection.AnalysisFolder, Common.Enumerations.eNavigationIcon.FolderClosed)
+		LORDATIX.TreeView.AddItem(loParent, "Initial Mix Proportions", eSection.InitialAnalysis, Common.Enumerations.eNavigationIcon.Pie)
+		LORDATIX.TreeView.AddItem(loParent, "Water Adjustments", eSection.WaterAdjustments, Common.Enumerations.eNavigationIcon.ArrowNext)
+		LORDATIX.TreeView.AddItem(loParent, "Refined Mix Proportions", eSection.RefinedAnalysis, Common.Enumerations.eNavigationIcon.Pie)
 		loParent.Expand()
 	End With
 End Sub

@@ -99,14 +99,14 @@ Public NotInheritable Class Application
 
         AddItem(aoTreeView.Nodes, "General Information", eSection.General)
         AddItem(aoTreeView.Nodes, "Job Specific Info", eSection.Design)
-        ooNode = AddItem(aoTreeView.Nodes, "Environment", eSection.EnvFolder, 2)
+        ooNode = AddItem(aoTreeView.Nodes, "Environment", eSection.EnvFolder, Enumerations.eNavigationIcon.FolderClosed)
         AddItem(ooNode, "Location", eSection.EnvLocation)
         AddItem(ooNode, "Climate", eSection.EnvClimate)
         AddItem(ooNode, "Exposure", eSection.EnvGeneral)
         ooNode.Expand()
-        AddItem(aoTreeView.Nodes, "Performance Criteria", eSection.Analysis, 0)
+        AddItem(aoTreeView.Nodes, "Performance Criteria", eSection.Analysis, Enumerations.eNavigationIcon.Pie)
         AddItem(aoTreeView.Nodes, "Available Materials", eSection.MaterialsInputs)
-        AddItem(aoTreeView.Nodes, "Materials Advice", eSection.MaterialsOutputs, 0)
+        AddItem(aoTreeView.Nodes, "Materials Advice", eSection.MaterialsOutputs, Enumerations.eNavigationIcon.Pie)
         ooNode.Expand()
     End Sub
 
