@@ -181,23 +181,12 @@ Public Class DataTests
     Return loDoc.DocumentElement
   End Function
 
-  ''' <summary>Saves the document and reads its text back (pdftotext when present, else the raw file).</summary>
+  ''' <summary>Saves the document and reads its text back through pdftotext.</summary>
   Private Shared Function PdfText(ByVal aoPDF As LORDATIX.PDF.PDFDocument) As String
     Dim lsFile As String = IO.Path.Combine(IO.Path.GetTempPath, "CompassDataTest" & Guid.NewGuid.ToString("N") & ".pdf")
     aoPDF.Save(lsFile)
     Try
-      Dim loInfo As New ProcessStartInfo("pdftotext", "-raw """ & lsFile & """ -")
-      loInfo.UseShellExecute = False
-      loInfo.RedirectStandardOutput = True
-      Try
-        Using loProcess As Process = Process.Start(loInfo)
-          Dim lsText As String = loProcess.StandardOutput.ReadToEnd
-          loProcess.WaitForExit()
-          If loProcess.ExitCode = 0 Then Return System.Text.RegularExpressions.Regex.Replace(lsText, "\s+", " ")
-        End Using
-      Catch ex As System.ComponentModel.Win32Exception
-      End Try
-      Return System.Text.Encoding.GetEncoding(28591).GetString(IO.File.ReadAllBytes(lsFile))
+      Return System.Text.RegularExpressions.Regex.Replace(PdfToText(lsFile, "-raw "), "\s+", " ")
     Finally
       IO.File.Delete(lsFile)
     End Try

@@ -76,10 +76,6 @@ Public Class MixExpertTests
       Return CType(laFound(0), T)
     End Function
 
-    Public Function FindAll(Of T As Control)(ByVal asName As String) As T()
-      Return Panel.Controls.Find(asName, True).Cast(Of T)().ToArray()
-    End Function
-
     ''' <summary>The open project (the module keeps it in Application.moProject).</summary>
     Public ReadOnly Property Project() As Object
       Get
