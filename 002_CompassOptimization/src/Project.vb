@@ -53,7 +53,7 @@ Friend NotInheritable Class Project
     ''' </summary>
     Friend Function CreateBatches() As Boolean
         Dim liCount As Integer = moInputFactors.SelectedItems.Length
-        Dim liMixes As Integer
+        Dim liResult As Integer
         Dim lsngGravFact As Single
         Dim lsngCost As Single
 
@@ -132,15 +132,15 @@ Friend NotInheritable Class Project
 
         Dim retSer As FortranEvent
 
-        ' An exception is logged and leaves liMixes at 0, so no mixes are added and the
+        ' An exception is logged and leaves liResult at 0, so no mixes are added and the
         ' function returns False.
         Try
-            liMixes = TrialBatch(ludAF, ludAB, liBatches, retSer)
+            liResult = TrialBatch(ludAF, ludAB, liBatches, retSer)
         Catch ex As Exception
             LogEvent(ex, LORDATIX.EventLog.eEventType.Error)
         End Try
 
-        If liMixes = modFortran.cInt_SUCCESS Then
+        If liResult = modFortran.cInt_SUCCESS Then
 
             For liInd = 0 To liBatches - 1
                 loBatch = New Batch(goXMLBlank.SelectSingleNode("Blank/Batch"), liGrav)
@@ -236,7 +236,7 @@ Friend NotInheritable Class Project
             goEventLog.AddEvent(retSer.Source, "", "", retSer.Type, retSer.Description, "")
         End If
 
-        Return liMixes = modFortran.cInt_SUCCESS
+        Return liResult = modFortran.cInt_SUCCESS
 
     End Function
 

@@ -115,34 +115,34 @@ Public NotInheritable Class KBEntry
     Try
       'Applications
       iIndex = FindParentID(oTable, "bInheritApplications", oRow)
-      Dim oApplications As DataRow() = aoDataSet.Tables("tblApplications").Select("IDKB=" & iIndex.ToString)
+      Dim oRows As DataRow() = aoDataSet.Tables("tblApplications").Select("IDKB=" & iIndex.ToString)
       Dim i, j As Integer, oSubRow As DataRow
-      If oApplications.Length > 0 Then
-        ReDim miApplications(oApplications.Length - 1)
-        For i = 0 To oApplications.Length - 1
+      If oRows.Length > 0 Then
+        ReDim miApplications(oRows.Length - 1)
+        For i = 0 To oRows.Length - 1
           ' IDApplication values are cast straight to eKBApplication, so the enum's numbers must
           ' match the database.
-          miApplications(i) = CType(oApplications(i)("IDApplication"), eKBApplication)
+          miApplications(i) = CType(oRows(i)("IDApplication"), eKBApplication)
         Next i
       End If
 
       'Recommendations
       iIndex = FindParentID(oTable, "bInheritRecommendations", oRow)
-      oApplications = aoDataSet.Tables("tblRecommendations").Select("IDKB=" & iIndex.ToString)
-      If oApplications.Length > 0 Then
-        ReDim moRecommendations(oApplications.Length - 1)
-        For i = 0 To oApplications.Length - 1
-          moRecommendations(i) = New KBEntryRecommendation(oApplications(i))
+      oRows = aoDataSet.Tables("tblRecommendations").Select("IDKB=" & iIndex.ToString)
+      If oRows.Length > 0 Then
+        ReDim moRecommendations(oRows.Length - 1)
+        For i = 0 To oRows.Length - 1
+          moRecommendations(i) = New KBEntryRecommendation(oRows(i))
         Next i
       End If
 
       'Materials
       iIndex = FindParentID(oTable, "bInheritMaterials", oRow)
-      oApplications = aoDataSet.Tables("tblMaterials").Select("IDKB=" & iIndex.ToString)
-      If oApplications.Length > 0 Then
-        ReDim moMaterials(oApplications.Length - 1)
-        For i = 0 To oApplications.Length - 1
-          moMaterials(i) = New KBEntryMaterial(oApplications(i))
+      oRows = aoDataSet.Tables("tblMaterials").Select("IDKB=" & iIndex.ToString)
+      If oRows.Length > 0 Then
+        ReDim moMaterials(oRows.Length - 1)
+        For i = 0 To oRows.Length - 1
+          moMaterials(i) = New KBEntryMaterial(oRows(i))
         Next i
       End If
 
@@ -151,66 +151,66 @@ Public NotInheritable Class KBEntry
       ' The resolved row is looked up again to read its IDEffect. A null IDEffect makes CStr
       ' throw.
       oSubRow = oTable.Select("IDKB=" & iIndex.ToString)(0)
-      oApplications = aoDataSet.Tables("tblEffects").Select("ID=" & CStr(oSubRow("IDEffect")))
-      If oApplications.Length > 0 Then
-        moEffect = New KBEntryEffect(oApplications(0))
+      oRows = aoDataSet.Tables("tblEffects").Select("ID=" & CStr(oSubRow("IDEffect")))
+      If oRows.Length > 0 Then
+        moEffect = New KBEntryEffect(oRows(0))
       End If
 
       'Project Level
       iIndex = FindParentID(oTable, "bInheritProjectLevel", oRow)
       oSubRow = oTable.Select("IDKB=" & iIndex.ToString)(0)
-      oApplications = aoDataSet.Tables("tblProjectLevel").Select("ID=" & CStr(oSubRow("IDProjectLevel")))
-      If oApplications.Length > 0 Then
-        moProjectLevel = New KBEntryProjectLevel(oApplications(0))
+      oRows = aoDataSet.Tables("tblProjectLevel").Select("ID=" & CStr(oSubRow("IDProjectLevel")))
+      If oRows.Length > 0 Then
+        moProjectLevel = New KBEntryProjectLevel(oRows(0))
       End If
 
       'Conditions
       iIndex = FindParentID(oTable, "bInheritConditions", oRow)
-      oApplications = aoDataSet.Tables("tblConditions").Select("IDKB=" & iIndex.ToString)
-      If oApplications.Length > 0 Then
-        ReDim moConditions(oApplications.Length - 1)
-        For i = 0 To oApplications.Length - 1
-          moConditions(i) = New KBEntryCondition(CType(oApplications(i)("IDCondition"), eKBConditions), CStr(oApplications(i)("sName")))
+      oRows = aoDataSet.Tables("tblConditions").Select("IDKB=" & iIndex.ToString)
+      If oRows.Length > 0 Then
+        ReDim moConditions(oRows.Length - 1)
+        For i = 0 To oRows.Length - 1
+          moConditions(i) = New KBEntryCondition(CType(oRows(i)("IDCondition"), eKBConditions), CStr(oRows(i)("sName")))
         Next i
       End If
 
       'Properties
       iIndex = FindParentID(oTable, "bInheritProperty", oRow)
       oSubRow = oTable.Select("IDKB=" & iIndex.ToString)(0)
-      oApplications = aoDataSet.Tables("tblProperties").Select("ID=" & CStr(oSubRow("IDProperty")))
-      If oApplications.Length > 0 Then
-        moProperty = New KBEntryProperty(CType(oApplications(0)("ID"), Integer), CStr(oApplications(0)("sName")))
+      oRows = aoDataSet.Tables("tblProperties").Select("ID=" & CStr(oSubRow("IDProperty")))
+      If oRows.Length > 0 Then
+        moProperty = New KBEntryProperty(CType(oRows(0)("ID"), Integer), CStr(oRows(0)("sName")))
       End If
 
       'Test Methods
       iIndex = FindParentID(oTable, "bInheritMethods", oRow)
       ' Test methods alone are ordered by ID. Other sections keep the row order the DataTable
       ' returns.
-      oApplications = aoDataSet.Tables("tblTestMethods").Select("IDKB=" & iIndex.ToString, "ID ASC")
-      If oApplications.Length > 0 Then
-        ReDim moTestMethods(oApplications.Length - 1)
-        For j = 0 To oApplications.Length - 1
-          moTestMethods(j) = New KBEntryTestMethod(oApplications(j))
+      oRows = aoDataSet.Tables("tblTestMethods").Select("IDKB=" & iIndex.ToString, "ID ASC")
+      If oRows.Length > 0 Then
+        ReDim moTestMethods(oRows.Length - 1)
+        For j = 0 To oRows.Length - 1
+          moTestMethods(j) = New KBEntryTestMethod(oRows(j))
         Next j
       End If
 
       'Observations
       iIndex = FindParentID(oTable, "bInheritObservations", oRow)
-      oApplications = aoDataSet.Tables("tblObservations").Select("IDKB=" & iIndex.ToString)
-      If oApplications.Length > 0 Then
-        ReDim moObservations(oApplications.Length - 1)
-        For j = 0 To oApplications.Length - 1
-          moObservations(j) = New KBEntryObservation(oApplications(j))
+      oRows = aoDataSet.Tables("tblObservations").Select("IDKB=" & iIndex.ToString)
+      If oRows.Length > 0 Then
+        ReDim moObservations(oRows.Length - 1)
+        For j = 0 To oRows.Length - 1
+          moObservations(j) = New KBEntryObservation(oRows(j))
         Next j
       End If
 
       'References
       iIndex = FindParentID(oTable, "bInheritReferences", oRow)
-      oApplications = aoDataSet.Tables("tblReferences").Select("IDKB=" & iIndex.ToString)
-      If oApplications.Length > 0 Then
-        ReDim miReferences(oApplications.Length - 1)
-        For j = 0 To oApplications.Length - 1
-          miReferences(j) = CInt(oApplications(j)("IDReference"))
+      oRows = aoDataSet.Tables("tblReferences").Select("IDKB=" & iIndex.ToString)
+      If oRows.Length > 0 Then
+        ReDim miReferences(oRows.Length - 1)
+        For j = 0 To oRows.Length - 1
+          miReferences(j) = CInt(oRows(j)("IDReference"))
         Next j
       End If
     Finally

@@ -18,9 +18,9 @@ Friend NotInheritable Class MSKBEntries
     ''' The argument goes to BaseGet(Int32), which looks up by zero-based position in insertion
     ''' order.
     ''' </summary>
-    Default Friend Shadows ReadOnly Property Item(ByVal aiID As Int32) As MSKBEntry
+    Default Friend Shadows ReadOnly Property Item(ByVal aiIndex As Int32) As MSKBEntry
         Get
-            Return CType(MyBase.BaseGet(aiID), MSKBEntry)
+            Return CType(MyBase.BaseGet(aiIndex), MSKBEntry)
         End Get
     End Property
 

@@ -166,7 +166,7 @@ Friend NotInheritable Class ucAnalysis
 
 	Private Sub LoadEntry(ByVal aoEntry As KBEntry)
 		Dim lsRecommendation As String
-		Dim loKBKnowledgeBase As KBEntry
+		Dim loGeneralEntry As KBEntry
 		Dim loRecArray As New ArrayList
 		Dim loRefArray As New ArrayList
 
@@ -242,17 +242,17 @@ Friend NotInheritable Class ucAnalysis
 		If moProject.Analysis.GeneralRecommendationEntries.GetArraySize > 0 Then
 			Dim liEntryID As Integer
 			For Each liEntryID In moProject.Analysis.GeneralRecommendationEntries.GetValues
-				loKBKnowledgeBase = KnowledgeBase.Entries.Item(liEntryID.ToString)
-				If loKBKnowledgeBase.KBProperty.ID = aoEntry.KBProperty.ID Then
+				loGeneralEntry = KnowledgeBase.Entries.Item(liEntryID.ToString)
+				If loGeneralEntry.KBProperty.ID = aoEntry.KBProperty.ID Then
 					Dim loRecomm As KBEntryRecommendation
-					For Each loRecomm In loKBKnowledgeBase.Recommendations
+					For Each loRecomm In loGeneralEntry.Recommendations
 						lsRecommendation = loRecomm.ToString
 						If loRecArray.IndexOf(lsRecommendation) = -1 Then
 							loRecArray.Add(lsRecommendation)
 						End If
 
 						Dim liRef As Integer
-						For Each liRef In loKBKnowledgeBase.References
+						For Each liRef In loGeneralEntry.References
 							If loRefArray.IndexOf(CType(liRef, Integer)) = -1 Then
 								loRefArray.Add(liRef)
 							End If
