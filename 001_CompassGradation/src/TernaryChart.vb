@@ -249,6 +249,9 @@ Friend NotInheritable Class TernaryChart
 
                ' The path and region are in chart coordinates (Y up), so hit tests must use
                ' flipped mouse Y.
+               If Not moTrianglePath Is Nothing Then
+                   moTrianglePath.Dispose()
+               End If
                moTrianglePath = New GraphicsPath
                moTrianglePath.AddLine(moLeft, moTop)
                moTrianglePath.AddLine(moTop, moRight)
@@ -451,6 +454,7 @@ Friend NotInheritable Class TernaryChart
        Public Sub SuspendRepaint()
 
            moRepaint.Push(mbRepaint)
+           mbRepaint = False
 
        End Sub
 
