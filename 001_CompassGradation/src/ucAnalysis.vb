@@ -208,12 +208,13 @@ Friend NotInheritable Class ucAnalysis
 
         If lbSuccess Then
             If moProject.Analysis.UserDefinedProportions.GetValue() Then
-                ' The sum covers rows 1 to LastRow - 1 of the Custom column, which leaves out the
-                ' header and the Total row.
-                Dim ldTotal As Double = grdProportions.Aggregate(C1.Win.C1FlexGrid.AggregateEnum.Sum, 1, 2, grdProportions.LastRow - 1, 2)
-                ' Both bounds are exclusive, and the summed cells hold whole-number text. For
-                ' example, a ternary point of one third each stores 33.33 per aggregate and shows
-                ' 33, 33 and 33. That sums to 99 and is rejected.
+                ' The sum covers the stored custom mass of each selected aggregate.
+                Dim ldTotal As Double = 0
+                For liIndex As Integer = 0 To liCount - 1
+                    ldTotal += moProject.Analysis.UserDefinedMass.GetValue(liIndex)
+                Next
+                ' Both bounds are exclusive. For example, a ternary point of one third each
+                ' stores 33.33 per aggregate, which sums to 99.99 and is accepted.
                 If ldTotal > 99 AndAlso ldTotal < 101 Then
                     Return True
                 End If
