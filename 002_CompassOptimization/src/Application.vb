@@ -168,11 +168,14 @@ Public NotInheritable Class Application
                 If C1.C1Zip.C1ZipFile.IsZipFile(asFile) Then
                     Dim oZip As C1.C1Zip.C1ZipFile = New C1.C1Zip.C1ZipFile
                     oZip.Open(asFile)
-
-                    oStream = oZip.Entries("Project.xml").OpenReader
-                    oXML.Load(oStream)
-                    oStream.Close()
-                    oZip.Close()
+                    oStream = Nothing
+                    Try
+                        oStream = oZip.Entries("Project.xml").OpenReader
+                        oXML.Load(oStream)
+                    Finally
+                        If oStream IsNot Nothing Then oStream.Close()
+                        oZip.Close()
+                    End Try
 
                 Else
                     oXML.Load(asFile)
