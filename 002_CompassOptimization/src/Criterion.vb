@@ -267,7 +267,7 @@ Friend NotInheritable Class Criterion
 				' before this check.
 				If aoChart.ChartGroups.Group0.ChartData.MaxY < 10 Then
 					.AnnoFormat = C1.Win.C1Chart.FormatEnum.NumericManual
-					.AnnoFormatString = "#,0"
+					.AnnoFormatString = "#,0.##"
 				Else
 					.AnnoFormat = C1.Win.C1Chart.FormatEnum.NumericGeneral
 					.AnnoFormatString = "#,0"
