@@ -135,9 +135,9 @@ Friend Module Globals
 
     Public Function StringToSingle(ByVal asText As String) As Single
 
-        ' A lone decimal point, as left by a partly typed number, counts as 0 instead of
-        ' reaching CSng.
-        If asText.Equals(".") Then
+        ' An empty text or a lone decimal point or minus sign, as left by a partly typed
+        ' number, counts as 0 instead of reaching CSng.
+        If asText.Equals(".") OrElse asText.Equals("-") OrElse asText.Length = 0 Then
             Return 0
         Else
             Return CSng(asText)
