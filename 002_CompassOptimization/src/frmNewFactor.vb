@@ -6,16 +6,25 @@ Friend NotInheritable Class frmNewFactor
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' Holds None after Cancel, which is how a cancelled dialog is told apart from a choice.
+    ''' Holds None after any close other than OK, which is how a cancelled dialog is told apart
+    ''' from a choice.
     ''' </summary>
     Private miFactorType As eFactorType
     Private msName As String
+    Private mbAccepted As Boolean
 
 #Region " Event Handlers "
 
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
         miFactorType = eFactorType.None
         Me.Close()
+    End Sub
+
+    Private Sub frmNewFactor_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+        If Not mbAccepted Then
+            miFactorType = eFactorType.None
+        End If
+        mbAccepted = False
     End Sub
 
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
@@ -26,6 +35,7 @@ Friend NotInheritable Class frmNewFactor
         Else
             msName = ""
         End If
+        mbAccepted = True
         Me.Close()
     End Sub
 
