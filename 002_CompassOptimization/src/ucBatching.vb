@@ -197,7 +197,7 @@ Partial Friend NotInheritable Class ucBatching
 
 		If moProject.Optimization.VirtualBatchesCreated.GetValue Then
 			'Load the results
-			SetCriterion(1)
+			SetCriterion(Math.Max(1, Array.IndexOf(moProject.Optimization.Criteria.SelectedItems, moCriterion) + 1))
 		End If
 	End Sub
 
