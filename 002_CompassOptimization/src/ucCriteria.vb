@@ -59,6 +59,8 @@ Partial Friend NotInheritable Class ucCriteria
 
   Private Sub btnRemove_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnRemove.Click
 
+    If lvCriteria.SelectedItems.Count = 0 Then Exit Sub
+
     Dim lsKey As String = moCriterion.Key
     ' The index is captured before removal so that a neighbouring item can be selected afterwards.
     Dim lnSelectedIndex As Integer = lvCriteria.SelectedItems(0).Index
@@ -252,7 +254,9 @@ Partial Friend NotInheritable Class ucCriteria
         LogTrace(Me.Name, .Name, .ToString)
 
         ' Get new value
-        moCriterion.StrengthTestValue.SetValue(CSng(StringToInt32(.Text)))
+        Dim lfTestValue As Single
+        Single.TryParse(.Text, lfTestValue)
+        moCriterion.StrengthTestValue.SetValue(lfTestValue)
 
         ' Update list view 
         LVSetCurrentItemText()
