@@ -634,6 +634,8 @@ Module Report
         oPDF.AddTable(oTable.GridEx)
       End If
 
+    Else
+      Return False
     End If
 
     ' The refined section is written only when a refined analysis exists, and it starts on a new
