@@ -359,7 +359,7 @@ Public NotInheritable Class KBEntry
       .MoveDown()
 
       'Materials
-      If moMaterials IsNot Nothing Then
+      If moMaterials IsNot Nothing AndAlso moMaterials.Length > 0 Then
         .AddParagraph("The following material(s):", LORDATIX.PDF.eStyle.eHeading3)
         .MoveDown()
         For i = 0 To moMaterials.Length - 1
@@ -392,7 +392,7 @@ Public NotInheritable Class KBEntry
       End If
 
       'Recommendations
-      If moRecommendations IsNot Nothing Then
+      If moRecommendations IsNot Nothing AndAlso moRecommendations.Length > 0 Then
         .AddParagraph("Recommendations:", LORDATIX.PDF.eStyle.eHeading3)
         .MoveDown()
         For i = 0 To moRecommendations.Length - 1
@@ -440,7 +440,7 @@ Public NotInheritable Class KBEntry
       End If
 
       'Observations
-      If moObservations IsNot Nothing Then
+      If moObservations IsNot Nothing AndAlso moObservations.Length > 0 Then
         .AddParagraph("Observations:", LORDATIX.PDF.eStyle.eHeading3)
         .MoveDown()
         For i = 0 To moObservations.Length - 1
@@ -669,6 +669,8 @@ Public NotInheritable Class KBEntries
           oConn.Dispose()
           IO.File.Delete(sFile)
         End Try
+      Else
+        IO.File.Delete(sFile)
       End If
     End If
   End Sub
@@ -726,6 +728,8 @@ Public NotInheritable Class KBDefinitions
           oConn.Dispose()
           IO.File.Delete(sFile)
         End Try
+      Else
+        IO.File.Delete(sFile)
       End If
     End If
   End Sub
