@@ -235,13 +235,13 @@ Public NotInheritable Class TGInt32
   End Function
 
   ''' <summary>
-  ''' Shows the value as the nearest multiple of the rounding step. With value 1234 and rounding
+  ''' When abUseRounding is True, shows the value as the nearest multiple of the rounding step. With value 1234 and rounding
   ''' 5: CInt(246.8) = 247, and 247 * 5 gives "1,235".
   ''' </summary>
   Public Overloads Function ToString(ByVal abUseRounding As Boolean) As String
     Dim lfValue As Single
 
-    If miRoundingActual = 0 Then
+    If miRoundingActual = 0 OrElse Not abUseRounding Then
       lfValue = miValue
 
     Else
