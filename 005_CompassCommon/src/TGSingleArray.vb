@@ -300,7 +300,7 @@ Public NotInheritable Class TGSingleArray
 	Public Overloads Function ToString(ByVal Index As Int32, ByVal abUseRounding As Boolean) As String
 		Dim lfv As Single
 
-		If Me.miRoundingActual = 0 Then
+		If Me.miRoundingActual = 0 OrElse abUseRounding = False Then
 			lfv = Me.mfValues(Index)
 		Else
 			lfv = CInt(Me.mfValues(Index) / Me.miRoundingActual) * Me.miRoundingActual
