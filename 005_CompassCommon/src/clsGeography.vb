@@ -851,6 +851,13 @@ Public NotInheritable Class Geography
                     End While
                     .Close()
                 End With
+            Catch
+                If Not loReader Is Nothing Then
+                    loReader.Close()
+                End If
+                loConnection.Close()
+                System.IO.File.Delete(lsClimateDataFile)
+                Throw
             Finally
                 'close the reader
                 If Not loReader Is Nothing Then
@@ -859,6 +866,7 @@ Public NotInheritable Class Geography
             End Try
         Else
             ' Leaves the station's arrays untouched and Loaded unset.
+            System.IO.File.Delete(lsClimateDataFile)
             Exit Function
         End If
 
@@ -948,6 +956,7 @@ Public NotInheritable Class Geography
 
         'save the virtual station as well
         Me.moVirtualStation.Save(aoNode.SelectSingleNode("VirtualStation"))
+        Return True
     End Function
 
     ''' <summary>
