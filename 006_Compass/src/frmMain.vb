@@ -475,8 +475,8 @@ Partial Friend Class frmMain
     LogTrace("frmMain", "CreateApplication", asFile)
 
     ' Load the correct app to be used
-    lsExtension = System.IO.Path.GetExtension(asFile)
-    ' The extension match is exact and case-sensitive. Any extension other than these four leaves
+    lsExtension = System.IO.Path.GetExtension(asFile).ToLowerInvariant()
+    ' The extension match ignores case. Any extension other than these four leaves
     ' moApplication as it was.
     If lsExtension = ".cmppro" Then
       'Proportioning
@@ -729,6 +729,7 @@ Partial Friend Class frmMain
     Else
       CreateApplication(aiProjectType)
     End If
+
     ' An extension (or type) CreateApplication does not know leaves no application to open with.
     If moApplication Is Nothing Then
       MessageBox.Show("Could not open file.")
@@ -1060,7 +1061,11 @@ Partial Friend Class frmMain
       MessageBox.Show(ex.ToString)
     End Try
 
-    loBitmap.Save(asFile, ImageFormat.Png)
+    Try
+      loBitmap.Save(asFile, ImageFormat.Png)
+    Finally
+      loBitmap.Dispose()
+    End Try
 
   End Sub
 
