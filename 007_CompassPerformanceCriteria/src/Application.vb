@@ -319,6 +319,9 @@ Public NotInheritable Class Application
             moContent = Nothing
         End If
 
+        For Each loSection As IContentControl In New IContentControl() {moMaterialsSummary, moMaterialsOutputs, moMaterialsInputs, moAnalysis, moGeneral, moDesign, moEnv, moEnvGeneral, moEnvLocation, moEnvClimate}
+            If loSection IsNot Nothing Then loSection.Dispose()
+        Next
         moMaterialsSummary = Nothing
         moMaterialsOutputs = Nothing
         moMaterialsInputs = Nothing
