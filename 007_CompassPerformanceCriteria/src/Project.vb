@@ -360,13 +360,13 @@ Friend NotInheritable Class Project
     End Property
 
     ''' <summary>
-    ''' Zero-based hour of the year, built from the plain DayOfYear plus ConstructionTime taken
+    ''' Zero-based hour of the year, built from ActualDayOfYear plus ConstructionTime taken
     ''' as hours. For 2 January with ConstructionTime 8 this gives (2 - 1) * 24 + 8 = 32. Any
     ''' time part of ConstructionDate is dropped by .Date.
     ''' </summary>
     Friend ReadOnly Property ConstructionHourOfYear() As Int32
         Get
-            Return ((ConstructionDate.GetValue.Date.DayOfYear - 1) * 24) + ConstructionTime.GetValue
+            Return ((Globals.ActualDayOfYear(ConstructionDate.GetValue.Date) - 1) * 24) + ConstructionTime.GetValue
         End Get
     End Property
 
@@ -567,10 +567,10 @@ Friend NotInheritable Class Project
                 ' 24 * 3 + 1 = 73 points: three days of hours plus the closing hour.
                 .PointData.Length = (24 * 3) + 1
 
-                For i As Int32 = 0 To 73
+                For i As Int32 = 0 To 72
                     ' 8783 = 366 * 24 - 1, the last hour index of a 366-day year. Past it,
-                    ' iTime is reset to 0.
-                    If iTime + i > 8783 Then iTime = 0
+                    ' iTime is moved back one year so the index wraps to hour 0.
+                    If iTime + i > 8783 Then iTime -= 8784
                     If PlotElapsedTime.GetValue Then
                         .X(i) = i
                     Else
