@@ -61,7 +61,12 @@ Partial Friend Class ucEnvClimate
     ''' Rebuilt from scratch on load and after every date or time change.
     ''' </summary>
     Private Sub LoadWeatherData()
+        Dim oldDays(Me.pnlDays.Controls.Count - 1) As Control
+        Me.pnlDays.Controls.CopyTo(oldDays, 0)
         Me.pnlDays.Controls.Clear()
+        For Each c As Control In oldDays
+            c.Dispose()
+        Next
         For Each d As DateTime In Me.moProject.ConstructionDates
             Dim cpd As New ucEnvClimateDay
             cpd.Dock = DockStyle.Top
