@@ -93,6 +93,9 @@ Friend Class ucMaterialsOutputs
         ' so the half-built list never shows. A nonzero wParam turns painting back on, but it does
         ' not repaint by itself, hence the Refresh.
         LORDATIX.SendMessage.SendMessage(Me.Handle, WM_SETREDRAW, 0, 0)
+        Do While pnlRecommendations.Controls.Count > 0
+            pnlRecommendations.Controls(0).Dispose()
+        Loop
         pnlRecommendations.Controls.Clear()
         pnlRecommendations.Controls.Add(textBox)
         ' Top-docked controls are laid out in reverse z-order, so moving each new control to index
@@ -125,6 +128,9 @@ Friend Class ucMaterialsOutputs
         textBox.ReadOnly = True
         textBox.Text = "Materials to use with caution"
         LORDATIX.SendMessage.SendMessage(Me.Handle, WM_SETREDRAW, 0, 0)
+        Do While pnlWarnings.Controls.Count > 0
+            pnlWarnings.Controls(0).Dispose()
+        Loop
         pnlWarnings.Controls.Clear()
         pnlWarnings.Controls.Add(textBox)
         pnlWarnings.Controls.SetChildIndex(textBox, 0)
