@@ -57,7 +57,9 @@ Friend NotInheritable Class ucPerformanceItem
     With pnlContent.Controls
       ' Stops at Count - 2 so the last child, the title box, is never removed.
       For lnIndex = (.Count - 2) To 0 Step -1
+        Dim loCtl As Control = .Item(lnIndex)
         .RemoveAt(lnIndex)
+        loCtl.Dispose()
       Next
     End With
   End Sub
