@@ -28,6 +28,7 @@ Friend NotInheritable Class frmNewCriterion
     ''' </summary>
     Private miType As eCriterionType
     Private msName As String
+    Private mbAccepted As Boolean
 
 #Region " Event Handlers "
 
@@ -45,6 +46,13 @@ Friend NotInheritable Class frmNewCriterion
         Me.Close()
     End Sub
 
+    Private Sub frmNewCriterion_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+        If Not mbAccepted Then
+            miType = eCriterionType.None
+        End If
+        mbAccepted = False
+    End Sub
+
     ''' <summary>
     ''' A name still in the disabled box from an earlier Cost or Custom choice is dropped here.
     ''' </summary>
@@ -54,6 +62,7 @@ Friend NotInheritable Class frmNewCriterion
         Else
             msName = ""
         End If
+        mbAccepted = True
         Me.Close()
     End Sub
 
