@@ -70,6 +70,8 @@ Friend NotInheritable Class ucFactors : Inherits IContentControl
 
     Private Sub btnRemove_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnRemove.Click
 
+        If lvFactors.SelectedItems.Count = 0 Then Exit Sub
+
         ' The key is read before moFactor is cleared, because the removal below needs it.
         Dim lsKey As String = moFactor.Key
 
