@@ -81,8 +81,8 @@ Friend NotInheritable Class Start2
             ' MRUFiles is Nothing when no list has been set or saved.
             If Not goOptions.MRUFiles Is Nothing Then
                 For Each lsFile As String In goOptions.MRUFiles
-                    ' Matches the extension without the dot and case-sensitively.
-                    If lsFile.EndsWith(asExtension) Then
+                    ' Matches the extension without the dot, ignoring case.
+                    If lsFile.EndsWith(asExtension, StringComparison.OrdinalIgnoreCase) Then
                         loItem = New vbAccelerator.Components.Controls.ExplorerBarLinkItem
                         loItem.IconIndex = 1
                         loItem.Text = IO.Path.GetFileNameWithoutExtension(lsFile)
