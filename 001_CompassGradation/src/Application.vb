@@ -278,6 +278,9 @@ Partial Public NotInheritable Class Application
          moContent = Nothing
       End If
 
+      For Each loSection As IContentControl In New IContentControl() {moGeneral, moAggregates, moAnalysis, moDeveloperOutputs}
+         If loSection IsNot Nothing Then loSection.Dispose()
+      Next
       moGeneral = Nothing
       moAggregates = Nothing
       moAnalysis = Nothing
@@ -300,14 +303,14 @@ Friend Module Globals
 
    ''' <summary>
    ''' Converts a string to Single, returning 0 when the
-   ''' string is a lone '.', otherwise using the standard CSng function.
+   ''' string is empty or a lone '.' or '-', otherwise using the standard CSng function.
    ''' </summary>
    ''' <param name="asText"></param>
    ''' <returns></returns>
    Public Function StringToSingle(ByVal asText As String) As Single
-      ' A lone "." can appear while a number is still being typed; CSng would throw on it. An
-      ' empty string still throws.
-      If asText.Equals(".") = True Then Return 0
+      ' An empty text or a lone "." or "-" can appear while a number is still being typed; CSng
+      ' would throw on it.
+      If asText.Equals(".") OrElse asText.Equals("-") OrElse asText.Length = 0 Then Return 0
       Return CSng(asText)
    End Function
 
