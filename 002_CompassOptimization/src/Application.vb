@@ -293,6 +293,9 @@ Public NotInheritable Class Application
             moPanel.Controls.Remove(CType(moContent, Control))
             moContent = Nothing
         End If
+        For Each loSection As IContentControl In New IContentControl() {moGeneral, moBatching, moCriteria, moDesirability, moDevTrialBatches, moDevVBStrengthNoData, moDevVBStrengthWithData, moDevVBShrinkage, moDevOptimization, moFactors, moOptimization, moTrialBatchesAnalysis, moTrialBatchesFolder, moOptimizationFolder, moDeveloperFolder}
+            If loSection IsNot Nothing Then loSection.Dispose()
+        Next
         moGeneral = Nothing
         moBatching = Nothing
         moCriteria = Nothing

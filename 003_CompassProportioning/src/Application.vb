@@ -152,6 +152,9 @@ End Sub
       moContent = Nothing
     End If
 
+    For Each loSection As IContentControl In New IContentControl() {moGeneral, moMaterialsFolder, moMixDesign, moAggregates, moCementitious, moAnalysisFolder, moInitialAnalysis, moWaterAdjustments, moRefinedAnalysis}
+      If loSection IsNot Nothing Then loSection.Dispose()
+    Next
     moGeneral = Nothing
     moMaterialsFolder = Nothing
     moMixDesign = Nothing
