@@ -555,6 +555,10 @@ Public Class GradationTests
       Assert.Equal("90", Cell(loGrid, loGrid.Rows.Count - 1, 2))
       EditCell(loGrid, RowOf(loGrid, "Sand"), 2, "40")
       Assert.NotEqual("", loHost.Find(Of TextBox)("txtCoarseness").Text)
+      ' 60.5 and 39.5 show as 61 and 40, yet they sum to 100.
+      EditCell(loGrid, RowOf(loGrid, "Stone"), 2, "60.5")
+      EditCell(loGrid, RowOf(loGrid, "Sand"), 2, "39.5")
+      Assert.NotEqual("", loHost.Find(Of TextBox)("txtCoarseness").Text)
     End Using
   End Sub
 

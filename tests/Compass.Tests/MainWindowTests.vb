@@ -230,6 +230,14 @@ Public Class MainWindowTests
       Assert.Equal("Mix1 - COMPASS", loWindow.Form.Text)
       Assert.Equal(" Gradation", loWindow.Form.lblTitle.Text)
     End Using
+    ' An extension in capitals opens the same kind of project.
+    Dim lsCapitals As String = Path.ChangeExtension(lsFile, ".CMPGRD")
+    File.Copy(lsFile, lsCapitals)
+    Dim loCapitals As MainWindow = Nothing
+    Assert.Empty(Answering(Sub() loCapitals = New MainWindow(asCommandLineFile:=lsCapitals)))
+    Using loCapitals
+      Assert.Equal(" Gradation", loCapitals.Form.lblTitle.Text)
+    End Using
   End Sub
 
   <Fact>

@@ -241,6 +241,11 @@ Public Class OptimizationTests
       Assert.Equal("Fine", loHost.Find(Of ComboBox)("cboSubType").Text)
       Assert.Equal("24.00 to 30.00 % by volume", loList.Items(2).SubItems(2).Text)
 
+      ' The dialog closed by its window (Alt+F4) adds nothing.
+      AnswerNextDialog(Sub(f) f.Close())
+      Click(loHost.Find(Of Button)("btnNew"))
+      Assert.Equal(5, loList.Items.Count)
+
       ' Removing the admixture after confirming.
       SelectItem(loList, "Water Reducer")
       AnswerNextMessageBox(DialogResult.Yes)
@@ -251,6 +256,7 @@ Public Class OptimizationTests
       AnswerNextMessageBox(DialogResult.Yes)
       Click(loHost.Find(Of Button)("btnRemove"))
       Assert.True(loList.Items(0).Selected)
+      loHost.Find(Of TextBox)("txtMin").Text = ""
       loHost.Find(Of TextBox)("txtMin").Text = "36"
       Assert.Equal("36.00 to 44.00 % by volume", loList.Items(0).SubItems(2).Text)
       Assert.True(loHost.App.Save(lsFile))
@@ -386,6 +392,8 @@ Public Class OptimizationTests
       loGrid = loHost.Find(Of C1FlexGrid)("grdResults")
       Assert.Equal(7.0, Number(Cell(loGrid, 1, Column(loGrid, "Finishability"))))
       Assert.Equal(laStrength, Values(loGrid, Column(loGrid, "28-day")))
+      ' The chart still shows the criterion picked before.
+      Assert.Equal(7.0, CDbl(loHost.Find(Of C1.Win.C1Chart.C1Chart)("chartResults").ChartGroups.Group0.ChartData.SeriesList(0).Y(0)))
       Assert.Empty(loHost.Errors())
     End Using
   End Sub
