@@ -168,11 +168,14 @@ Public NotInheritable Class Application
                 If C1.C1Zip.C1ZipFile.IsZipFile(asFile) Then
                     Dim oZip As C1.C1Zip.C1ZipFile = New C1.C1Zip.C1ZipFile
                     oZip.Open(asFile)
-
-                    oStream = oZip.Entries("Project.xml").OpenReader
-                    oXML.Load(oStream)
-                    oStream.Close()
-                    oZip.Close()
+                    oStream = Nothing
+                    Try
+                        oStream = oZip.Entries("Project.xml").OpenReader
+                        oXML.Load(oStream)
+                    Finally
+                        If oStream IsNot Nothing Then oStream.Close()
+                        oZip.Close()
+                    End Try
 
                 Else
                     oXML.Load(asFile)
@@ -290,6 +293,9 @@ Public NotInheritable Class Application
             moPanel.Controls.Remove(CType(moContent, Control))
             moContent = Nothing
         End If
+        For Each loSection As IContentControl In New IContentControl() {moGeneral, moBatching, moCriteria, moDesirability, moDevTrialBatches, moDevVBStrengthNoData, moDevVBStrengthWithData, moDevVBShrinkage, moDevOptimization, moFactors, moOptimization, moTrialBatchesAnalysis, moTrialBatchesFolder, moOptimizationFolder, moDeveloperFolder}
+            If loSection IsNot Nothing Then loSection.Dispose()
+        Next
         moGeneral = Nothing
         moBatching = Nothing
         moCriteria = Nothing
