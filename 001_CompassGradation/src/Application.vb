@@ -104,8 +104,8 @@ Partial Public NotInheritable Class Application
 
       'close any existing pages
       If moContent IsNot Nothing Then
-         CType(moContent, Windows.Forms.Control).Hide()
-         moPanel.Controls.Remove(CType(moContent, Windows.Forms.Control))
+         moContent.Hide()
+         moPanel.Controls.Remove(moContent)
          moContent = Nothing
       End If
 
@@ -126,9 +126,9 @@ Partial Public NotInheritable Class Application
 
       ' Data is reloaded each time a page is shown, so it reflects edits made on other pages.
       Call moContent.LoadData()
-      CType(moContent, Windows.Forms.Control).Dock = Windows.Forms.DockStyle.Fill
-      moPanel.Controls.Add(CType(moContent, Windows.Forms.Control))
-      CType(moContent, Windows.Forms.Control).Show()
+      moContent.Dock = Windows.Forms.DockStyle.Fill
+      moPanel.Controls.Add(moContent)
+      moContent.Show()
 
    End Sub
 
@@ -273,8 +273,8 @@ Partial Public NotInheritable Class Application
    Public Sub Unload() Implements ICompassApplication.Unload
       'close any existing pages
       If moContent IsNot Nothing Then
-         CType(moContent, Windows.Forms.Control).Hide()
-         moPanel.Controls.Remove(CType(moContent, Windows.Forms.Control))
+         moContent.Hide()
+         moPanel.Controls.Remove(moContent)
          moContent = Nothing
       End If
 

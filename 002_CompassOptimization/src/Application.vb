@@ -120,8 +120,8 @@ Public NotInheritable Class Application
         ' The current panel is hidden and removed first, so only one docked control fills the
         ' panel at a time.
         If moContent IsNot Nothing Then
-            CType(moContent, Control).Hide()
-            moPanel.Controls.Remove(CType(moContent, Control))
+            moContent.Hide()
+            moPanel.Controls.Remove(moContent)
             moContent = Nothing
         End If
 
@@ -146,10 +146,10 @@ Public NotInheritable Class Application
 
         ' Data is loaded before Show so the control never appears with stale values.
         If moContent IsNot Nothing Then
-            CType(moContent, Control).Dock = DockStyle.Fill
-            moPanel.Controls.Add(CType(moContent, Control))
+            moContent.Dock = DockStyle.Fill
+            moPanel.Controls.Add(moContent)
             moContent.LoadData()
-            CType(moContent, Control).Show()
+            moContent.Show()
         End If
     End Sub
     Public Function Open(ByVal abMetric As Boolean, Optional ByVal asFile As String = "", Optional ByVal asUserName As String = "") As Boolean Implements ICompassApplication.Open
@@ -289,8 +289,8 @@ Public NotInheritable Class Application
     Public Sub Unload() Implements ICompassApplication.Unload
 
         If moContent IsNot Nothing Then
-            CType(moContent, Control).Hide()
-            moPanel.Controls.Remove(CType(moContent, Control))
+            moContent.Hide()
+            moPanel.Controls.Remove(moContent)
             moContent = Nothing
         End If
         For Each loSection As IContentControl In New IContentControl() {moGeneral, moBatching, moCriteria, moDesirability, moDevTrialBatches, moDevVBStrengthNoData, moDevVBStrengthWithData, moDevVBShrinkage, moDevOptimization, moFactors, moOptimization, moTrialBatchesAnalysis, moTrialBatchesFolder, moOptimizationFolder, moDeveloperFolder}
