@@ -50,7 +50,6 @@ Friend NotInheritable Class frmNewCriterion
         If Not mbAccepted Then
             miType = eCriterionType.None
         End If
-        mbAccepted = False
     End Sub
 
     ''' <summary>

@@ -24,7 +24,6 @@ Friend NotInheritable Class frmNewFactor
         If Not mbAccepted Then
             miFactorType = eFactorType.None
         End If
-        mbAccepted = False
     End Sub
 
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click

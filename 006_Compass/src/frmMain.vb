@@ -729,7 +729,6 @@ Partial Friend Class frmMain
     Else
       CreateApplication(aiProjectType)
     End If
-
     ' An extension (or type) CreateApplication does not know leaves no application to open with.
     If moApplication Is Nothing Then
       MessageBox.Show("Could not open file.")

@@ -61,11 +61,11 @@ Partial Friend Class ucEnvClimate
     ''' Rebuilt from scratch on load and after every date or time change.
     ''' </summary>
     Private Sub LoadWeatherData()
-        Dim oldDays(Me.pnlDays.Controls.Count - 1) As Control
-        Me.pnlDays.Controls.CopyTo(oldDays, 0)
+        Dim loOldDays(Me.pnlDays.Controls.Count - 1) As Control
+        Me.pnlDays.Controls.CopyTo(loOldDays, 0)
         Me.pnlDays.Controls.Clear()
-        For Each c As Control In oldDays
-            c.Dispose()
+        For Each loDay As Control In loOldDays
+            loDay.Dispose()
         Next
         For Each d As DateTime In Me.moProject.ConstructionDates
             Dim cpd As New ucEnvClimateDay
