@@ -147,16 +147,16 @@ Friend NotInheritable Class Analysis
     End Get
   End Property
   ''' <summary>
-  ''' The endpoints are not changed. The step divides the rise by the number of points including
-  ''' both ends, so from 50 at index 2 to 70 at index 6 it is 20 / 5 = 4. When start equals stop
-  ''' nothing changes.
+  ''' The endpoints are not changed. The points between them are put on the straight line that
+  ''' joins them, so from 50 at index 2 to 70 at index 6 the step is 20 / 4 = 5 and indexes 3 to 5
+  ''' become 55, 60 and 65. When start equals stop nothing changes.
   ''' </summary>
   Private Sub InterpolateLinePoints(ByRef afValues() As Single, ByVal aiStart As Integer, ByVal aiStop As Integer)
     Dim lfLineInc As Single
     Dim liIndex As Integer
-    lfLineInc = (afValues(aiStop) - afValues(aiStart)) / (aiStop - aiStart + 1)
+    lfLineInc = (afValues(aiStop) - afValues(aiStart)) / (aiStop - aiStart)
     For liIndex = aiStart + 1 To aiStop - 1
-      afValues(liIndex) += lfLineInc
+      afValues(liIndex) = afValues(liIndex - 1) + lfLineInc
     Next liIndex
   End Sub
   ''' <summary>

@@ -14,7 +14,7 @@ Friend NotInheritable Class ucPCProperty
     ' The page is kept in the Tag and passed to OpenPDF when Read More is clicked.
     lnkMore.Tag = loProp.Page
 
-    txtDefinition.AutoSize = LORDATIX.TextBoxEx.eAutoSize.None
+    txtDefinition.AutoSize = LORDATIX.TextBoxEx.eAutoSize.VertBounds
     txtDefinition.Text = loProp.Definition
     ' The definition starts hidden; clicking the property name toggles it and recalculates the
     ' height.

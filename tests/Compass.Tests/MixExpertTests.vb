@@ -365,6 +365,13 @@ Public Class MixExpertTests
       Assert.NotEmpty(Texts(loHost.Find(Of Control)("ucReferences")).Skip(1))
       Dim loProperty As Control = loHost.Find(Of Control)("ucProperty1")
       Assert.Equal("Cracking", loProperty.Controls.Find("lnkProperty", True)(0).Text)
+      ' In a narrower window the definition, shown by clicking the property, wraps to two lines
+      ' and its box grows to hold them.
+      loHost.Form.Width = 600
+      Raise(loProperty.Controls.Find("lnkProperty", True)(0), "OnLinkClicked", New LinkLabelLinkClickedEventArgs(Nothing))
+      Dim loDefinition As Control = loProperty.Controls.Find("txtDefinition", True)(0)
+      Assert.True(loDefinition.Visible)
+      Assert.True(loDefinition.Height >= 2 * loDefinition.Font.Height, loDefinition.Height.ToString)
 
       PressButton(loHost, "Segregation")
       Assert.Contains(Texts(loHost.Find(Of Control)("ucTestMethods")), Function(t) t.Contains("ASTM C143") AndAlso t.Contains("1 to 2 in."))
@@ -595,6 +602,13 @@ Public Class MixExpertTests
       Assert.Equal(4, loHost.Days().Length)
       Assert.Contains(CInt(eKBConditions.ColdWeather), Conditions(loHost))
       Assert.DoesNotContain(CInt(eKBConditions.HotWeather), Conditions(loHost))
+      ' The first day's hourly wave from 8:00 AM runs straight from 15 °F at hour 0 to the day's
+      ' high, 29 °F, at hour 8, so hour 4 lies halfway.
+      Dim loAnalysis As Object = Member(loHost.Project, "Analysis")
+      Dim loWave As MethodInfo = loAnalysis.GetType().GetMethod("CreateTemperatureWave", BindingFlags.Instance Or BindingFlags.NonPublic)
+      Dim laWave As Single() = CType(loWave.Invoke(loAnalysis, New Object() {loHost.VirtualStation.AirTemperature.GetValues, 24 * 364 + 8, 29.0F, 9.0F}), Single())
+      Assert.Equal(New Single() {15, 29}, {laWave(0), laWave(8)})
+      Assert.Equal(22.0, laWave(4), 3)
       loHost.Show("Performance Criteria")
       Assert.Contains(Texts(loHost.Find(Of Control)("ucRecommendations")), Function(t) t.Contains("above 50 °F"))
 
