@@ -235,8 +235,8 @@ Public NotInheritable Class TGInt32
   End Function
 
   ''' <summary>
-  ''' When abUseRounding is True, shows the value as the nearest multiple of the rounding step. With value 1234 and rounding
-  ''' 5: CInt(246.8) = 247, and 247 * 5 gives "1,235".
+  ''' When abUseRounding is True, shows the value as the nearest multiple of the rounding step.
+  ''' With value 1234 and rounding 5: CInt(246.8) = 247, and 247 * 5 gives "1,235".
   ''' </summary>
   Public Overloads Function ToString(ByVal abUseRounding As Boolean) As String
     Dim lfValue As Single
